@@ -1,0 +1,51 @@
+Partial Class FullScreenNew
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmTempo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmBlack As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmWhite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmCloseMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmEscape As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsPanel As System.Windows.Forms.Panel
+    Friend WithEvents tsMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbSelect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbHighlight As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents tsbRect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFreeHighlight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFHFine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFHMedium As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFHBroad As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFinePen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsText As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsStickyNote As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbLine As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents tsbStraightline As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbConnectedLine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFreehandLine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbArrow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbShape As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents tsbRectangle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbEllipse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbRoundRect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFillRect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFillEllipse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbFillRoundRect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbMarkers As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsLink As System.Windows.Forms.ToolStripButton
+    Friend WithEvents msActions As System.Windows.Forms.MenuStrip
+    Friend WithEvents tsmSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsBurnAnnot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmCancel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmDeleteAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZoomToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm50 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm150 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm200 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmZoomIN As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmZoomOUT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+End Class

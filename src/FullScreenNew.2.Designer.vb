@@ -1,0 +1,56 @@
+Partial Class FullScreenNew
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmFitToViewer As ToolStripMenuItem
+    Friend WithEvents tsmKeyboard As ToolStripMenuItem
+    Friend WithEvents btnMove As Panel
+    Friend WithEvents pnlProps As Panel
+    Friend WithEvents btnMove2 As Panel
+    Friend WithEvents lblType As Label
+    Friend WithEvents TabControl2 As TabControl
+    Friend WithEvents TabPage3 As TabPage
+    Friend WithEvents FlowLayoutPanel2 As FlowLayoutPanel
+    Friend WithEvents pnlRotate As Panel
+    Friend WithEvents chkRotate As CheckBox
+    Friend WithEvents pnlLWidth As Panel
+    Friend WithEvents nupLineWidth As NumericUpDown
+    Friend WithEvents Label1 As Label
+    Friend WithEvents pnlPenColour As Panel
+    Friend WithEvents btnPColour As Button
+    Friend WithEvents btStrokingColor As Button
+    Friend WithEvents lblPen As Label
+    Friend WithEvents pnlFillColour As Panel
+    Friend WithEvents btnTrans As Button
+    Friend WithEvents btnFColour As Button
+    Friend WithEvents btFillingColor As Button
+    Friend WithEvents Label3 As Label
+    Friend WithEvents pnlFont As Panel
+    Friend WithEvents lblFont As Label
+    Friend WithEvents btnText As Button
+    Friend WithEvents pnlLink As Panel
+    Friend WithEvents btnBrowse As Button
+    Friend WithEvents tbLink As TextBox
+    Friend WithEvents tbLinkText As TextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents pnlOpacity As Panel
+    Friend WithEvents Label6 As Label
+    Friend WithEvents tbOpacity As TrackBar
+    Friend WithEvents lblOpacity As Label
+    Friend WithEvents pnlArrow As Panel
+    Friend WithEvents nArrowH As NumericUpDown
+    Friend WithEvents nArrowW As NumericUpDown
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents rbArrow2 As RadioButton
+    Friend WithEvents rbArrow1 As RadioButton
+    Friend WithEvents TabPage4 As TabPage
+    Friend WithEvents cmsPlaylist As ContextMenuStrip
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents MoveUpToolStripMenuIitem As ToolStripMenuItem
+    Friend WithEvents MoveDownToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RemoveFromPlaylistToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents nmuPlaylistAdd As ToolStripMenuItem
+    Friend WithEvents DisplayNowToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents lblpaging As Label
+End Class

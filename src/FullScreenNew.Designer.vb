@@ -1,0 +1,51 @@
+Partial Class FullScreenNew
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnlPL As Panel
+    Friend WithEvents lblPL As Label
+    Friend WithEvents scPL As SplitContainer
+    Friend WithEvents lbPlaylist As ListBox
+    Friend WithEvents pbKeyboard As PictureBox
+    Friend WithEvents chkPLDisplay As CheckBox
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents tsClearPlaylist As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents tsDelete As ToolStripButton
+    Friend WithEvents tsUp As ToolStripButton
+    Friend WithEvents tsDown As ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents tsbSharp As ToolStripButton
+    Friend WithEvents tsbflat As ToolStripButton
+    Friend WithEvents lblClock As Label
+    Friend WithEvents scSongManager As SplitContainer
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents rtbNotes As RichTextBoxPrintCtrl
+    Friend WithEvents ToolStrip2 As ToolStrip
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents tbFontUp As ToolStripButton
+    Friend WithEvents tbFontDown As ToolStripButton
+    Friend WithEvents TabPage2 As TabPage
+    Friend WithEvents lbTitles As ListBox
+    Friend WithEvents btndisplay As Button
+    Friend WithEvents btnAddPlaylist As Button
+    Friend WithEvents RadioButton2 As RadioButton
+    Friend WithEvents RadioButton1 As RadioButton
+    Friend WithEvents tbtitles As TextBox
+    Friend WithEvents chkAudio As CheckBox
+    Friend WithEvents AxWindowsMediaPlayer1 As AxWMPLib.AxWindowsMediaPlayer
+    Friend WithEvents gbAudio As GroupBox
+    Friend WithEvents llAudio As LinkLabel
+    Friend WithEvents lblFocus As Label
+    Friend WithEvents btnPaging As Button
+    Friend WithEvents pnlNavBar As FlowLayoutPanel
+    Friend WithEvents btnPL As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents msOnScreen As MenuStrip
+    Friend WithEvents tsmplus As ToolStripMenuItem
+    Friend WithEvents tsmminus As ToolStripMenuItem
+    Friend WithEvents tsmPlaylist As ToolStripMenuItem
+    Friend WithEvents tsmOSK As ToolStripMenuItem
+    Friend WithEvents tsmNotes As ToolStripMenuItem
+    Friend WithEvents tsmAudio As ToolStripMenuItem
+End Class

@@ -1,0 +1,53 @@
+Partial Class MDIMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ShortcutKeysInFullScreenModeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButtonEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents EditSongToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsDesc As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BackupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RestoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpgradeLicenceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents tsbTempo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuTempo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintPreviewDialog2 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents tsmImportPdf As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PicturesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFullScreen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiRpt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbReports As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tss As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StartupGuideToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmStartup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmDbaseMaint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmTutorials As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbBuy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsmUpgrade As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbCancel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tssEdit As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmRestorePrev As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmTabletMode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CCLINumberToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents tsbAnnotations As ToolStripButton
+    Friend WithEvents tsbMagnify As ToolStripButton
+    Friend WithEvents tsmTouch As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As ToolStripSeparator
+    Friend WithEvents tsmVersions As ToolStripMenuItem
+    Friend WithEvents tsmAuthors As ToolStripMenuItem
+    Friend WithEvents tsbBox As ToolStripButton
+    Friend WithEvents tsbRefresh As ToolStripButton
+End Class

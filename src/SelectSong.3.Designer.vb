@@ -1,0 +1,55 @@
+Partial Class SelectSong
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbSearch As System.Windows.Forms.ListBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents scSelect As System.Windows.Forms.SplitContainer
+    Friend WithEvents pnlDisplayImg As System.Windows.Forms.Panel
+    Friend WithEvents gbFontpanel As System.Windows.Forms.GroupBox
+    Friend WithEvents gbImage As System.Windows.Forms.GroupBox
+    Friend WithEvents tbtitles As System.Windows.Forms.TextBox
+    Friend WithEvents lbTitles As System.Windows.Forms.ListBox
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbSearchAuthor As System.Windows.Forms.RadioButton
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsUp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsDown As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbFScreen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsSaveAs As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents tsSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tcPL As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents PlaylistsBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents PlaylistsTableAdapter As JalriLin.VeldaRaDataSetTableAdapters.PlaylistsTableAdapter
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbDeleteSelPL As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbOpenSelPL As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbRefreshPL As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsSavePLas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents gbCapo As System.Windows.Forms.GroupBox
+    Friend WithEvents chkCapo As System.Windows.Forms.CheckBox
+    Friend WithEvents mnuCreateDuplicate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rtbLyrics2 As JalriLin.RichTextBoxPrintCtrl
+    Friend WithEvents lblFret As System.Windows.Forms.Label
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FlowLayoutPanel2 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents btnChords As System.Windows.Forms.Button
+    Friend WithEvents btnMusic As System.Windows.Forms.Button
+    Friend WithEvents btnBoth As System.Windows.Forms.Button
+    Friend WithEvents btnFlat As System.Windows.Forms.Button
+    Friend WithEvents btnSharp As System.Windows.Forms.Button
+    Friend WithEvents AllAuthorsBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents AllAuthorsTableAdapter As JalriLin.VeldaRaDataSetTableAdapters.allAuthorsTableAdapter
+    Friend WithEvents TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents lbIndex As System.Windows.Forms.ListBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents btnMelHelp As Button
+    Friend WithEvents txtCopyright As TextBox
+End Class
