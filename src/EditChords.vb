@@ -1034,7 +1034,7 @@ Public Class EditChords
                         ' SelectionFont is Nothing when the line mixes fonts, so reading Italic
                         ' throws and the Catch falls back to the plain user style.
                         If .SelectionFont.Italic Then
-                            .SelectionFont = New Font(GlobalVar.ff, FontSz, GlobalVar.CurrentUser.fstyle + FontStyle.Italic)
+                            .SelectionFont = New Font(GlobalVar.ff, FontSz, GlobalVar.CurrentUser.fstyle Or FontStyle.Italic)
                         Else
                             .SelectionFont = New Font(GlobalVar.ff, FontSz, GlobalVar.CurrentUser.fstyle)
                         End If
@@ -1084,7 +1084,7 @@ Public Class EditChords
                     .SelectionLength = .Lines(i).Length
                     Try
                         If .SelectionFont.Italic Then
-                            .SelectionFont = New Font(GlobalVar.ff, FontSz, GlobalVar.CurrentUser.fstyle + FontStyle.Italic)
+                            .SelectionFont = New Font(GlobalVar.ff, FontSz, GlobalVar.CurrentUser.fstyle Or FontStyle.Italic)
                         Else
                             .SelectionFont = New Font(GlobalVar.ff, FontSz, GlobalVar.CurrentUser.fstyle)
                         End If
@@ -1580,10 +1580,10 @@ Public Class EditChords
             If rtbSong.SelectionFont.Italic Then
                 rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle)
             Else
-                rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle + FontStyle.Italic)
+                rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle Or FontStyle.Italic)
             End If
         Else
-            rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle + FontStyle.Italic)
+            rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle Or FontStyle.Italic)
         End If
     End Sub
     Private Sub csmItalics_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles csmItalics.Click
@@ -1900,7 +1900,7 @@ Public Class EditChords
             ElseIf Not rtbSong.SelectionFont.Italic Then
                 rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle)
             Else
-                rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle + FontStyle.Italic)
+                rtbSong.SelectionFont = New Font(GlobalVar.ff, mySong.fSize, GlobalVar.CurrentUser.fstyle Or FontStyle.Italic)
             End If
         Catch
         End Try

@@ -8,7 +8,6 @@ Imports Syncfusion.Windows.Forms.Tools
 Imports Syncfusion.Windows.Forms
 Imports Television_Mixer_Lib
 Imports Syncfusion.Pdf
-Imports JalriLin.IISongEditorPanel
 
 Partial Public Class EditMusic2
     Inherits System.Windows.Forms.UserControl

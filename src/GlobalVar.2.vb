@@ -34,7 +34,7 @@ Partial Module GlobalVar
                         .SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf lst(P).IsItalic Then
                         ' FontStyle.Italic has the value 2.
-                        .SelectionFont = New Font(ff, fsize, CurrentUser.fstyle + 2)
+                        .SelectionFont = New Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                     Else
                         .SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     End If
@@ -81,7 +81,7 @@ Partial Module GlobalVar
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf rtbctl.SelectionFont.Italic Then
                         ' Keeps italics already in the box, unlike ParsepdfText.
-                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle + 2)
+                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                     Else
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     End If
@@ -444,7 +444,7 @@ Partial Module GlobalVar
                     If rtbctl.SelectionFont Is Nothing Then
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf rtbctl.SelectionFont.Italic Then
-                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle + 2)
+                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                     Else
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     End If

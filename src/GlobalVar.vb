@@ -4,15 +4,6 @@ Imports Microsoft.Win32
 Imports System.Windows.Forms
 
 Partial Module GlobalVar
-    Public Enum WindowLongFlags As Integer '32+ bit
-        GWL_WNDPROC = -4
-        GWL_HINSTANCE = -6
-        GWL_HWNDPARENT = -8
-        GWL_ID = -12
-        GWL_STYLE = -16
-        GWL_EXSTYLE = -20
-        GWL_USERDATA = -21
-    End Enum
 
     Declare Function GetWindowLong Lib "user32.dll" Alias "GetWindowLongA" (ByVal prmlngWindowHandle As Long, ByVal prmlngIndex As WindowLongFlags) As Long
     <DllImport("user32", EntryPoint:="SendMessage")>
@@ -371,7 +362,7 @@ Partial Module GlobalVar
                             .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle)
                         Else
                             If Llist(actln).IsItalic Then
-                                .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle + FontStyle.Italic)
+                                .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle Or FontStyle.Italic)
                             Else
                                 .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle)
                             End If
