@@ -103,7 +103,7 @@ Public Class EditAuthors
 
     End Sub
 
-    Public Property mySong() As Song
+    Public Property mySong() As Song Implements IISongEditorPanel.mySong
         Get
             Return Me.pmySong
         End Get
@@ -112,7 +112,7 @@ Public Class EditAuthors
         End Set
     End Property
 
-    Public Sub RemoveFromList()
+    Public Sub RemoveFromList() Implements IISongEditorPanel.RemoveFromList
         If Me.ctlMain.lbItems.SelectedItem IsNot Nothing Then
             ' The list box index is used directly into pAuthors. This relies on every add going to
             ' both collections in the same order.
@@ -192,7 +192,7 @@ Public Class EditAuthors
         End If
     End Sub
 
-    Public Sub changeIndex()
+    Public Sub changeIndex() Implements IISongEditorPanel.changeIndex
         If Me.mbFirst Then
             If Me.ctlMain.lbItems.SelectedItem IsNot Nothing Then
                 Me.ctlMain.btnRemove.Enabled = True
@@ -226,7 +226,7 @@ Public Class EditAuthors
         End With
     End Sub
 
-    Public Sub AddToList()
+    Public Sub AddToList() Implements IISongEditorPanel.AddToList
         Me.Cursor = Cursors.WaitCursor
         ' The dialog is given this panel as its parent form before it is shown modally.
         NewAuthor.myparentform = Me
@@ -277,7 +277,7 @@ Public Class EditAuthors
     ''' Every assignment raises Ontagchanged, even one with the same value. Assigning through a
     ''' Control reference reaches MyBase.Tag and raises nothing.
     ''' </summary>
-    Public Shadows Property Tag() As Object
+    Public Shadows Property Tag() As Object Implements IISongEditorPanel.Tag
         Get
             Return MyBase.Tag
         End Get

@@ -43,7 +43,7 @@ Public Class EditBibleRefs
     Public Event Ontagchanged As TagChangedEventHandler
 
     'changed from mytag to Tag to be compatible with older versions of vb
-    Public Overloads Property Tag As Object
+    Public Overloads Property Tag As Object Implements IISongEditorPanel.Tag
         Get
             Return MyBase.Tag
         End Get
@@ -54,7 +54,7 @@ Public Class EditBibleRefs
             RaiseEvent Ontagchanged(Me, mye)
         End Set
     End Property
-    Public Sub AddToList()
+    Public Sub AddToList() Implements IISongEditorPanel.AddToList
         Me.Cursor = Cursors.WaitCursor
         AddBible.myparentform = Me
         AddBible.ShowDialog()
@@ -83,7 +83,7 @@ Public Class EditBibleRefs
             End If
         End With
     End Sub
-    Public Sub changeIndex()
+    Public Sub changeIndex() Implements IISongEditorPanel.changeIndex
         ' mbFirst is False while LoadSettings refills the list, so selection changes during
         ' loading leave the Remove button alone.
         If mbFirst Then
@@ -166,7 +166,7 @@ Public Class EditBibleRefs
             pmySong = value
         End Set
     End Property
-    Public Sub RemoveFromList()
+    Public Sub RemoveFromList() Implements IISongEditorPanel.RemoveFromList
         With ctlMain.lbItems
             If .SelectedItem IsNot Nothing Then
                 ' The item is taken from pBible before the list box row goes, because removing the

@@ -50,7 +50,7 @@ Public Class EditCategories
     Public Event Ontagchanged As TagChangedEventHandler
 
     'changed from mytag to Tag to be compatible with older versions of vb
-    Public Overloads Property Tag As Object
+    Public Overloads Property Tag As Object Implements IISongEditorPanel.Tag
         Get
             Return MyBase.Tag
         End Get
@@ -61,7 +61,7 @@ Public Class EditCategories
             RaiseEvent Ontagchanged(Me, mye)
         End Set
     End Property
-    Public Sub AddToList()
+    Public Sub AddToList() Implements IISongEditorPanel.AddToList
         NewTopic.myparentform = Me
         NewTopic.ShowDialog()
     End Sub
@@ -151,7 +151,7 @@ Public Class EditCategories
             pmySong = value
         End Set
     End Property
-    Public Sub RemoveFromList()
+    Public Sub RemoveFromList() Implements IISongEditorPanel.RemoveFromList
         If ctlMain.lbItems.SelectedItem IsNot Nothing Then
             ' The item is taken from pTopics before the list box row goes, because removing the
             ' row changes SelectedIndex.
@@ -222,7 +222,7 @@ Public Class EditCategories
         End If
 
     End Sub
-    Public Sub changeIndex()
+    Public Sub changeIndex() Implements IISongEditorPanel.changeIndex
         ' mbFirst is False while LoadSettings refills the list, so selection changes during
         ' loading leave the Remove button alone.
         If mbFirst Then

@@ -10,7 +10,7 @@ Public Class EditChords
     ''' Overloads hides Control.Tag. Only code that goes through an EditChords reference raises
     ''' Ontagchanged; a plain Control reference reads and writes the base Tag silently.
     ''' </summary>
-    Public Overloads Property Tag As Object
+    Public Overloads Property Tag As Object Implements IISongEditorPanel.Tag
         Get
 
             Return MyBase.Tag
@@ -86,7 +86,7 @@ Public Class EditChords
 
 #Region "Public Methods"
 
-    Public Property errormessage() As String
+    Public Property errormessage() As String Implements IISongEditorPanel.errormessage
         Get
             Return pErrmsg
         End Get
@@ -98,7 +98,7 @@ Public Class EditChords
     ''' <summary>
     ''' Once mbChanged is True it stays True, and each later test runs only while it is still False.
     ''' </summary>
-    Public Function hasChanges() As Boolean
+    Public Function hasChanges() As Boolean Implements IISongEditorPanel.hasChanges
         '----Decides if it is necessary to save the lyrics or not
 
         If mbChanged = False Then
@@ -130,7 +130,7 @@ Public Class EditChords
 
         Return mbChanged
     End Function
-    Public Function IsValid() As Boolean
+    Public Function IsValid() As Boolean Implements IISongEditorPanel.IsValid
         '----Called before save to check if necessary
         '    any checks can be done here too.
         '    Returns true for success, false for failure
@@ -150,7 +150,7 @@ Public Class EditChords
             Return True
         End If
     End Function
-    Public Sub LoadSettings()
+    Public Sub LoadSettings() Implements IISongEditorPanel.LoadSettings
         '--loads the values when editor is initialised
 
         Me.Tag = New Object()  '----Set from panel need to ignore
@@ -280,7 +280,7 @@ Public Class EditChords
             cmd.Parameters.AddWithValue(name, value)
         End If
     End Sub
-    Public Sub Save(cmd As VistaDB.Provider.VistaDBCommand)
+    Public Sub Save(cmd As VistaDB.Provider.VistaDBCommand) Implements IISongEditorPanel.Save
         '----Cmd is the command with the parameters, ready to execute.
 
         If rtbSong.Text = strText Then rtbSong.Text = ""
@@ -352,7 +352,7 @@ Public Class EditChords
     ''' Copies the edited sheet into the cached song in GlobalVar.curSongs and into every playlist
     ''' entry with the same SongID.
     ''' </summary>
-    Public Sub updateMySong()
+    Public Sub updateMySong() Implements IISongEditorPanel.updateMySong
         Dim c As String
         '------dont used too many conversions page break to lines
         c = mySong.SongKey.CurrentKey
@@ -446,7 +446,7 @@ Public Class EditChords
         pps = mySong.ppsChords
     End Sub
 
-    Public Property mySong() As Song
+    Public Property mySong() As Song Implements IISongEditorPanel.mySong
         Get
 
             Return Me.pmySong

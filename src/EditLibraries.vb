@@ -33,7 +33,7 @@ Public Class EditLibraries
    ''' Setting Tag always raises Ontagchanged. The code uses a non-empty Tag to mean the panel has
    ''' unsaved edits.
    ''' </summary>
-   Public Shadows Property Tag() As Object
+   Public Shadows Property Tag() As Object Implements IISongEditorPanel.Tag
       Get
          Return MyBase.Tag
       End Get
@@ -46,7 +46,7 @@ Public Class EditLibraries
 
 #Region "Actions for buttons"
    'name for button: add
-   Public Sub AddToList()
+   Public Sub AddToList() Implements IISongEditorPanel.AddToList
       NewLibrary.ShowDialog()
       If NewLibrary.DialogResult = Windows.Forms.DialogResult.OK Then
 
@@ -65,7 +65,7 @@ Public Class EditLibraries
          End If
       End If
    End Sub
-   Public Sub changeIndex()
+   Public Sub changeIndex() Implements IISongEditorPanel.changeIndex
       ' mbFirst stays False until LoadSettings finishes, so selection events raised while the list
       ' is being filled are ignored.
       If mbFirst Then
@@ -159,7 +159,7 @@ Public Class EditLibraries
    End Property
 
    'name for button: remove
-   Public Sub RemoveFromList()
+   Public Sub RemoveFromList() Implements IISongEditorPanel.RemoveFromList
       If ctlMain.lbItems.SelectedItem IsNot Nothing Then
          ' OrElse means the warning appears only when removing the current library. Cancel keeps
          ' the entry; any other library is removed without a prompt.

@@ -32,7 +32,7 @@ Public Class EditLinks
    Private curlvItem As ListViewItem
 
 
-   Public Shadows Property Tag() As Object
+   Public Shadows Property Tag() As Object Implements IISongEditorPanel.Tag
       Get
          Return MyBase.Tag
       End Get
@@ -44,7 +44,7 @@ Public Class EditLinks
    End Property
 
    'name for button: add
-   Public Sub AddToList()
+   Public Sub AddToList() Implements IISongEditorPanel.AddToList
       Me.Cursor = Cursors.WaitCursor
       ' Shows the wait cursor while the modal icon dialog opens. It is reset once the dialog
       ' closes.
@@ -60,7 +60,7 @@ Public Class EditLinks
       End If
    End Sub
 
-   Public Sub changeIndex()
+   Public Sub changeIndex() Implements IISongEditorPanel.changeIndex
       'index is changed when record is selected
       If ctlMain.lvIcons.SelectedItems.Count = 1 Then
          Try
@@ -206,7 +206,7 @@ Public Class EditLinks
       End Try
    End Sub
    'name for button: remove
-   Public Sub RemoveFromList()
+   Public Sub RemoveFromList() Implements IISongEditorPanel.RemoveFromList
       If curIcon IsNot Nothing Then
          ' curIcon can be set by AddToList without an item being selected, so a selection is
          ' checked separately.

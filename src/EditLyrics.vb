@@ -9,7 +9,7 @@ Public Class EditLyrics
     ''' when Tag is set through an EditLyrics reference. Setting it through a Control reference
     ''' skips the event. Every set raises the event, even when the value is unchanged.
     ''' </summary>
-    Public Shadows Property Tag As Object
+    Public Shadows Property Tag As Object Implements IISongEditorPanel.Tag
         Get
             Return MyBase.Tag
         End Get
@@ -35,7 +35,7 @@ Public Class EditLyrics
 
     End Sub
 
-    Property errormessage() As String
+    Property errormessage() As String Implements IISongEditorPanel.errormessage
         Get
             Return pErrmsg
         End Get
@@ -44,7 +44,7 @@ Public Class EditLyrics
         End Set
     End Property
 
-    Public Function hasChanges() As Boolean
+    Public Function hasChanges() As Boolean Implements IISongEditorPanel.hasChanges
         ' Once set, mbChanged stays True until LoadSettings runs again. Typing the text back to
         ' its original does not clear it.
         If rtbLyrics.Text <> strOrigtext Then
@@ -53,14 +53,14 @@ Public Class EditLyrics
         Return mbChanged
     End Function
 
-    Public Function IsValid() As Boolean
+    Public Function IsValid() As Boolean Implements IISongEditorPanel.IsValid
 
         ' Lyrics never block saving. Empty lyrics are accepted.
         Return True
 
     End Function
 
-    Public Sub LoadSettings()
+    Public Sub LoadSettings() Implements IISongEditorPanel.LoadSettings
         ' mbFirst stays False while the box is filled, so the TextChanged events caused by loading
         ' do not mark the song as changed.
         mbFirst = False
@@ -90,7 +90,7 @@ Public Class EditLyrics
 
     End Sub
 
-    Property mySong() As Song
+    Property mySong() As Song Implements IISongEditorPanel.mySong
         Get
             Return pmySong
         End Get
@@ -99,7 +99,7 @@ Public Class EditLyrics
         End Set
     End Property
 
-    Public Sub Save(ByVal cmd As VistaDB.Provider.VistaDBCommand)
+    Public Sub Save(ByVal cmd As VistaDB.Provider.VistaDBCommand) Implements IISongEditorPanel.Save
         If mbEdit Then
             Try
                 cmd.CommandType = CommandType.Text
@@ -358,19 +358,19 @@ Public Class EditLyrics
         rtbLyrics.SelectionAlignment = HorizontalAlignment.Right
     End Sub
 
-    Public Sub AddToList()
+    Public Sub AddToList() Implements IISongEditorPanel.AddToList
 
     End Sub
 
-    Public Sub RemoveFromList()
+    Public Sub RemoveFromList() Implements IISongEditorPanel.RemoveFromList
 
     End Sub
 
-    Public Sub changeIndex()
+    Public Sub changeIndex() Implements IISongEditorPanel.changeIndex
 
     End Sub
 
-    Public Sub updateMySong()
+    Public Sub updateMySong() Implements IISongEditorPanel.updateMySong
         ' Updates the cached copy in curSongs, which is keyed by the song ID as a string.
         Dim editSong As Song = curSongs(mySong.SongID.ToString)
         editSong.LyricsFile = rtbLyrics.Rtf

@@ -88,7 +88,7 @@ Partial Public Class EditMusic2
     ''' Every set raises Ontagchanged, even when the value is unchanged, so each assignment in
     ''' LoadSettings notifies listeners.
     ''' </summary>
-    Public Shadows Property Tag() As Object
+    Public Shadows Property Tag() As Object Implements IISongEditorPanel.Tag
         Get
             Return MyBase.Tag
         End Get
@@ -149,7 +149,7 @@ Partial Public Class EditMusic2
         cbaPDFdpi.Font = New Font(FontFamily.GenericSansSerif, 11)
     End Sub
 
-    Public Property errormessage As String
+    Public Property errormessage As String Implements IISongEditorPanel.errormessage
         Get
             errormessage = pErrmsg
         End Get
@@ -158,14 +158,14 @@ Partial Public Class EditMusic2
         End Set
     End Property
 
-    Public Function hasChanges() As Boolean
+    Public Function hasChanges() As Boolean Implements IISongEditorPanel.hasChanges
         ' A non-empty Tag sets mbChanged, and nothing here clears it again. Only LoadSettings
         ' resets both.
         If Tag <> "" Then mbChanged = True
         hasChanges = mbChanged
     End Function
 
-    Public Function IsValid() As Boolean
+    Public Function IsValid() As Boolean Implements IISongEditorPanel.IsValid
         Dim i As Integer
         ' This walks backwards because removing from a 1-based Collection shifts the later items
         ' down. Going forwards would skip the item after each removal.
@@ -186,7 +186,7 @@ Partial Public Class EditMusic2
         End If
     End Function
 
-    Public Sub LoadSettings()
+    Public Sub LoadSettings() Implements IISongEditorPanel.LoadSettings
         Dim oPart As PMPart
         ' Tag is set twice, so Ontagchanged fires twice while loading.
         Tag = New Object
@@ -325,7 +325,7 @@ Partial Public Class EditMusic2
     End Sub
 
 
-    Public Property mySong() As Song
+    Public Property mySong() As Song Implements IISongEditorPanel.mySong
         Get
             mySong = pmySong
         End Get

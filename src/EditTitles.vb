@@ -53,7 +53,7 @@ Public Class EditTitles
             RaiseEvent Ontagchanged(Me, e)
         End Set
     End Property
-    Public Sub AddToList()
+    Public Sub AddToList() Implements IISongEditorPanel.AddToList
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'Prompt for titles and add each new one to the list
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -246,7 +246,7 @@ Public Class EditTitles
     End Property
 
 
-    Public Sub RemoveFromList()
+    Public Sub RemoveFromList() Implements IISongEditorPanel.RemoveFromList
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'Remove selected line from list displayed to user
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -361,7 +361,7 @@ Public Class EditTitles
         End If
     End Sub
 
-    Sub changeIndex()
+    Sub changeIndex() Implements IISongEditorPanel.changeIndex
         If ctlMain.lbItems.SelectedItem IsNot Nothing Then
             ctlMain.btnRemove.Enabled = True
         Else

@@ -25,7 +25,7 @@ Public Class editDetails
     ''' Every set raises Ontagchanged, even when the value is unchanged, so each edit handler that
     ''' sets Tag notifies listeners again.
     ''' </summary>
-    Public Shadows Property Tag() As Object
+    Public Shadows Property Tag() As Object Implements IISongEditorPanel.Tag
         Get
             Return MyBase.Tag
         End Get
@@ -88,7 +88,7 @@ Public Class editDetails
         End If
         Return ret
     End Function
-    Public Sub LoadSettings()
+    Public Sub LoadSettings() Implements IISongEditorPanel.LoadSettings
         ' Keeps nTempo_ValueChanged from marking the song changed while stored values are loaded.
         ' It is reset to True at the end, even after an error.
         mbFirst = False
