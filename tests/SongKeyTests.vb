@@ -1,0 +1,91 @@
+' Keys and chord transposition (SongKey) in the note-naming systems: 0 letters, 1 German, 2 solfege.
+<TestFixture>
+Public Class SongKeyTests
+    <Test>
+    Public Sub TransposedChordsAreSpeltForTheTargetKey()
+        Dim k As New SongKey(0)
+        k.CurrentKey = "D"
+        k.chgFlat("D")
+        k.setTransposeKey(3)
+        Assert.AreEqual("F", k.TransposeKey)
+        k.setTransposeChord("F#", 3)
+        Assert.AreEqual("A", k.TransposeChord)
+        k.setTransposeChord("G", 3)
+        Assert.AreEqual("Bb", k.TransposeChord)
+        k.setTransposeKey(2)
+        k.setTransposeChord("G", 2)
+        Assert.AreEqual("A", k.TransposeChord)
+        k.setTransposeChord("C#", 2)
+        Assert.AreEqual("D#", k.TransposeChord)
+    End Sub
+
+    <Test>
+    Public Sub CapoTransposeValueIsTheShortestMoveBetweenKeys()
+        Dim capo As New SongKey(0)
+        capo.CurrentKey = "Bb"
+        capo.TransposeKey = "G"
+        Assert.AreEqual(-3, capo.getTransVal())
+        capo.CurrentKey = "E"
+        capo.TransposeKey = "D"
+        Assert.AreEqual(-2, capo.getTransVal())
+        capo.TransposeKey = "Bb"
+        Assert.AreEqual(6, capo.getTransVal())
+    End Sub
+
+    <Test>
+    Public Sub GermanAndSolfegeNamesTranspose()
+        Dim de As New SongKey(1)
+        de.CurrentKey = "H"
+        de.chgFlat("H")
+        de.setTransposeKey(1)
+        Assert.AreEqual("C", de.TransposeKey)
+        de.setTransposeChord("B", 2)
+        Assert.AreEqual("C", de.TransposeChord)
+        de.setTransposeChord("As", 1)
+        Assert.AreEqual("A", de.TransposeChord)
+        Dim so As New SongKey(2)
+        so.CurrentKey = "Sol"
+        so.TransposeKey = "Sib"
+        so.setTransposeChord("Re", 3)
+        Assert.AreEqual("Fa", so.TransposeChord)
+        so.setTransposeChord("Sol", 3)
+        Assert.AreEqual("Sib", so.TransposeChord)
+    End Sub
+
+    <Test>
+    Public Sub KeyListPositionsFollowTheSemitonesAboveC()
+        Dim k As New SongKey(0)
+        k.keyFlat = True
+        k.chgFlat("C")
+        k.Transpose("A", 5)
+        Assert.AreEqual("D", k.AllKeys(k.TransKeyPos))
+        k.Transpose("C", -1)
+        Assert.AreEqual("B", k.AllKeys(k.TransKeyPos))
+        k.Transpose("Db", 1)
+        Assert.AreEqual("D", k.AllKeys(k.TransKeyPos))
+    End Sub
+
+    <Test>
+    Public Sub StoredKeysAreReadIntoTheSongsNamingSystem()
+        Dim de As New SongKey(1)
+        Assert.AreEqual("B", de.validKey("Bb"))
+        Assert.AreEqual("Gis", de.validKey("Sol#"))
+        Assert.AreEqual("H", de.validKey("H"))
+        Dim en As New SongKey(0)
+        Assert.AreEqual("B", en.validKey("B"))
+        Assert.AreEqual("D", en.validKey("Re"))
+        Assert.AreEqual("Xyz", en.validKey("Xyz"))
+    End Sub
+
+    <Test>
+    Public Sub FlatSignaturesDependOnMajorOrMinor()
+        Dim k As New SongKey(0)
+        Assert.IsTrue(k.getflat("F"))
+        Assert.IsFalse(k.getflat("D"))
+        k.Minor = True
+        Assert.IsTrue(k.getflat("D"))
+        Assert.IsFalse(k.getflat("E"))
+        Assert.AreEqual("Bb", k.enharmonicEquivalent("A#"))
+        Assert.AreEqual("C", k.enharmonicEquivalent("C"))
+    End Sub
+End Class
