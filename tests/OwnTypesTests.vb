@@ -33,7 +33,6 @@ Public Class OwnTypesTests
             Dim zip As String = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(zipFunctions.curZipFile))
             ' Adding a file again replaces its entry: the name is in one local header and the directory.
             Assert.AreEqual(2, (zip.Length - zip.Replace("data/Songs.xml", "").Length) \ "data/Songs.xml".Length)
-            StringAssert.Contains("data/Songs.xml", zip)
             StringAssert.Contains("Pics/Hymns/page%201.png", zip)
         Finally
             Directory.Delete(dir, True)
