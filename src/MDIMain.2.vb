@@ -70,7 +70,7 @@ Partial Public Class MDIMain
         End If
     End Sub
 
-    Private Sub DuplicateSong_Click(sender As Object, e As EventArgs)
+    Private Sub DuplicateSong_Click(sender As Object, e As EventArgs) Handles DuplicateSong.Click
         Dim frmAct As Form
         frmAct = Me.ActiveMdiChild
         If Not (frmAct Is Nothing) Then
@@ -83,7 +83,7 @@ Partial Public Class MDIMain
 
     End Sub
 
-    Private Sub DeleteSongMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DeleteSongMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteSongMenuItem.Click
         Dim frmAct As Form
         frmAct = Me.ActiveMdiChild
         If Not (frmAct Is Nothing) Then
@@ -161,7 +161,7 @@ Partial Public Class MDIMain
         End If
     End Sub
 
-    Private Sub tsmWR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsmWR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmWR.Click
         ' Refresh flags are cleared so that afterwards they show only what this dialog changed.
         gRefreshSongs = False
         gRefreshPLs = False
@@ -681,12 +681,12 @@ Partial Public Class MDIMain
         End If
     End Sub
 
-    Private Sub tsbStore_Click(sender As Object, e As EventArgs)
+    Private Sub tsbStore_Click(sender As Object, e As EventArgs) Handles tsbStore.Click
         ' Open VeldaRa Store
         pmStore.ShowDialog()
     End Sub
 
-    Private Sub mnuCatMaint_Click(sender As Object, e As EventArgs)
+    Private Sub mnuCatMaint_Click(sender As Object, e As EventArgs) Handles TopicsToolStripMenuItem.Click
         If Not (IsChildWindowOpen()) Then
             Dim frmCat As New ManageCats2
             frmCat.Text = LanguageStrings.getLangLibMsg("Manage Categories")
@@ -808,11 +808,11 @@ Partial Public Class MDIMain
 
     End Sub
 
-    Private Sub tsbManageLibs_Click(sender As Object, e As EventArgs)
+    Private Sub tsbManageLibs_Click(sender As Object, e As EventArgs) Handles tsbManageLibs.Click
         openManageLibs()
     End Sub
 
-    Private Sub LibrariesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibrariesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibrariesToolStripMenuItem.Click
         openManageLibs()
     End Sub
     Private Sub openManageLibs()
@@ -823,7 +823,7 @@ Partial Public Class MDIMain
         End If
     End Sub
 
-    Private Sub tsbLibSongs_Click(sender As Object, e As EventArgs)
+    Private Sub tsbLibSongs_Click(sender As Object, e As EventArgs) Handles tsbLibSongs.Click
         ' With no libraries there is no list to pick from, so the song list is opened instead,
         ' unless Select Song is already showing.
         If GlobalVar.colLibraries.Count = 0 Then

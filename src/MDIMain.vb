@@ -17,7 +17,7 @@ Imports WebEye
 
 Partial Class MDIMain
     Inherits System.Windows.Forms.Form
-    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         'tries to print the text version of lyrics. Images are dealt with separately
         Dim frm As Form = Me.ActiveMdiChild
         If frm IsNot Nothing Then
@@ -239,7 +239,7 @@ Partial Class MDIMain
         End If
         Return False
     End Function
-    Private Sub PrintSetupToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrintSetupToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintSetupToolStripMenuItem.Click
         Try
             Me.PageSetupDialog1.ShowDialog()
         Catch ex As Exception
@@ -294,7 +294,7 @@ Partial Class MDIMain
             gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"))
         End Try
     End Sub
-    Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
         PrintPreview()
     End Sub
     Public Sub PrintcurSong()
@@ -330,10 +330,10 @@ Partial Class MDIMain
             End Try
         End If
     End Sub
-    Private Sub PrintToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrintToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintToolStripButton.Click
         PrintPreview()
     End Sub
-    Private Sub PrintToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrintToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
         PrintPreview()
     End Sub
     Public Sub PrintPlaylist()
@@ -348,7 +348,7 @@ Partial Class MDIMain
             End Try
         End If
     End Sub
-    Private Sub PrintPlaylistToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrintPlaylistToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPlaylistToolStripMenuItem.Click
         PrintPlaylist()
     End Sub
     Private Sub MDIMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -530,17 +530,17 @@ Partial Class MDIMain
             End Using
         End If
     End Sub
-    Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         AboutBox2.ShowDialog()
     End Sub
-    Private Sub AllSongsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AllSongsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AllSongsToolStripMenuItem.Click
         OpenAllSongs()
     End Sub
     Sub OpenAllSongs()
         DisplayAllTitles()
         SelectSong.tbtitles.Focus()
     End Sub
-    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveToolStripButton.Click
         SaveData(False)
     End Sub
     Private Sub SaveData(ByVal bVal As Boolean)
@@ -559,16 +559,16 @@ Partial Class MDIMain
             End Try
         End If
     End Sub
-    Private Sub SaveToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
         SaveData(False)
     End Sub
-    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveAsToolStripMenuItem.Click
         SaveData(True)
     End Sub
     Private Sub OpenToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         openPlaylist()
     End Sub
-    Private Sub OpenToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
         openPlaylist()
     End Sub
     Private Sub openPlaylist()
@@ -643,25 +643,25 @@ Partial Class MDIMain
             End Try
         End If
     End Sub
-    Private Sub tbFullScreen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tbFullScreen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbFullScreen.Click
         ToolsMenu(0)
     End Sub
-    Private Sub tbNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tbNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbNotes.Click
         ToolsMenu(3)
     End Sub
-    Private Sub tbAudio_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tbAudio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbAudio.Click
         ToolsMenu(4)
     End Sub
     Private Sub mnuFullScreen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFullScreen.Click
         ToolsMenu(0)
     End Sub
-    Private Sub mnuNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNotes.Click
         ToolsMenu(3)
     End Sub
-    Private Sub mnuAudio_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuAudio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAudio.Click
         ToolsMenu(4)
     End Sub
-    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
         generalhelp()
     End Sub
 End Class
