@@ -589,6 +589,65 @@ Partial Public Class FullScreenNew
 
     End Sub
 
+    Private Declare Function Wow64DisableWow64FsRedirection Lib "kernel32" (ByRef oldvalue As Long) As Boolean
+    Private Declare Function Wow64RevertWow64FsRedirection Lib "kernel32" (ByVal oldvalue As Long) As Boolean
+
+    ''' <summary>
+    ''' Sets the width of the current drawing tool and of the selected annotation.
+    ''' </summary>
+    Private Sub nupLineWidth_ValueChanged(sender As Object, e As EventArgs) Handles nupLineWidth.ValueChanged
+        If thispicviewer Is Nothing OrElse mbFirst Then Exit Sub
+        Dim sWidth As Single = CSng(nupLineWidth.Value)
+        Select Case m_drawingMode
+            Case 2 : fhHLLineWidth = sWidth
+            Case 5, 6, 8 : lnLineWidth = sWidth
+            Case 7 : fhLineWidth = sWidth
+            Case 9, 11 : rcLineWidth = sWidth
+            Case 10, 12 : frcLineWidth = sWidth
+            Case 13 : elLineWidth = sWidth
+            Case 14 : felLineWidth = sWidth
+            Case 18 : eraserLinew = sWidth
+        End Select
+        If Not mbKeepDrawing Then thispicviewer.CancelLastAnnotInteractiveAdd()
+        If curAnnotation IsNot Nothing Then
+            curAnnotation.PenWidth = sWidth
+            Dim nIdx As Integer = thispicviewer.GetSelectedAnnotationIdx
+            If nIdx >= 0 Then
+                curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(nIdx)
+                curAnnotation.curAnnot.BorderWidth = sWidth
+                PropertyGrid1.Refresh()
+                mbAdded = True
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The slider holds opacity times 10. Sets the opacity of the current drawing tool and of the
+    ''' selected annotation.
+    ''' </summary>
+    Private Sub tbOpacity_ValueChanged(sender As Object, e As EventArgs) Handles tbOpacity.ValueChanged
+        Dim sOpacity As Single = CSng(tbOpacity.Value / 10)
+        lblOpacity.Text = sOpacity.ToString
+        If thispicviewer Is Nothing OrElse mbFirst Then Exit Sub
+        Select Case m_drawingMode
+            Case 3 : pTextOpacity = sOpacity
+            Case 5, 6, 8 : pLineOpacity = sOpacity
+            Case 7 : pfhOpacity = sOpacity
+            Case 10, 12, 14 : pShapeOpacity = sOpacity
+        End Select
+        If Not mbKeepDrawing Then thispicviewer.CancelLastAnnotInteractiveAdd()
+        If curAnnotation IsNot Nothing Then
+            curAnnotation.Opacity = sOpacity
+            Dim nIdx As Integer = thispicviewer.GetSelectedAnnotationIdx
+            If nIdx >= 0 Then
+                curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(nIdx)
+                curAnnotation.curAnnot.Opacity = sOpacity
+                PropertyGrid1.Refresh()
+                mbAdded = True
+            End If
+        End If
+    End Sub
+
     Private Function Is64bitOS() As Boolean
         ' The ProgramFiles(x86) environment variable is only set on 64-bit Windows, so a value
         ' longer than one character means a 64-bit OS.

@@ -413,10 +413,10 @@ Partial Public Class FullScreenNew
     Private Sub FitToViewerToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles tsmFitToViewer.Click
         thispicviewer.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
     End Sub
-    Private Sub FitToHeightToolStripMenuItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub FitToHeightToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles FitToHeightToolStripMenuItem.Click
         thispicviewer.ZoomMode = ViewerZoomMode.ZoomModeHeightViewer
     End Sub
-    Private Sub FitToWidthToolStripMenuItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub FitToWidthToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles FitToWidthToolStripMenuItem.Click
         thispicviewer.ZoomMode = ViewerZoomMode.ZoomModeWidthViewer
     End Sub
     Private Sub tsm50_Click(sender As System.Object, e As System.EventArgs) Handles tsm50.Click

@@ -466,6 +466,30 @@ Partial Public Class FullScreenNew
         mbInsertingPJump = False
         uncheckToolStripItems(sender)
     End Sub
+    Private Sub chgStrokeColour()
+        If mbKeepDrawing = False Then
+            thispicviewer.CancelLastAnnotInteractiveAdd()
+        End If
+        Dim myDialog As New System.Windows.Forms.ColorDialog
+
+        If myDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' The chosen colour is kept as the default pen even when no annotation is selected.
+            m_StrokingColor = myDialog.Color
+            btStrokingColor.BackColor = m_StrokingColor
+            If mbFirst = False Then
+                If curAnnotation IsNot Nothing And picviewer IsNot Nothing Then
+                    Dim intIndex As Integer = thispicviewer.GetSelectedAnnotationIdx
+                    If intIndex >= 0 Then
+                        curAnnotation.StrokingColour = m_StrokingColor
+                        curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(intIndex)
+                        curAnnotation.curAnnot.StrokeColor = m_StrokingColor
+                        PropertyGrid1.Refresh()
+                        mbAdded = True
+                    End If
+                End If
+            End If
+        End If
+    End Sub
     Private Sub chgFillColour()
         ' A pending interactive add is cancelled before the dialog opens, unless continuous
         ' drawing is on.

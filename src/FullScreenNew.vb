@@ -78,6 +78,7 @@ Partial Public Class FullScreenNew
     Dim pShapeOpacity As Single = 1 'shapes/ellipse
     Dim pLineOpacity As Single = 1
     Dim pTextOpacity As Single = 1
+    Dim pDefaultText As String = "Text"
     Dim pfhOpacity As Single = 1 'freehand/highlighter
     Dim mbKeepDrawing As Boolean = False
     Public pMusicSymbol As String = ""
