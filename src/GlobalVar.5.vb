@@ -278,7 +278,7 @@ Partial Module GlobalVar
     ''' Uses the shared form instance, so every field is set again on each call. Passing an empty
     ''' cancel text gives a single-button dialog.
     ''' </summary>
-    Public Function ShowMessageBox(strMessage As String, strTitle As String, strOkText As String, strCancelText As String) As DialogResult
+    Public Function ShowMessageBox(strMessage As String, strTitle As String, Optional strOkText As String = "OK", Optional strCancelText As String = "") As DialogResult
         With frmMessageBox
             .TopMost = True
             .tbMessage.Text = strMessage
@@ -315,7 +315,7 @@ Partial Module GlobalVar
     ''' <summary>
     ''' Same contract as ShowMessageBox, using the info form.
     ''' </summary>
-    Public Function showInfoMessage(strMessage As String, strTitle As String, strOKText As String, strCanceltext As String) As DialogResult
+    Public Function showInfoMessage(strMessage As String, strTitle As String, Optional strOKText As String = "OK", Optional strCanceltext As String = "") As DialogResult
         With infoMessage
             .TopMost = True
             .lblmessage.Text = strMessage

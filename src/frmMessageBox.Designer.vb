@@ -1,0 +1,74 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class frmMessageBox
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.tbMessage = New System.Windows.Forms.TextBox()
+        Me.OK_Button = New System.Windows.Forms.Button()
+        Me.Cancel_Button = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'tbMessage
+        '
+        Me.tbMessage.Location = New System.Drawing.Point(12, 12)
+        Me.tbMessage.Multiline = True
+        Me.tbMessage.ReadOnly = True
+        Me.tbMessage.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.tbMessage.Size = New System.Drawing.Size(396, 136)
+        Me.tbMessage.TabStop = False
+        Me.tbMessage.Name = "tbMessage"
+        '
+        'OK_Button
+        '
+        Me.OK_Button.Location = New System.Drawing.Point(250, 160)
+        Me.OK_Button.Size = New System.Drawing.Size(75, 26)
+        Me.OK_Button.Text = "OK"
+        Me.OK_Button.Name = "OK_Button"
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(333, 160)
+        Me.Cancel_Button.Size = New System.Drawing.Size(75, 26)
+        Me.Cancel_Button.Text = "Cancel"
+        Me.Cancel_Button.Name = "Cancel_Button"
+        '
+        'frmMessageBox
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AcceptButton = Me.OK_Button
+        Me.CancelButton = Me.Cancel_Button
+        Me.ClientSize = New System.Drawing.Size(420, 200)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Message"
+        Me.Controls.Add(Me.Cancel_Button)
+        Me.Controls.Add(Me.OK_Button)
+        Me.Controls.Add(Me.tbMessage)
+        Me.Name = "frmMessageBox"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+
+    Friend WithEvents tbMessage As System.Windows.Forms.TextBox
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+End Class
