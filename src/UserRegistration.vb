@@ -21,4 +21,10 @@ Public Class UserRegistration
             Return Not String.IsNullOrEmpty(pTokenKey)
         End Get
     End Property
+    ''' <summary>
+    ''' Stores the token of a successful activation; only the Activation form calls it.
+    ''' </summary>
+    Public Shared Sub SaveToken(ByVal strToken As String)
+        My.Computer.Registry.SetValue(regSetting, "TokenKey", strToken)
+    End Sub
 End Class
