@@ -322,7 +322,7 @@ Namespace JalriLin.PM5WebService
             Return PlaylistData(plid, " AND userid = " & userID)
         End Function
 
-        ''' <summary>The playlist's songs in order: songid (the Box song with that GUID, else 0), title, posn.</summary>
+        ''' <summary>The playlist's songs in order: songid (the owner's Box song with that GUID, else 0), title, posn.</summary>
         Public Function MyPlaylistDtls(plid As Integer, key As String) As DataSet
             Dim ds As DataSet = PlaylistData(plid, "")
             Dim t As New DataTable("PLDetails")
@@ -330,8 +330,9 @@ Namespace JalriLin.PM5WebService
             t.Columns.Add("title", GetType(String))
             t.Columns.Add("posn", GetType(Integer))
             Use(Function(box)
+                    Dim owner As Object = box.Tables("Playlists").Select("PLID = " & plid)(0)("userid")
                     For Each r As DataRow In ds.Tables("PLDetails").Select("", "posn")
-                        Dim s() As DataRow = box.Tables("Songs").Select("songGUID = " & Q(r("SongGuid")))
+                        Dim s() As DataRow = box.Tables("Songs").Select("userid = " & owner & " AND songGUID = " & Q(r("SongGuid")))
                         t.Rows.Add(If(s.Length > 0, s(0)("SongID"), 0), r("Title"), r("posn"))
                     Next
                     Return t
