@@ -697,7 +697,7 @@ Partial Public Class EditMusic2
     End Sub
 
     Private Sub _
-      cbaPDFdpi_SelectedIndexChanged(sender As Object, e As EventArgs)
+      cbaPDFdpi_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbaPDFdpi.SelectedIndexChanged
       ' Nothing happens during setup, when no PDF is shown, or when the chosen dpi is already in
       ' use.
       If mbPDFfirst Then

@@ -17,7 +17,7 @@ Public Class Register
     Public Function ErrorMessage() As String
         Return strErrMessage
     End Function
-    Public Function ag() As String
+    Public Function RegisterUser() As String
         Dim response As String = ""
         Cursor = Cursors.WaitCursor
         Dim fWait = New frmWait
