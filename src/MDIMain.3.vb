@@ -320,6 +320,17 @@ Partial Public Class MDIMain
         Next
     End Sub
 
+    ''' <summary>
+    ''' Font up and down act on the chord sheet of the song editor (EditChords.FontUp/FontDown).
+    ''' </summary>
+    Private Sub mnuFontUp_Click(sender As Object, e As EventArgs) Handles mnuFontUp.Click, mnuFontDown.Click
+        If TypeOf ActiveMdiChild Is SongEditor Then
+            Dim pnl As EditChords = CType(ActiveMdiChild, SongEditor).pnlChords
+            If pnl Is Nothing Then Exit Sub
+            If sender Is mnuFontUp Then pnl.FontUp() Else pnl.FontDown()
+        End If
+    End Sub
+
     Private Sub tsmUpgrade_Click(sender As Object, e As EventArgs) Handles tsmUpgrade.Click
         goLink("https://lyricsuite.example/products")
     End Sub
