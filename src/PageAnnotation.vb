@@ -64,6 +64,9 @@ Public Class PageAnnotation
         setInitAttr(curAnnot.GetAnnotationType())
         aTag = If(curAnnot.Tag, "").ToString
         rotateOn = curAnnot.CanRotate
+        StrokingColour = curAnnot.StrokeColor
+        PenWidth = curAnnot.BorderWidth
+        Opacity = curAnnot.Opacity
         If TypeOf curAnnot Is AnnotationLineArrow Then
             With CType(curAnnot, AnnotationLineArrow)
                 ArrowFilled = .ArrowFilled : ArrowHeight = .ArrowHeight : ArrowWidth = .ArrowWidth
