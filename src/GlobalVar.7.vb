@@ -343,7 +343,7 @@ nextline:
     Public Function IsConnected() As Boolean
         ' Any exception, such as no network or an unresolved host, gives False.
         Try
-            My.Computer.Network.Ping("songserver.example")
+            My.Computer.Network.Ping(My.Settings.PingHost)
             Return True
 
         Catch ex As Exception

@@ -121,7 +121,7 @@ Public Class UpdateApp
                 AddHandler client.DownloadProgressChanged, AddressOf client_ProgressChanged
                 AddHandler client.DownloadFileCompleted, AddressOf client_DownloadCompleted
                 Try
-                    client.DownloadFileAsync(New Uri("https://www.vendor.example/updates/app/PMProfessional_" & gNewVersion & ".msi"), strDownloadFile)
+                    client.DownloadFileAsync(New Uri(My.Settings.UpdateDownloadUrl & "PMProfessional_" & gNewVersion & ".msi"), strDownloadFile)
                     btnStartDownload.Text = LanguageStrings.getLangString("Downloading")
                     btnStartDownload.Enabled = False
                     Cancel_Button.Text = LanguageStrings.getLangString("Cancel")

@@ -5,7 +5,7 @@ Imports System.Net.Http
 Public Class WRSongs
     Public thisWRuser As New WRuser
     Dim songlist As List(Of WRSong)
-    Dim urlToPost As String = "https://www.worshipready.com/index.php?option=com_api&format=raw"
+    Dim urlToPost As String = My.Settings.ChartApiUrl
     Dim autoFitOptions As New Syncfusion.WinForms.DataGrid.RowAutoFitOptions()
     Dim autoHeight As Integer
     Dim curWRSong As WRSong

@@ -58,6 +58,32 @@ Namespace My
                 Return CType(Me("DalmeriaConString"),String)
             End Get
         End Property
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.worshipready.com/index.php?option=com_api&format=raw")>  _
+        Public ReadOnly Property ChartApiUrl() As String
+            Get
+                Return CType(Me("ChartApiUrl"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.vendor.example/updates/app/")>  _
+        Public ReadOnly Property UpdateDownloadUrl() As String
+            Get
+                Return CType(Me("UpdateDownloadUrl"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("songserver.example")>  _
+        Public ReadOnly Property PingHost() As String
+            Get
+                Return CType(Me("PingHost"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
