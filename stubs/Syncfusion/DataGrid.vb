@@ -77,8 +77,10 @@ End Namespace
 Namespace Syncfusion.WinForms.DataGrid
     Public Class SfDataGrid
         Inherits DataGridView
-        Private items As IList
+        Private items, shown As IList
         Private binding As Boolean
+        Private sortName As String
+        Private sortState As Integer
         Public Event QueryRowHeight(sender As Object, e As QueryRowHeightEventArgs)
         Public Shadows Event SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
         Public ReadOnly Property SearchController As SearchController
@@ -112,10 +114,34 @@ Namespace Syncfusion.WinForms.DataGrid
         End Property
 
         Friend Sub ShowItems(list As IList)
+            shown = list
+            If sortState > 0 AndAlso list IsNot Nothing Then
+                Dim key = Function(o As Object) ComponentModel.TypeDescriptor.GetProperties(o)(sortName)?.GetValue(o)
+                Dim sorted = CType(Activator.CreateInstance(list.GetType()), IList)
+                For Each o In If(sortState = 1, list.Cast(Of Object).OrderBy(key), list.Cast(Of Object).OrderByDescending(key))
+                    sorted.Add(o)
+                Next
+                list = sorted
+            End If
             binding = True
             MyBase.DataSource = list
             ClearSelection()
             binding = False
+        End Sub
+
+        Protected Overrides Sub OnColumnAdded(e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnAdded(e)
+            e.Column.SortMode = DataGridViewColumnSortMode.Programmatic
+        End Sub
+
+        ''' <summary>A header click sorts by that column: ascending, descending, then (tri-state) unsorted.</summary>
+        Protected Overrides Sub OnColumnHeaderMouseClick(e As DataGridViewCellMouseEventArgs)
+            MyBase.OnColumnHeaderMouseClick(e)
+            Dim name = Columns(e.ColumnIndex).DataPropertyName
+            If name = "" OrElse shown Is Nothing Then Return
+            sortState = If(name <> sortName, 1, If(AllowTriStateSorting, (sortState + 1) Mod 3, If(sortState = 1, 2, 1)))
+            sortName = name
+            ShowItems(shown)
         End Sub
 
         Public Property AllowEditing As Boolean
@@ -189,7 +215,8 @@ Namespace Syncfusion.WinForms.DataGrid
                 Dim side = Math.Min(Math.Min(img.Width, img.Height), cell.Height - 4)
                 e.Graphics.DrawImage(img, cell.X + (cell.Width - side) \ 2, cell.Y + (cell.Height - side) \ 2, side, side)
             End If
-            TextRenderer.DrawText(e.Graphics, CStr(e.Value & ""), e.CellStyle.Font, cell, e.CellStyle.ForeColor, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+            Dim glyph = If(sortState = 0 OrElse Columns(e.ColumnIndex).DataPropertyName <> sortName, "", If(sortState = 1, " ▲", " ▼"))
+            TextRenderer.DrawText(e.Graphics, CStr(e.Value & "") & glyph, e.CellStyle.Font, cell, e.CellStyle.ForeColor, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
             e.Handled = True
         End Sub
 

@@ -115,11 +115,12 @@ Namespace Syncfusion.Windows.Forms
         End Function
 
         Protected Overrides Sub Dispose(disposing As Boolean)
-            If disposing AndAlso host IsNot Nothing Then
-                host.Items.Clear()
-                host.Dispose()
-            End If
             MyBase.Dispose(disposing)
+            If disposing AndAlso host IsNot Nothing Then
+                Dim h = host
+                host = Nothing
+                h.Dispose()
+            End If
         End Sub
     End Class
 End Namespace
