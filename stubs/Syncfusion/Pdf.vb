@@ -44,16 +44,14 @@ Namespace Syncfusion.DocToPDFConverter
                 Dim size = s.PageSetup.PageSize, m As Double = s.PageSetup.Margins.All
                 Dim cols = s.Columns.ToList()
                 If cols.Count = 0 Then cols.Add((CSng(size.Width - 2 * m), 0))
-                Dim col = cols.Count, x = 0.0, y = 0.0
-                Dim g As XGraphics = Nothing
+                Dim col = 0, x = m, y = m
+                Dim g = NewPage(pdf, size)
+                pages.Add((g, s))
                 For Each ln In LayoutLines(s.Body.Paragraphs, cols.Min(Function(c) c.Width), 0, 0)
-                    If g Is Nothing OrElse y + ln.Height > size.Height - m Then
+                    If y + ln.Height > size.Height - m AndAlso y > m Then
                         col += 1
                         If col >= cols.Count Then
-                            Dim page = pdf.Document.AddPage()
-                            page.Width = XUnit.FromPoint(size.Width)
-                            page.Height = XUnit.FromPoint(size.Height)
-                            g = XGraphics.FromPdfPage(page)
+                            g = NewPage(pdf, size)
                             pages.Add((g, s))
                             col = 0
                             x = m
@@ -83,6 +81,13 @@ Namespace Syncfusion.DocToPDFConverter
                 g.Dispose()
             Next
             Return pdf
+        End Function
+
+        Private Shared Function NewPage(pdf As Syncfusion.Pdf.PdfDocument, size As SizeF) As XGraphics
+            Dim page = pdf.Document.AddPage()
+            page.Width = XUnit.FromPoint(size.Width)
+            page.Height = XUnit.FromPoint(size.Height)
+            Return XGraphics.FromPdfPage(page)
         End Function
 
         Private Shared Sub DrawLine(g As XGraphics, ln As Line, x As Double, y As Double, width As Double)
