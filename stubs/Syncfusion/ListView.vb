@@ -30,11 +30,14 @@ Namespace Syncfusion.WinForms.ListView
             DropDownListView = New DropDownList(Me)
         End Sub
 
+        Private styleValue As Enums.DropDownStyle
+
         Public Shadows Property DropDownStyle As Enums.DropDownStyle
             Get
-                Return CType([Enum].Parse(GetType(Enums.DropDownStyle), MyBase.DropDownStyle.ToString()), Enums.DropDownStyle)
+                Return styleValue
             End Get
             Set(value As Enums.DropDownStyle)
+                styleValue = value
                 MyBase.DropDownStyle = CType([Enum].Parse(GetType(ComboBoxStyle), value.ToString()), ComboBoxStyle)
             End Set
         End Property

@@ -161,11 +161,14 @@ Namespace Syncfusion.Windows.Forms.Tools
         Public Property TabStyle As Type
         Public Property ThemeName As String
 
+        Private sizeModeValue As TabSizeMode
+
         Public Shadows Property SizeMode As TabSizeMode
             Get
-                Return CType([Enum].Parse(GetType(TabSizeMode), MyBase.SizeMode.ToString()), TabSizeMode)
+                Return sizeModeValue
             End Get
             Set(value As TabSizeMode)
+                sizeModeValue = value
                 MyBase.SizeMode = CType([Enum].Parse(GetType(System.Windows.Forms.TabSizeMode), value.ToString()), System.Windows.Forms.TabSizeMode)
             End Set
         End Property
