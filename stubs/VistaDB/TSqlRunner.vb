@@ -699,15 +699,11 @@ Namespace VistaDB.Engine.SQL
             For i = 0 To t.Count - 1
                 If t(i).Text = "+" AndAlso (OperandIsText(t, i, -1) OrElse OperandIsText(t, i, 1)) Then t(i) = New Tok(TokKind.Op, "||")
             Next
-            Dim limit As Tok = Nothing
-            Dim depth = 0
             Dim k = 0
             While k < t.Count
                 Dim x = t(k)
                 Dim call0 = x.Kind = TokKind.Word AndAlso k + 1 < t.Count AndAlso t(k + 1).Text = "("
                 Dim empty = call0 AndAlso k + 2 < t.Count AndAlso t(k + 2).Text = ")"
-                If x.Text = "(" Then depth += 1
-                If x.Text = ")" Then depth -= 1
                 If empty AndAlso (x.Upper = "GETDATE" OrElse x.Upper = "SCOPE_IDENTITY" OrElse x.Upper = "NEWID") Then
                     t.RemoveRange(k + 1, 2)
                     t(k) = New Tok(TokKind.Op, If(x.Upper = "GETDATE", "datetime('now','localtime')", If(x.Upper = "NEWID", NewGuidSql, "last_insert_rowid()")))
@@ -730,18 +726,22 @@ Namespace VistaDB.Engine.SQL
                     t(k) = If(x.Text = "@@IDENTITY", New Tok(TokKind.Op, "last_insert_rowid()"), If(x.Text = "@@ROWCOUNT", New Tok(TokKind.Var, "@vdb_rowcount"), New Tok(TokKind.Num, "0")))
                 ElseIf x.Kind = TokKind.Ident AndAlso x.Bare = "database schema" Then
                     t(k) = New Tok(TokKind.Op, CatalogSql)
-                ElseIf x.IsWord("TOP") AndAlso depth = 0 AndAlso k > 0 AndAlso (t(k - 1).IsWord("SELECT") OrElse t(k - 1).IsWord("DISTINCT")) Then
+                ElseIf x.IsWord("TOP") AndAlso k > 0 AndAlso (t(k - 1).IsWord("SELECT") OrElse t(k - 1).IsWord("DISTINCT")) Then
+                    ' TOP n becomes LIMIT n at the end of its (sub)query.
                     Dim paren = t(k + 1).Text = "("
-                    limit = t(k + If(paren, 2, 1))
+                    Dim limit = t(k + If(paren, 2, 1))
                     t.RemoveRange(k, If(paren, 4, 2))
+                    Dim j = k, level = 0
+                    While j < t.Count AndAlso Not (t(j).Text = ")" AndAlso level = 0)
+                        If t(j).Text = "(" Then level += 1
+                        If t(j).Text = ")" Then level -= 1
+                        j += 1
+                    End While
+                    t.InsertRange(j, {New Tok(TokKind.Word, "LIMIT"), limit})
                     Continue While
                 End If
                 k += 1
             End While
-            If limit IsNot Nothing Then
-                t.Add(New Tok(TokKind.Word, "LIMIT"))
-                t.Add(limit)
-            End If
             If t(0).IsWord("UPDATE") Then Return New List(Of List(Of Tok)) From {TranslateUpdate(t)}
             If t.Count > 4 AndAlso t(0).IsWord("ALTER") AndAlso t(1).IsWord("TABLE") AndAlso t(3).IsWord("ADD") Then Return TranslateAddColumns(t)
             Return New List(Of List(Of Tok)) From {t}
