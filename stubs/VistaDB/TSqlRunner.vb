@@ -40,11 +40,16 @@ Namespace VistaDB.Engine.SQL
             Return Kind = TokKind.Word AndAlso String.Equals(Text, w, StringComparison.OrdinalIgnoreCase)
         End Function
 
-        ' A name without brackets or quotes, in lower case.
+        ' A name without brackets or quotes.
+        Public ReadOnly Property Name As String
+            Get
+                Return If(Kind = TokKind.Ident, Text.Substring(1, Text.Length - 2), Text)
+            End Get
+        End Property
+
         Public ReadOnly Property Bare As String
             Get
-                If Kind = TokKind.Ident Then Return Text.Substring(1, Text.Length - 2).ToLowerInvariant
-                Return Text.ToLowerInvariant
+                Return Name.ToLowerInvariant
             End Get
         End Property
     End Class
@@ -555,10 +560,10 @@ Namespace VistaDB.Engine.SQL
 
         ' A name such as [AddSong] or dbo.AddSong, read at the current token.
         Private Function ProcedureName() As String
-            Dim name = Peek().Bare
+            Dim name = Peek().Name
             mPos += 1
             While Peek().Text = "."
-                name = Peek(1).Bare
+                name = Peek(1).Name
                 mPos += 2
             End While
             Return name
@@ -742,9 +747,17 @@ Namespace VistaDB.Engine.SQL
                 End If
                 k += 1
             End While
+            ' Text compares without regard to case, as in VistaDB: literals and variables next to a comparison say so.
+            For i = t.Count - 1 To 0 Step -1
+                If (t(i).Kind = TokKind.Str OrElse t(i).Kind = TokKind.Var) AndAlso ((i > 0 AndAlso IsComparison(t(i - 1))) OrElse (i + 1 < t.Count AndAlso IsComparison(t(i + 1)))) Then t.Insert(i + 1, New Tok(TokKind.Word, "COLLATE NOCASE"))
+            Next
             If t(0).IsWord("UPDATE") Then Return New List(Of List(Of Tok)) From {TranslateUpdate(t)}
             If t.Count > 4 AndAlso t(0).IsWord("ALTER") AndAlso t(1).IsWord("TABLE") AndAlso t(3).IsWord("ADD") Then Return TranslateAddColumns(t)
             Return New List(Of List(Of Tok)) From {t}
+        End Function
+
+        Private Shared Function IsComparison(x As Tok) As Boolean
+            Return x.Kind = TokKind.Op AndAlso {"=", "<>", "!=", "<", ">", "<=", ">="}.Contains(x.Text)
         End Function
 
         ' Splits tokens from..till-1 at top-level commas.
