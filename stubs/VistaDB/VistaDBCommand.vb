@@ -145,7 +145,7 @@ Namespace VistaDB.Provider
         Public Sub New()
         End Sub
 
-        Public Sub New(name As String, value As Object)
+        Friend Sub New(name As String, value As Object)
             ParameterName = name
             Me.Value = value
         End Sub
@@ -196,10 +196,6 @@ Namespace VistaDB.Provider
 
         Public Overloads Function Add(name As String, type As VistaDBType) As VistaDBParameter
             Return Add(New VistaDBParameter With {.ParameterName = name, .VistaType = type})
-        End Function
-
-        Public Overloads Function Add(name As String, type As VistaDBType, size As Integer) As VistaDBParameter
-            Return Add(New VistaDBParameter With {.ParameterName = name, .VistaType = type, .Size = size})
         End Function
 
         Public Overloads Function Add(name As String, type As VistaDBType, size As Integer, sourceColumn As String) As VistaDBParameter
