@@ -25,7 +25,7 @@ Namespace VistaDB.Provider
         End Sub
 
         Public Overrides Property CommandText As String = ""
-        Public Overrides Property CommandTimeout As Integer = 30
+        Public Overrides Property CommandTimeout As Integer = 5
         Public Overrides Property CommandType As CommandType = CommandType.Text
         Public Overrides Property DesignTimeVisible As Boolean
         Public Overrides Property UpdatedRowSource As UpdateRowSource = UpdateRowSource.None
