@@ -136,12 +136,15 @@ Public Class imagectl
         pHeight = oImaging.GetHeight(ctl_CurrentImage)
     End Sub
 
+    Private Shared Function copyRes(bmp As Bitmap, src As Image) As Bitmap
+        If src.HorizontalResolution > 0 AndAlso src.VerticalResolution > 0 Then bmp.SetResolution(src.HorizontalResolution, src.VerticalResolution)
+        Return bmp
+    End Function
+
     ''' <summary>Reads a file without keeping it locked.</summary>
     Private Shared Function loadBitmap(path As String) As Bitmap
         Using img As Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(path)))
-            Dim bmp As New Bitmap(img)
-            bmp.SetResolution(img.HorizontalResolution, img.VerticalResolution)
-            Return bmp
+            Return copyRes(New Bitmap(img), img)
         End Using
     End Function
 
@@ -157,13 +160,12 @@ Public Class imagectl
 
     ''' <summary>A 32-bit copy of src with fn applied to every ARGB pixel.</summary>
     Private Shared Function mapPixels(src As Image, fn As Func(Of Integer, Integer)) As Bitmap
-        Dim bmp As New Bitmap(src.Width, src.Height, PixelFormat.Format32bppArgb)
-        bmp.SetResolution(src.HorizontalResolution, src.VerticalResolution)
+        Dim bmp As Bitmap = copyRes(New Bitmap(src.Width, src.Height, PixelFormat.Format32bppArgb), src)
         Using g As Graphics = Graphics.FromImage(bmp)
             g.DrawImage(src, 0, 0, src.Width, src.Height)
         End Using
         Dim bd As BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
-        Dim px(bd.Stride \ 4 * bmp.Height - 1) As Integer
+        Dim px((bd.Stride \ 4) * bmp.Height - 1) As Integer
         Marshal.Copy(bd.Scan0, px, 0, px.Length)
         For i As Integer = 0 To px.Length - 1
             px(i) = fn(px(i))
@@ -295,8 +297,7 @@ Public Class imagectl
                 If score > bestScore Then bestScore = score : best = a
             Next
             If best = 0 Then Exit Sub
-            Dim outBmp As New Bitmap(bmp.Width, bmp.Height)
-            outBmp.SetResolution(bmp.HorizontalResolution, bmp.VerticalResolution)
+            Dim outBmp As Bitmap = copyRes(New Bitmap(bmp.Width, bmp.Height), bmp)
             Using g As Graphics = Graphics.FromImage(outBmp)
                 g.Clear(Color.White)
                 g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
@@ -349,7 +350,9 @@ Public Class imagectl
         Using bmp As New Bitmap(img, CInt(img.Width * f), CInt(img.Height * f))
             Dim fmt As ImageFormat = img.RawFormat
             If fmt.Equals(ImageFormat.MemoryBmp) Then fmt = ImageFormat.Png
-            bmp.Save(destPath, fmt)
+            Using fs As New IO.FileStream(destPath, IO.FileMode.Create)
+                bmp.Save(fs, fmt)
+            End Using
         End Using
         Return True
     End Function

@@ -8,7 +8,7 @@ Public Class pnlColorSettings
 
     Public Function hasChanges() As Boolean Implements iUserControlPrefPanel.hasChanges
         With GlobalVar.CurrentUser
-            Return coloursChanged() OrElse fontChanged() OrElse
+            Return coloursChanged() OrElse fontEdited() OrElse
                 .MusicColour <> cbMusicColour.Checked OrElse .ColThreshold <> tbThreshold.Value
         End With
     End Function
@@ -51,7 +51,7 @@ Public Class pnlColorSettings
         End With
     End Function
 
-    Private Function fontChanged() As Boolean
+    Private Function fontEdited() As Boolean
         With GlobalVar.CurrentUser
             Return cbFont.SelectedIndex >= 0 AndAlso (cbFont.SelectedIndex <> .FontIndex OrElse cbBold.Checked <> (.fstyle = FontStyle.Bold))
         End With
@@ -94,7 +94,7 @@ Public Class pnlColorSettings
                 .ColThreshold = tbThreshold.Value
                 .saveColThreshold()
             End If
-            If fontChanged() Then
+            If fontEdited() Then
                 .FontIndex = cbFont.SelectedIndex
                 .fstyle = If(cbBold.Checked, FontStyle.Bold, FontStyle.Regular)
                 .saveFontFamily()
