@@ -1535,7 +1535,7 @@ Public Class EditChords
     End Sub
 
     Private Sub mFind()
-        Dim myFindform As New frmFind
+        Dim myFindform As New frmReplace
         With myFindform
             .activeParent = Me.FindForm()
             .Show()

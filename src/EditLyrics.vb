@@ -201,7 +201,7 @@ Public Class EditLyrics
 
 
     Private Sub cmFind_Click(sender As Object, e As EventArgs) Handles cmFind.Click
-        Dim dlg As frmFind = New frmFind
+        Dim dlg As frmReplace = New frmReplace
         dlg.activeParent = FindForm()
         dlg.Show()
     End Sub

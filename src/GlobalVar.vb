@@ -501,7 +501,8 @@ Partial Module GlobalVar
     Function AutoLines(ByVal lLines As List(Of songlines), ByVal intln As Integer, ByVal intpg As Integer) As List(Of songlines)
         Dim llist As New List(Of songlines)
         Try
-            Dim lOldLines As List(Of songlines) = lLines
+            ' A blank line at the end gives a last unpaired line a partner, so the pairing below keeps it.
+            Dim lOldLines As New List(Of songlines)(lLines) From {New songlines With {.LineText = ""}}
             Dim n As Integer = 0
             Dim n1 As Integer = lOldLines.Count - 1
             Dim sl1 As songlines
