@@ -61,7 +61,10 @@ Public Class ManageLibraries
         Dim strName As String = askName(getLangLibMsg("Enter new name of library"), getLangLibMsg("Rename Library"), strOld)
         If strName = "" Then Exit Sub
         ManageAuthors.runSQL("UPDATE SongBook SET BookName = @p0 WHERE RTRIM(BookName) = @p1", strName, strOld)
-        If CurrentUser.currentLibrary = strOld Then CurrentUser.currentLibrary = strName
+        If CurrentUser.currentLibrary = strOld Then
+            CurrentUser.currentLibrary = strName
+            CurrentUser.setLibrary()
+        End If
         loadLibraries(strName)
         MDIMain.createLibMenu()
     End Sub

@@ -5,7 +5,7 @@ Imports Newtonsoft.Json
 ''' in the user's settings and WRSongs opens with the returned user (its constructor closes this).
 ''' </summary>
 Public Class WRlogin
-    Dim urlToPost As String = "https://www.worshipready.com/index.php?option=com_api&format=raw"
+    Dim urlToPost As String = My.Settings.ChartApiUrl
 
     Private Sub WRlogin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         tbUsername.Text = CurrentUser.WRusername
