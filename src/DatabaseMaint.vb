@@ -11,7 +11,7 @@ Public Class DatabaseMaint
 
     End Sub
     Private Sub getProperties()
-        Dim f As Microsoft.VisualBasic.FileIO.FileSystem
+        Dim f As Microsoft.VisualBasic.MyServices.FileSystemProxy
         Dim objFile As IO.FileInfo
         Dim strFile As String
         Dim strPath As String

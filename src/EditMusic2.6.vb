@@ -42,6 +42,17 @@ Partial Public Class EditMusic2
     End Sub
 
 
+    private sub DisplayFrame(e As FrameRecievedEventArgs)
+      ' The stream control draws the frame; the latest one is kept for CaptureWebcamImage.
+      _currentFrame = e.Frame
+    End Sub
+
+    private sub ReportError(ex As Exception)
+      IsPlaying = False
+      tsScan.enabled = False
+      GlobalVar.showMessageBox(ex.Message, LanguageStrings.getLangString("SelectWebCam Error"), "OK", "")
+    End Sub
+
     private sub HandleStreamStopped(sender As object, e As EventArgs) 
       me.BeginInvoke(DirectCast(Sub()
                         IsPlaying = false
