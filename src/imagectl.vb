@@ -26,6 +26,8 @@ Public Class imagectl
     Private imgToPage As Integer = 1
     Private pHRes As Single = 96, pVRes As Single = 96
     Private pWidth, pHeight As Integer
+    Private pagePath As String = ""
+    Private pageThreshold As Integer, pageBack As Color = Color.White, pageText As Color = Color.Black
 
     Public ReadOnly Property hRes As Single
         Get
@@ -101,6 +103,7 @@ Public Class imagectl
     End Sub
 
     Public Sub displayfromExternalImage(imageID As Integer)
+        pagePath = ""
         ctl_CurrentImage = imageID
         ownImage = False
         pWidth = oImaging.GetWidth(imageID)
@@ -108,8 +111,9 @@ Public Class imagectl
         If mypb IsNot Nothing Then mypb.DisplayFromGdPictureImage(imageID)
     End Sub
 
-    ''' <summary>Shows bmp as this class's own image in place of the current one.</summary>
+    ''' <summary>Shows bmp (then disposed) as this class's own image in place of the current one.</summary>
     Private Sub showBitmap(bmp As Bitmap)
+        pagePath = ""
         Dim id As Integer = oImaging.CreateGdPictureImageFromBitmap(bmp)
         If ownImage AndAlso ctl_CurrentImage <> 0 Then oImaging.ReleaseGdPictureImage(ctl_CurrentImage)
         ctl_CurrentImage = id
@@ -118,11 +122,13 @@ Public Class imagectl
         pHeight = bmp.Height
         pHRes = bmp.HorizontalResolution
         pVRes = bmp.VerticalResolution
+        bmp.Dispose()
         If mypb IsNot Nothing Then mypb.DisplayFromGdPictureImage(id)
     End Sub
 
     ''' <summary>The current image as an own copy that may be changed in place.</summary>
     Private Function editImage() As Integer
+        pagePath = ""
         If Not ownImage AndAlso ctl_CurrentImage <> 0 Then
             ctl_CurrentImage = oImaging.CreateClonedGdPictureImage(ctl_CurrentImage)
             ownImage = True
@@ -205,19 +211,27 @@ Public Class imagectl
 
     ''' <summary>Loads a page file, recoloured when UseMusicColour, and fits it to the viewer.</summary>
     Public Sub displayPicImage(path As String, colThreshold As Integer, textCol As Color, backCol As Color, viewerFit As Boolean)
-        Dim bmp As Bitmap = loadBitmap(path)
+        pageThreshold = colThreshold : pageBack = backCol : pageText = textCol
         If UseMusicColour Then
-            Dim col As Bitmap = recolour(bmp, colThreshold, backCol, textCol)
-            bmp.Dispose()
-            bmp = col
+            showPage(path)
+        Else
+            displaySingleImage(path)
         End If
-        showBitmap(bmp)
         mypb.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
         setWidthbyImage(viewerFit)
     End Sub
 
+    ''' <summary>Shows the page file recoloured in the page colours, so colours never stack.</summary>
+    Private Sub showPage(path As String)
+        Using bmp As Bitmap = loadBitmap(path)
+            showBitmap(recolour(bmp, pageThreshold, pageBack, pageText))
+        End Using
+        pagePath = path
+    End Sub
+
     Public Sub displaySingleImage(path As String)
         showBitmap(loadBitmap(path))
+        pagePath = path
     End Sub
 
     ''' <summary>Loads an icon file scaled to fit size by size pixels.</summary>
@@ -233,17 +247,29 @@ Public Class imagectl
         End Using
     End Sub
 
+    ''' <summary>New page colours: the loaded page file is drawn again in them.</summary>
     Public Sub setTransparency(threshold As Integer, backCol As Color, textCol As Color)
         If ctl_CurrentImage = 0 Then Exit Sub
-        Using bmp As Bitmap = getBitmap(ctl_CurrentImage)
-            showBitmap(recolour(bmp, threshold, backCol, textCol))
-        End Using
+        pageThreshold = threshold : pageBack = backCol : pageText = textCol
+        If pagePath <> "" Then
+            showPage(pagePath)
+        Else
+            Using bmp As Bitmap = getBitmap(ctl_CurrentImage)
+                showBitmap(recolour(bmp, threshold, backCol, textCol))
+            End Using
+        End If
     End Sub
 
+    ''' <summary>New ink colour: the page file is drawn again, else fromCol is swapped.</summary>
     Public Sub setBlackColour(fromCol As Color, toCol As Color)
         If ctl_CurrentImage = 0 Then Exit Sub
-        oImaging.SwapColor(editImage(), fromCol, toCol, 70)
-        redisplay()
+        pageText = toCol
+        If pagePath <> "" Then
+            showPage(pagePath)
+        Else
+            oImaging.SwapColor(editImage(), fromCol, toCol, 70)
+            redisplay()
+        End If
     End Sub
 
     ''' <summary>Crops the current image to the area selected on the viewer.</summary>
@@ -410,7 +436,9 @@ Public Class imagectl
         If soften <= 0 Then Return id
         Using bmp As Bitmap = getBitmap(id)
             oImaging.ReleaseGdPictureImage(id)
-            Return oImaging.CreateGdPictureImageFromBitmap(mapPixels(bmp, Function(p) If(lum(p) >= 255 - soften, Color.White.ToArgb(), p)))
+            Using soft As Bitmap = mapPixels(bmp, Function(p) If(lum(p) >= 255 - soften, Color.White.ToArgb(), p))
+                Return oImaging.CreateGdPictureImageFromBitmap(soft)
+            End Using
         End Using
     End Function
 
@@ -421,7 +449,9 @@ Public Class imagectl
             If id = 0 OrElse Not musicColour Then Return id
             Using bmp As Bitmap = getBitmap(id)
                 oImaging.ReleaseGdPictureImage(id)
-                Return oImaging.CreateGdPictureImageFromBitmap(recolour(bmp, colThreshold, backCol, textCol))
+                Using col As Bitmap = recolour(bmp, colThreshold, backCol, textCol)
+                    Return oImaging.CreateGdPictureImageFromBitmap(col)
+                End Using
             End Using
         Catch
             Return 0

@@ -55,59 +55,59 @@ Partial Class pnlColorSettings
         Me.gbDisplay.Controls.Add(Me.btnTextCol)
         Me.gbDisplay.Controls.Add(Me.lblBackCol)
         Me.gbDisplay.Controls.Add(Me.btnBackCol)
-        Me.gbDisplay.Location = New System.Drawing.Point(12, 12)
+        Me.gbDisplay.Location = New System.Drawing.Point(3, 3)
         Me.gbDisplay.Name = "gbDisplay"
-        Me.gbDisplay.Size = New System.Drawing.Size(420, 120)
+        Me.gbDisplay.Size = New System.Drawing.Size(225, 110)
         Me.gbDisplay.TabIndex = 0
         Me.gbDisplay.Text = "Display colours"
         '
         'lblChordCol
         '
-        Me.lblChordCol.Location = New System.Drawing.Point(15, 25)
+        Me.lblChordCol.Location = New System.Drawing.Point(10, 22)
         Me.lblChordCol.Name = "lblChordCol"
-        Me.lblChordCol.Size = New System.Drawing.Size(120, 20)
+        Me.lblChordCol.Size = New System.Drawing.Size(100, 20)
         Me.lblChordCol.TabIndex = 1
         Me.lblChordCol.Text = "Chords"
         '
         'btnChordCol
         '
-        Me.btnChordCol.Location = New System.Drawing.Point(140, 20)
+        Me.btnChordCol.Location = New System.Drawing.Point(120, 18)
         Me.btnChordCol.Name = "btnChordCol"
-        Me.btnChordCol.Size = New System.Drawing.Size(60, 25)
+        Me.btnChordCol.Size = New System.Drawing.Size(50, 25)
         Me.btnChordCol.TabIndex = 2
         Me.btnChordCol.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnChordCol.Text = ""
         '
         'lblTextCol
         '
-        Me.lblTextCol.Location = New System.Drawing.Point(15, 55)
+        Me.lblTextCol.Location = New System.Drawing.Point(10, 52)
         Me.lblTextCol.Name = "lblTextCol"
-        Me.lblTextCol.Size = New System.Drawing.Size(120, 20)
+        Me.lblTextCol.Size = New System.Drawing.Size(100, 20)
         Me.lblTextCol.TabIndex = 3
         Me.lblTextCol.Text = "Text"
         '
         'btnTextCol
         '
-        Me.btnTextCol.Location = New System.Drawing.Point(140, 50)
+        Me.btnTextCol.Location = New System.Drawing.Point(120, 48)
         Me.btnTextCol.Name = "btnTextCol"
-        Me.btnTextCol.Size = New System.Drawing.Size(60, 25)
+        Me.btnTextCol.Size = New System.Drawing.Size(50, 25)
         Me.btnTextCol.TabIndex = 4
         Me.btnTextCol.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnTextCol.Text = ""
         '
         'lblBackCol
         '
-        Me.lblBackCol.Location = New System.Drawing.Point(15, 85)
+        Me.lblBackCol.Location = New System.Drawing.Point(10, 82)
         Me.lblBackCol.Name = "lblBackCol"
-        Me.lblBackCol.Size = New System.Drawing.Size(120, 20)
+        Me.lblBackCol.Size = New System.Drawing.Size(100, 20)
         Me.lblBackCol.TabIndex = 5
         Me.lblBackCol.Text = "Background"
         '
         'btnBackCol
         '
-        Me.btnBackCol.Location = New System.Drawing.Point(140, 80)
+        Me.btnBackCol.Location = New System.Drawing.Point(120, 78)
         Me.btnBackCol.Name = "btnBackCol"
-        Me.btnBackCol.Size = New System.Drawing.Size(60, 25)
+        Me.btnBackCol.Size = New System.Drawing.Size(50, 25)
         Me.btnBackCol.TabIndex = 6
         Me.btnBackCol.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnBackCol.Text = ""
@@ -120,59 +120,59 @@ Partial Class pnlColorSettings
         Me.gbPrint.Controls.Add(Me.btnTextPrint)
         Me.gbPrint.Controls.Add(Me.lblPrintSize)
         Me.gbPrint.Controls.Add(Me.cbPrintSize)
-        Me.gbPrint.Location = New System.Drawing.Point(12, 140)
+        Me.gbPrint.Location = New System.Drawing.Point(3, 118)
         Me.gbPrint.Name = "gbPrint"
-        Me.gbPrint.Size = New System.Drawing.Size(420, 120)
+        Me.gbPrint.Size = New System.Drawing.Size(225, 110)
         Me.gbPrint.TabIndex = 7
         Me.gbPrint.Text = "Print colours"
         '
         'lblChordPrint
         '
-        Me.lblChordPrint.Location = New System.Drawing.Point(15, 25)
+        Me.lblChordPrint.Location = New System.Drawing.Point(10, 22)
         Me.lblChordPrint.Name = "lblChordPrint"
-        Me.lblChordPrint.Size = New System.Drawing.Size(120, 20)
+        Me.lblChordPrint.Size = New System.Drawing.Size(100, 20)
         Me.lblChordPrint.TabIndex = 8
         Me.lblChordPrint.Text = "Chords"
         '
         'btnChordPrint
         '
-        Me.btnChordPrint.Location = New System.Drawing.Point(140, 20)
+        Me.btnChordPrint.Location = New System.Drawing.Point(120, 18)
         Me.btnChordPrint.Name = "btnChordPrint"
-        Me.btnChordPrint.Size = New System.Drawing.Size(60, 25)
+        Me.btnChordPrint.Size = New System.Drawing.Size(50, 25)
         Me.btnChordPrint.TabIndex = 9
         Me.btnChordPrint.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnChordPrint.Text = ""
         '
         'lblTextPrint
         '
-        Me.lblTextPrint.Location = New System.Drawing.Point(15, 55)
+        Me.lblTextPrint.Location = New System.Drawing.Point(10, 52)
         Me.lblTextPrint.Name = "lblTextPrint"
-        Me.lblTextPrint.Size = New System.Drawing.Size(120, 20)
+        Me.lblTextPrint.Size = New System.Drawing.Size(100, 20)
         Me.lblTextPrint.TabIndex = 10
         Me.lblTextPrint.Text = "Text"
         '
         'btnTextPrint
         '
-        Me.btnTextPrint.Location = New System.Drawing.Point(140, 50)
+        Me.btnTextPrint.Location = New System.Drawing.Point(120, 48)
         Me.btnTextPrint.Name = "btnTextPrint"
-        Me.btnTextPrint.Size = New System.Drawing.Size(60, 25)
+        Me.btnTextPrint.Size = New System.Drawing.Size(50, 25)
         Me.btnTextPrint.TabIndex = 11
         Me.btnTextPrint.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnTextPrint.Text = ""
         '
         'lblPrintSize
         '
-        Me.lblPrintSize.Location = New System.Drawing.Point(15, 85)
+        Me.lblPrintSize.Location = New System.Drawing.Point(10, 82)
         Me.lblPrintSize.Name = "lblPrintSize"
-        Me.lblPrintSize.Size = New System.Drawing.Size(120, 20)
+        Me.lblPrintSize.Size = New System.Drawing.Size(100, 20)
         Me.lblPrintSize.TabIndex = 12
         Me.lblPrintSize.Text = "Font size"
         '
         'cbPrintSize
         '
-        Me.cbPrintSize.Location = New System.Drawing.Point(140, 82)
+        Me.cbPrintSize.Location = New System.Drawing.Point(120, 79)
         Me.cbPrintSize.Name = "cbPrintSize"
-        Me.cbPrintSize.Size = New System.Drawing.Size(60, 21)
+        Me.cbPrintSize.Size = New System.Drawing.Size(50, 21)
         Me.cbPrintSize.TabIndex = 13
         Me.cbPrintSize.Items.AddRange(New Object() {"8", "9", "10", "11", "12", "14", "16", "18", "20", "22", "24", "28"})
         '
@@ -182,33 +182,33 @@ Partial Class pnlColorSettings
         Me.gbMusic.Controls.Add(Me.lblThreshold)
         Me.gbMusic.Controls.Add(Me.tbThreshold)
         Me.gbMusic.Controls.Add(Me.lblThresholdVal)
-        Me.gbMusic.Location = New System.Drawing.Point(12, 268)
+        Me.gbMusic.Location = New System.Drawing.Point(3, 233)
         Me.gbMusic.Name = "gbMusic"
-        Me.gbMusic.Size = New System.Drawing.Size(420, 100)
+        Me.gbMusic.Size = New System.Drawing.Size(225, 120)
         Me.gbMusic.TabIndex = 14
         Me.gbMusic.Text = "Sheet music"
         '
         'cbMusicColour
         '
-        Me.cbMusicColour.Location = New System.Drawing.Point(15, 20)
+        Me.cbMusicColour.Location = New System.Drawing.Point(10, 20)
         Me.cbMusicColour.Name = "cbMusicColour"
-        Me.cbMusicColour.Size = New System.Drawing.Size(390, 20)
+        Me.cbMusicColour.Size = New System.Drawing.Size(205, 20)
         Me.cbMusicColour.TabIndex = 15
-        Me.cbMusicColour.Text = "Show sheet music in the display colours"
+        Me.cbMusicColour.Text = "Sheet music in these colours"
         '
         'lblThreshold
         '
-        Me.lblThreshold.Location = New System.Drawing.Point(15, 55)
+        Me.lblThreshold.Location = New System.Drawing.Point(10, 45)
         Me.lblThreshold.Name = "lblThreshold"
-        Me.lblThreshold.Size = New System.Drawing.Size(120, 20)
+        Me.lblThreshold.Size = New System.Drawing.Size(205, 20)
         Me.lblThreshold.TabIndex = 16
         Me.lblThreshold.Text = "Background threshold"
         '
         'tbThreshold
         '
-        Me.tbThreshold.Location = New System.Drawing.Point(140, 48)
+        Me.tbThreshold.Location = New System.Drawing.Point(10, 65)
         Me.tbThreshold.Name = "tbThreshold"
-        Me.tbThreshold.Size = New System.Drawing.Size(200, 45)
+        Me.tbThreshold.Size = New System.Drawing.Size(160, 45)
         Me.tbThreshold.TabIndex = 17
         Me.tbThreshold.Minimum = 0
         Me.tbThreshold.Maximum = 100
@@ -217,9 +217,9 @@ Partial Class pnlColorSettings
         '
         'lblThresholdVal
         '
-        Me.lblThresholdVal.Location = New System.Drawing.Point(350, 55)
+        Me.lblThresholdVal.Location = New System.Drawing.Point(175, 70)
         Me.lblThresholdVal.Name = "lblThresholdVal"
-        Me.lblThresholdVal.Size = New System.Drawing.Size(50, 20)
+        Me.lblThresholdVal.Size = New System.Drawing.Size(45, 20)
         Me.lblThresholdVal.TabIndex = 18
         Me.lblThresholdVal.Text = "90%"
         '
@@ -227,23 +227,23 @@ Partial Class pnlColorSettings
         '
         Me.gbFont.Controls.Add(Me.cbFont)
         Me.gbFont.Controls.Add(Me.cbBold)
-        Me.gbFont.Location = New System.Drawing.Point(12, 376)
+        Me.gbFont.Location = New System.Drawing.Point(3, 358)
         Me.gbFont.Name = "gbFont"
-        Me.gbFont.Size = New System.Drawing.Size(420, 60)
+        Me.gbFont.Size = New System.Drawing.Size(225, 80)
         Me.gbFont.TabIndex = 19
         Me.gbFont.Text = "Chord sheet font"
         '
         'cbFont
         '
-        Me.cbFont.Location = New System.Drawing.Point(15, 22)
+        Me.cbFont.Location = New System.Drawing.Point(10, 22)
         Me.cbFont.Name = "cbFont"
-        Me.cbFont.Size = New System.Drawing.Size(250, 21)
+        Me.cbFont.Size = New System.Drawing.Size(205, 21)
         Me.cbFont.TabIndex = 20
         Me.cbFont.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'cbBold
         '
-        Me.cbBold.Location = New System.Drawing.Point(280, 22)
+        Me.cbBold.Location = New System.Drawing.Point(10, 50)
         Me.cbBold.Name = "cbBold"
         Me.cbBold.Size = New System.Drawing.Size(120, 20)
         Me.cbBold.TabIndex = 21
@@ -258,7 +258,8 @@ Partial Class pnlColorSettings
         Me.Controls.Add(Me.gbMusic)
         Me.Controls.Add(Me.gbFont)
         Me.Name = "pnlColorSettings"
-        Me.Size = New System.Drawing.Size(450, 450)
+        Me.AutoScroll = True
+        Me.Size = New System.Drawing.Size(240, 445)
         CType(Me.tbThreshold, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
