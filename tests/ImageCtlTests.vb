@@ -66,6 +66,21 @@ Public Class ImageCtlTests
     End Sub
 
     <Test>
+    Public Sub TurningMusicColourOnKeepsADarkBackgroundWhenTheInkChanges()
+        Dim file As String = Path.Combine(dir, "page.png")
+        page(0).Save(file)
+        Dim ic As New imagectl(0, 600, New Panel With {.Width = 400}, 1)
+        ic.displayPicImage(file, 0, Color.Black, Color.White, True)
+        Dim green As Color = Color.FromArgb(0, 64, 0)
+        ic.setTransparency(90, green, Color.White)
+        ic.setBlackColour(Color.Black, Color.White)
+        Using shown As Bitmap = saved(ic, Path.Combine(dir, "shown.png"))
+            Assert.AreEqual(green.ToArgb(), shown.GetPixel(5, 5).ToArgb())
+            Assert.AreEqual(Color.White.ToArgb(), shown.GetPixel(200, 52).ToArgb())
+        End Using
+    End Sub
+
+    <Test>
     Public Sub DeskewLevelsATiltedPage()
         Dim file As String = Path.Combine(dir, "tilted.png")
         page(3).Save(file)
