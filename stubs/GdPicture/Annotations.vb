@@ -194,9 +194,10 @@ Namespace GdPicture14.Annotations
                 Else
                     s = Convert.ToString(v, CultureInfo.InvariantCulture)
                 End If
-                el.AppendChild(doc.CreateElement(pi.Name)).InnerText = s
+                Dim e As Xml.XmlNode = el.AppendChild(doc.CreateElement(pi.Name))
+                If s <> "" Then e.InnerText = s
             Next
-            el.AppendChild(doc.CreateElement("Points")).InnerText = String.Join(";", Points.Select(Function(p) p.X.ToString(CultureInfo.InvariantCulture) & "," & p.Y.ToString(CultureInfo.InvariantCulture)))
+            If Points.Count > 0 Then el.AppendChild(doc.CreateElement("Points")).InnerText = String.Join(";", Points.Select(Function(p) p.X.ToString(CultureInfo.InvariantCulture) & "," & p.Y.ToString(CultureInfo.InvariantCulture)))
             Dim img As AnnotationEmbeddedImage = TryCast(Me, AnnotationEmbeddedImage)
             If img IsNot Nothing AndAlso img.Picture IsNot Nothing Then
                 Using ms As New IO.MemoryStream
@@ -331,8 +332,11 @@ Namespace GdPicture14.Annotations
 
         Protected Overrides Sub DrawShape(ByVal g As Graphics)
             DrawBox(g, FillColor, False, 0)
-            Using f As New Font(FontName, Math.Max(1, FontSize) / 72.0F, FontStyle, GraphicsUnit.World), b As New SolidBrush(Faded(ForeColor))
-                g.DrawString(Text, f, b, New RectangleF(0.03F, 0.03F, Math.Max(0, Width - 0.06F), Math.Max(0, Height - 0.06F)))
+            ' Glyphs are laid out at 100 units an inch and scaled down: small world-unit fonts draw badly under Mono.
+            Using f As New Font(FontName, 10), path As New GraphicsPath, b As New SolidBrush(Faded(ForeColor))
+                path.AddString(Text, f.FontFamily, FontStyle, Math.Max(1, FontSize) / 0.72F, New RectangleF(3, 3, Math.Max(0, Width * 100 - 6), Math.Max(0, Height * 100 - 6)), StringFormat.GenericDefault)
+                path.Transform(New Matrix(0.01F, 0, 0, 0.01F, 0, 0))
+                g.FillPath(b, path)
             End Using
         End Sub
     End Class
@@ -368,10 +372,11 @@ Namespace GdPicture14.Annotations
         End Sub
 
         Protected Overrides Sub DrawShape(ByVal g As Graphics)
-            If Picture Is Nothing Then Return
+            If Picture Is Nothing Or Width <= 0 Or Height <= 0 Then Return
             Using attr As New Imaging.ImageAttributes
                 attr.SetColorMatrix(New Imaging.ColorMatrix With {.Matrix33 = Math.Max(0, Math.Min(1, Opacity))})
-                g.DrawImage(Picture, New PointF() {New PointF(0, 0), New PointF(Width, 0), New PointF(0, Height)}, New RectangleF(0, 0, Picture.Width, Picture.Height), GraphicsUnit.Pixel, attr)
+                g.ScaleTransform(Width / Picture.Width, Height / Picture.Height)
+                g.DrawImage(Picture, New Rectangle(0, 0, Picture.Width, Picture.Height), 0, 0, Picture.Width, Picture.Height, GraphicsUnit.Pixel, attr)
             End Using
         End Sub
     End Class
