@@ -99,6 +99,7 @@ Public Class ImportPMzip
         With GlobalVar.frmImp
             .dsI = dsI
             .fromPMzip = True
+            .fromvdb5 = True
             .impXMLIO = impXML
             .frmCaller = Me.Name
             .intOverwrite = If(rbSkip.Checked, 0, If(rbNewer.Checked, 1, 2))

@@ -6,7 +6,6 @@ Imports VistaDB.Provider
 Public Class ManageAuthors
 
     Private Sub ManageAuthors_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Text = getLangString("Edit authors/composers")
         loadAuthors(0)
     End Sub
 
@@ -39,8 +38,9 @@ Public Class ManageAuthors
         VistaDBConn.setAuthords()
         lbAuthors.DisplayMember = "Authorname"
         lbAuthors.ValueMember = "AuthorID"
-        lbAuthors.DataSource = VistaDBConn.dsAuthors.Tables("allAuthors")
-        If intSelID > 0 Then lbAuthors.SelectedValue = intSelID
+        Dim dt As DataTable = VistaDBConn.dsAuthors.Tables("allAuthors")
+        lbAuthors.DataSource = dt
+        If intSelID > 0 AndAlso dt IsNot Nothing Then lbAuthors.SelectedIndex = dt.Rows.IndexOf(dt.Select("AuthorID = " & intSelID).FirstOrDefault())
         showSongs()
     End Sub
 

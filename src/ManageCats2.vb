@@ -12,8 +12,9 @@ Public Class ManageCats2
         VistaDBConn.setTopicds()
         lbTopics.DisplayMember = "Topic"
         lbTopics.ValueMember = "TopicID"
-        lbTopics.DataSource = VistaDBConn.dsTopics.Tables("Topics")
-        If intSelID > 0 Then lbTopics.SelectedValue = intSelID
+        Dim dt As DataTable = VistaDBConn.dsTopics.Tables("Topics")
+        lbTopics.DataSource = dt
+        If intSelID > 0 AndAlso dt IsNot Nothing Then lbTopics.SelectedIndex = dt.Rows.IndexOf(dt.Select("TopicID = " & intSelID).FirstOrDefault())
         showSongs()
     End Sub
 
