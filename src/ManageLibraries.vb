@@ -15,7 +15,7 @@ Public Class ManageLibraries
         For Each strLib As String In GlobalVar.colLibraries
             lbLibraries.Items.Add(strLib)
         Next
-        lbLibraries.SelectedIndex = lbLibraries.FindStringExact(strSel)
+        lbLibraries.SelectedIndex = Math.Max(lbLibraries.FindStringExact(strSel), Math.Min(0, lbLibraries.Items.Count - 1))
         showSongs()
     End Sub
 
