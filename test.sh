@@ -7,7 +7,8 @@ dotnet build tests/JalriLin.Tests.vbproj -v q -nologo
 runner=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/nunit.consolerunner" -name nunit3-console.exe | sort | tail -n 1)
 mkdir -p tests/bin/results
 set +e
-MONO_IOMAP=all xvfb-run -a mono "$runner" tests/bin/Debug/net48/JalriLin.Tests.dll --noheader \
+# A fresh home folder: the program keeps its settings (~/.mono/registry) and its data folder there.
+HOME=$(mktemp -d) MONO_IOMAP=all xvfb-run -a mono "$runner" tests/bin/Debug/net48/JalriLin.Tests.dll --noheader \
     --work=tests/bin/results "$@"
 code=$?
 set -e
