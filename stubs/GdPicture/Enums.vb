@@ -51,10 +51,6 @@ Namespace GdPicture14
         Color = 3
     End Enum
 
-End Namespace
-
-Namespace GdPicture14.WIA
-
     Public Enum WiaImageIntent
         WIA_COLOR = 1
         WIA_GRAYSCALE = 2

@@ -696,6 +696,7 @@ Namespace GdPicture14
         End Sub
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            If selIdx < 0 AndAlso (drag = DragKind.Move Or drag = DragKind.Resize Or drag = DragKind.Rotate) Then drag = DragKind.None
             If img IsNot Nothing Then
                 Dim p As PointF = ToInch(e.Location)
                 Dim dx As Single = p.X - dragLast.X, dy As Single = p.Y - dragLast.Y
