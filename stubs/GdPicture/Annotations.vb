@@ -332,6 +332,7 @@ Namespace GdPicture14.Annotations
 
         Protected Overrides Sub DrawShape(ByVal g As Graphics)
             DrawBox(g, FillColor, False, 0)
+            If Text = "" Then Return
             ' Glyphs are laid out at 100 units an inch and scaled down: small world-unit fonts draw badly under Mono.
             Using f As New Font(FontName, 10), path As New GraphicsPath, b As New SolidBrush(Faded(ForeColor))
                 path.AddString(Text, f.FontFamily, FontStyle, Math.Max(1, FontSize) / 0.72F, New RectangleF(3, 3, Math.Max(0, Width * 100 - 6), Math.Max(0, Height * 100 - 6)), StringFormat.GenericDefault)

@@ -747,7 +747,7 @@ Namespace GdPicture14
                     If changed Then RaiseEvent AnnotationRotated(selIdx)
                 Case DragKind.Area
                     Invalidate()
-                    RaiseEvent RectEditedByUser()
+                    If IsRect() Then RaiseEvent RectEditedByUser()
             End Select
             MyBase.OnMouseUp(e)
         End Sub
