@@ -57,6 +57,11 @@ Public Class myPreferences
     ''' Settings are loaded once here, before any page is shown.
     ''' </summary>
     Private Sub myPreferences_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono does not read a TreeNode's Name from the resources, so the pages' nodes are named here.
+        Dim nodeNames() As String = {"NodeDisplay", "NodeLanguage", "NodeColours", "NodeAnnots", "NodeTempo", "NodePaging", "NodeFS", "NodePL", "NodeBible"}
+        For i As Integer = 0 To tvPref.Nodes.Count - 1
+            tvPref.Nodes(i).Name = nodeNames(i)
+        Next
 
         'Load Settings to those screens  - Loads "current" settings
         EditDisplaySettings.LoadSettings()
