@@ -45,17 +45,23 @@ Public Class ChordLayout
         engine.calcfsize()
     End Sub
 
-    ''' <summary>More characters or lines take a smaller font, fewer a larger one; both numbers follow it.</summary>
+    ''' <summary>
+    ''' More characters or lines than fit take a smaller font, fewer a larger one up to the user's
+    ''' largest. When the font changes, both numbers become what fits at the new size.
+    ''' </summary>
     Private Sub nudLinePage_ValueChanged(sender As Object, e As EventArgs) Handles nudLine.ValueChanged, nudPage.ValueChanged
         If mbSetting Then Exit Sub
         mbSetting = True
+        Dim fsize As Single = engine.MaxSize
         If sender Is nudLine Then
             engine.calcwidthlength(nudLine.Value < engine.longestline)
         Else
             engine.calcwidthlength(nudPage.Value < engine.longestpg)
         End If
-        nudLine.Value = Math.Min(nudLine.Maximum, Math.Max(nudLine.Minimum, engine.longestline))
-        nudPage.Value = Math.Min(nudPage.Maximum, Math.Max(nudPage.Minimum, engine.longestpg))
+        If engine.MaxSize <> fsize Then
+            nudLine.Value = Math.Min(nudLine.Maximum, Math.Max(nudLine.Minimum, engine.longestline))
+            nudPage.Value = Math.Min(nudPage.Maximum, Math.Max(nudPage.Minimum, engine.longestpg))
+        End If
         newLines = Nothing
         lblTotal.Text = ""
         mbSetting = False
