@@ -31,6 +31,24 @@ Namespace Syncfusion.WinForms.ListView
         End Sub
 
         Private styleValue As Enums.DropDownStyle
+        Private settingSource As Boolean
+
+        ''' <summary>A new data source leaves no item selected, and raises no SelectedIndexChanged.</summary>
+        Public Shadows Property DataSource As Object
+            Get
+                Return MyBase.DataSource
+            End Get
+            Set(value As Object)
+                settingSource = True
+                MyBase.DataSource = value
+                MyBase.SelectedIndex = -1
+                settingSource = False
+            End Set
+        End Property
+
+        Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
+            If Not settingSource Then MyBase.OnSelectedIndexChanged(e)
+        End Sub
 
         Public Shadows Property DropDownStyle As Enums.DropDownStyle
             Get
