@@ -527,7 +527,9 @@ Partial Class FullScreenNew
         '
         Me.scSongManager.Dock = System.Windows.Forms.DockStyle.Fill
         Me.scSongManager.Orientation = System.Windows.Forms.Orientation.Horizontal
-        Me.scSongManager.SplitterDistance = 300
+        Me.scSongManager.Size = New System.Drawing.Size(300, 400)
+        Me.scSongManager.SplitterDistance = 280
+        Me.scSongManager.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
         Me.scSongManager.Name = "scSongManager"
         '
         'TabControl1
