@@ -5,7 +5,6 @@ Imports System.Drawing
 Public Class ColourSettingsTests
     <Test>
     Public Sub OnlyAChangedColourIsHandedOnAsRtfAndColourValues()
-        GlobalVar.CurrentUser = New UserDetails
         Dim pnl As New pnlColorSettings
         pnl.LoadSettings()
         GlobalVar.gChgColours = False

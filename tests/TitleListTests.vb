@@ -4,7 +4,6 @@ Imports System.Windows.Forms
 Public Class TitleListTests
     <Test>
     Public Sub RemovingATitleLeavesTheOthersAndTheChosenDefault()
-        GlobalVar.CurrentUser = New UserDetails
         Dim song As New Song
         Dim titles As New Microsoft.VisualBasic.Collection
         titles.Add("Amazing Grace") : titles.Add("How Sweet the Sound") : titles.Add("New Britain")
