@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Palette of page jumps for the full-screen annotator (owner FullScreenNew): a page number drawn
 ''' over a frame from the Marks folders. A pick builds curBitMap and passes the page to the owner's
@@ -14,14 +12,7 @@ Public Class InsertGoTo
     Private Sub InsertGoTo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         nudSize.Value = Math.Min(nudSize.Maximum, Math.Max(nudSize.Minimum, CurrentUser.GotoPageSize))
         For Each picType As Integer In {21, 23}
-            Dim gallery As New galleryHolder(flpPages, picType, "")
-            If Directory.Exists(gallery.linkfolder) Then
-                Dim files() As String = Directory.GetFiles(gallery.linkfolder, "*.png")
-                Array.Sort(files)
-                For Each f As String In files
-                    AddHandler gallery.addNewImg(f, tip).Click, AddressOf page_Click
-                Next
-            End If
+            InsertSymbol.fillGallery(New galleryHolder(flpPages, picType, ""), tip, AddressOf page_Click)
         Next
     End Sub
 

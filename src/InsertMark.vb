@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Palette of rehearsal (jump) marks for the full-screen annotator (owner FullScreenNew): a number,
 ''' a letter or a text drawn over a frame from the Marks folders. A pick builds curBitMap and passes
@@ -43,12 +41,8 @@ Public Class InsertMark
         Dim gallery As New galleryHolder(flpMarks, If(markType = 1, 22, 20), "")
         If markType = 2 Then
             AddHandler gallery.addNewText(txtMark.Text, tip).Click, AddressOf mark_Click
-        ElseIf Directory.Exists(gallery.linkfolder) Then
-            Dim files() As String = Directory.GetFiles(gallery.linkfolder, "*.png")
-            Array.Sort(files)
-            For Each f As String In files
-                AddHandler gallery.addNewImg(f, tip).Click, AddressOf mark_Click
-            Next
+        Else
+            InsertSymbol.fillGallery(gallery, tip, AddressOf mark_Click)
         End If
     End Sub
 

@@ -36,15 +36,19 @@ Public Class InsertSymbol
         For Each c As Control In flpSymbols.Controls.Cast(Of Control).ToList
             c.Dispose()
         Next
-        Dim gallery As New galleryHolder(flpSymbols, kind, tscbChord.Text)
-        If Directory.Exists(gallery.linkfolder) Then
-            Dim files() As String = Directory.GetFiles(gallery.linkfolder, "*.png")
-            Array.Sort(files)
-            For Each f As String In files
-                Dim pic As PictureBox = gallery.addNewImg(f, tip)
-                AddHandler pic.Click, AddressOf symbol_Click
-            Next
-        End If
+        fillGallery(New galleryHolder(flpSymbols, kind, tscbChord.Text), tip, AddressOf symbol_Click)
+    End Sub
+
+    ''' <summary>A picture on the gallery's panel for each PNG file of its folder; a click on one goes to onPick.</summary>
+    Friend Shared Sub fillGallery(ByVal gallery As galleryHolder, ByVal tip As ToolTip, ByVal onPick As EventHandler)
+        ' The folder is named with backslashes, which Mono's image loader does not take.
+        Dim folder As String = gallery.linkfolder.Replace("\"c, Path.DirectorySeparatorChar)
+        If Not Directory.Exists(folder) Then Exit Sub
+        Dim files() As String = Directory.GetFiles(folder, "*.png")
+        Array.Sort(files)
+        For Each f As String In files
+            AddHandler gallery.addNewImg(f, tip).Click, onPick
+        Next
     End Sub
 
     Private Sub symbol_Click(sender As Object, e As EventArgs)
