@@ -30,18 +30,18 @@ Public Class WRlogin
                 Dim response As HttpResponseMessage = Await client.PostAsync(urlToPost, New FormUrlEncodedContent(values))
                 result = JsonConvert.DeserializeObject(Of JsonUser)(Await response.Content.ReadAsStringAsync())
             End Using
+            If result IsNot Nothing AndAlso result.success = "1" AndAlso result.user IsNot Nothing Then
+                CurrentUser.WRusername = login.username
+                CurrentUser.setWRusername()
+                Dim frm As New WRSongs(result.user)
+                frm.Show(Me.Owner)
+            Else
+                lblMessage.Text = getLangWebMsg("Invalid login!")
+            End If
         Catch ex As Exception
             lblMessage.Text = ex.Message
         End Try
         Me.Cursor = Cursors.Default
         btnLogin.Enabled = True
-        If result IsNot Nothing AndAlso result.success = "1" AndAlso result.user IsNot Nothing Then
-            CurrentUser.WRusername = login.username
-            CurrentUser.setWRusername()
-            Dim frm As New WRSongs(result.user)
-            frm.Show(Me.Owner)
-        ElseIf lblMessage.Text = "" Then
-            lblMessage.Text = getLangWebMsg("Invalid login!")
-        End If
     End Sub
 End Class
