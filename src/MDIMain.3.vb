@@ -212,6 +212,8 @@ Partial Public Class MDIMain
         f.MdiParent = Me
         f.maintSong = New Song
         f.maintSong.fSize = 12
+        f.maintSong.PMParts = New Collection
+        f.maintSong.SongFile = ""
         f.mbEdit = False
         f.mbEditTags = False
         f.WindowState = FormWindowState.Maximized
