@@ -188,15 +188,6 @@ Public Class SongEditor
     End Sub
 
     Private Sub SongEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Mono does not read a TreeNode's Name from the resources, so the panels' nodes are named here.
-        Dim nodeNames() As String = {"nodeChords", "nodeMusic", "nodeLyrics", "nodeDetails"}
-        Dim detailNames() As String = {"nodeTitles", "nodeFL", "nodeCopy", "nodeAuthors", "nodeCategories", "nodeBiblerefs", "nodeCCLI", "nodeLibraries", "nodeLinks"}
-        For i As Integer = 0 To tvSelect.Nodes.Count - 1
-            tvSelect.Nodes(i).Name = nodeNames(i)
-        Next
-        For i As Integer = 0 To tvSelect.Nodes(3).Nodes.Count - 1
-            tvSelect.Nodes(3).Nodes(i).Name = detailNames(i)
-        Next
         MDIMain.FileMenu.Enabled = False
         mbMusicDisposed = False
         ' Mono drops a TreeNode's Name when it reads the node from the resources.
