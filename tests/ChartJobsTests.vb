@@ -1,0 +1,80 @@
+' Downloading a chord chart (WRlogin, WRSongs) from the local chart server stand-in, started here on 127.0.0.1.
+Imports System.Windows.Forms
+Imports VistaDB.Provider
+<TestFixture>
+Public Class ChartJobsTests
+    Private server As Process
+
+    <TearDown>
+    Public Sub StopServer()
+        If server IsNot Nothing AndAlso Not server.HasExited Then server.Kill()
+        JalriLin.My.MySettings.Default.Item("ChartApiUrl") = "https://www.worshipready.com/index.php?option=com_api&format=raw"
+    End Sub
+
+    Private Function StartServer(folder As String) As String
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Dim exe As String = Path.Combine(Path.GetDirectoryName(GetType(ChartJobsTests).Assembly.Location), "ChartServer.exe")
+        server = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port & " """ & folder & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim url As String = "http://127.0.0.1:" & port & "/"
+        Assert.IsTrue(DialogAnswerer.WaitFor(Function()
+                                                 Try
+                                                     Using c As New Net.WebClient
+                                                         c.DownloadString(url & "chart/none")
+                                                     End Using
+                                                 Catch ex As Net.WebException When ex.Response IsNot Nothing
+                                                     Return True
+                                                 Catch
+                                                 End Try
+                                                 Return False
+                                             End Function, 20), "chart server did not start")
+        Return url & "index.php?option=com_api&format=raw"
+    End Function
+
+    <Test>
+    Public Sub AChartListedByTheServerDownloadsIntoANewSong()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "jalrilin-charts-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(folder, "charts"))
+        File.WriteAllText(Path.Combine(folder, "accounts.txt"), "chartfan" & vbTab & "pw12345" & vbTab & "Chart Fan" & vbTab & "fan@example.org" & vbTab & "3" & vbTab & "0" & vbLf)
+        File.WriteAllText(Path.Combine(folder, "charts", "harbour7.txt"), "{title: Harbour Lights}" & vbLf & "{artist: Quay Band}" & vbLf & "{key: Am}" & vbLf &
+                          "{composer: Rhea Tide}" & vbLf & "{tempo: 88}" & vbLf & vbLf & "[Am]Lights on the [F]harbour, [C]home again" & vbLf)
+        JalriLin.My.MySettings.Default.Item("ChartApiUrl") = StartServer(folder)
+        Using answers As New DialogAnswerer
+            Dim login As WRlogin = JalriLin.My.MyProject.Forms.WRlogin
+            login.Show()
+            login.tbUsername.Text = "chartfan" : login.tbPassword.Text = "pw12345"
+            login.btnLogin.PerformClick()
+            Dim songs As WRSongs = Nothing
+            Assert.IsTrue(DialogAnswerer.WaitFor(Function()
+                                                     songs = Application.OpenForms.OfType(Of WRSongs).FirstOrDefault()
+                                                     Return songs IsNot Nothing AndAlso songs.sfdgtitles.RowCount > 0
+                                                 End Function), login.lblMessage.Text)
+            Try
+                songs.sfdgtitles.Rows(0).Selected = True
+                Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.btnDownload.Enabled))
+                StringAssert.Contains("Composer(s): Rhea Tide", songs.rtbSongDtls.Text)
+                songs.btnDownload.PerformClick()
+                Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.lblNotice.Text <> ""))
+                Assert.AreEqual("Song Harbour Lights has been downloaded to All Songs.", songs.lblNotice.Text)
+            Finally
+                songs.Hide()
+                songs.Dispose()
+            End Try
+        End Using
+        Using cn As New VistaDBConnection(dbConnections.curConString)
+            cn.Open()
+            Dim cmd As New VistaDBCommand("SELECT Author, SongKey, Minor, Tempo, ChordSheet FROM Songs WHERE DefaultTitle = @t", cn)
+            cmd.Parameters.AddWithValue("@t", "Harbour Lights")
+            Using rd = cmd.ExecuteReader()
+                Assert.IsTrue(rd.Read())
+                Assert.AreEqual("Rhea Tide", rd("Author"))
+                Assert.AreEqual("A", rd("SongKey"))
+                Assert.IsTrue(CBool(rd("Minor")))
+                Assert.AreEqual(88, CInt(rd("Tempo")))
+                StringAssert.Contains("Lights on the", CStr(rd("ChordSheet")))
+            End Using
+        End Using
+    End Sub
+End Class
