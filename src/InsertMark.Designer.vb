@@ -44,7 +44,7 @@ Partial Class InsertMark
         '
         'rbNumber
         '
-        Me.rbNumber.AutoSize = True
+        Me.rbNumber.Size = New System.Drawing.Size(64, 20)
         Me.rbNumber.Location = New System.Drawing.Point(6, 6)
         Me.rbNumber.Text = "1 2 3"
         Me.rbNumber.TabIndex = 0
@@ -52,7 +52,7 @@ Partial Class InsertMark
         '
         'rbLetter
         '
-        Me.rbLetter.AutoSize = True
+        Me.rbLetter.Size = New System.Drawing.Size(64, 20)
         Me.rbLetter.Location = New System.Drawing.Point(76, 6)
         Me.rbLetter.Text = "A B C"
         Me.rbLetter.TabIndex = 1
@@ -60,7 +60,7 @@ Partial Class InsertMark
         '
         'rbText
         '
-        Me.rbText.AutoSize = True
+        Me.rbText.Size = New System.Drawing.Size(64, 20)
         Me.rbText.Location = New System.Drawing.Point(146, 6)
         Me.rbText.Text = "Text"
         Me.rbText.TabIndex = 2
