@@ -12,13 +12,16 @@ Public Class MainWindowJobsTests
     End Property
     ''' <summary>Adds a chord-sheet song through the AddSong procedure and AddSongTitle, as ManyPDFs1Each does.</summary>
     Private Shared Function AddSong(title As String, chords As String, Optional audio As String = "", Optional notes As String = "",
-                                    Optional image As String = "") As Integer
+                                    Optional image As String = "", Optional library As String = "") As Integer
         Dim ds As New DataSet
         ds.Tables.Add("Titles").Columns.Add("Title")
         ds.Tables("Titles").Rows.Add(title)
         ds.Tables.Add("Images").Columns.Add("ImgPath")
         ds.Tables("Images").Columns.Add("Posn", GetType(Integer))
         If image <> "" Then ds.Tables("Images").Rows.Add(image, 1)
+        ds.Tables.Add("SongLibraries").Columns.Add("SongNo")
+        ds.Tables("SongLibraries").Columns.Add("BookName")
+        If library <> "" Then ds.Tables("SongLibraries").Rows.Add("1", library)
         Dim rtb As New RichTextBox With {.Font = New Drawing.Font("DejaVu Sans Mono", 12), .Text = chords}
         Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
             con.Open()
@@ -54,6 +57,7 @@ Public Class MainWindowJobsTests
             cmd.ExecuteNonQuery()
             Dim id As Integer = CInt(cmd.Parameters("@Identity").Value)
             Assert.AreEqual("", VistaDBConn.UpdateTitles(cmd, id, ds) & VistaDBConn.UpdateImages(cmd, id, ds, "", cmd))
+            VistaDBConn.UpdateSongLibraries(cmd, id, ds, "")
             Return id
         End Using
     End Function
@@ -139,15 +143,25 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
-    Public Sub SongListShowsTheSongsOfTheDatabase()
+    Public Sub SongListShowsTheSongsOfTheDatabaseAndOfTheChosenLibrary()
         AddSong("List Song Alpha", "C  G" & vbCrLf & "Alpha line")
-        AddSong("List Song Beta", "D  A" & vbCrLf & "Beta line")
+        AddSong("List Song Beta", "D  A" & vbCrLf & "Beta line", library:="List Hymnal")
         Dim ss = OpenSong("List Song Beta")
         Assert.AreSame(Main, ss.MdiParent)
-        Dim titles = ss.lbTitles.Items.Cast(Of Object).Select(Function(o) ss.lbTitles.GetItemText(o)).ToList
-        Assert.Contains("List Song Alpha", titles)
-        Assert.Contains("List Song Beta", titles)
+        Dim titles = Function() ss.lbTitles.Items.Cast(Of Object).Select(Function(o) ss.lbTitles.GetItemText(o)).ToList
+        Assert.Contains("List Song Alpha", titles())
+        Assert.Contains("List Song Beta", titles())
         Assert.AreEqual("List Song Beta", ss.curSong.defTitle)
+        VistaDBConn.setLibraries()
+        Main.createLibMenu()
+        Try
+            Main.tsLib.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "List Hymnal").PerformClick()
+            Assert.AreEqual({"List Song Beta"}, titles().ToArray)
+            Assert.AreEqual("List Hymnal", Main.tsbLibSongs.Text)
+        Finally
+            Main.tsLib.Items(0).PerformClick()
+        End Try
+        Assert.Contains("List Song Alpha", titles())
     End Sub
 
     <Test>
