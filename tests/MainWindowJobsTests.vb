@@ -214,14 +214,20 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
-    Public Sub NotesButtonShowsTheSongsNotes()
-        AddSong("Notes Song", "G" & vbCrLf & "x", notes:="Capo two for the band")
+    Public Sub NotesButtonShowsTheSongsNotesAndSavesAnEdit()
+        Dim id = AddSong("Notes Song", "G" & vbCrLf & "x", notes:="Capo two for the band")
         OpenSong("Notes Song")
         Main.tbNotes.PerformClick()
         Dim frm = OpenForm(Of SongNotes)()
         Assert.IsNotNull(frm)
         Assert.AreEqual("Capo two for the band", frm.rtbNotes.Text)
+        frm.tsEditNotes.PerformClick()
+        frm.rtbNotes.Text = "Capo three"
+        frm.tsSaveNotes.PerformClick()
         frm.Close()
+        Dim saved As New Song
+        VistaDBConn.setThisSong(saved, id)
+        Assert.AreEqual("Capo three", saved.Notes)
     End Sub
 
     <Test>
