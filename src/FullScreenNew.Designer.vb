@@ -450,6 +450,7 @@ Partial Class FullScreenNew
         '
         Me.scPL.Dock = System.Windows.Forms.DockStyle.Fill
         Me.scPL.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.scPL.Size = New System.Drawing.Size(300, 748)
         Me.scPL.SplitterDistance = 300
         Me.scPL.Name = "scPL"
         '
@@ -527,9 +528,8 @@ Partial Class FullScreenNew
         '
         Me.scSongManager.Dock = System.Windows.Forms.DockStyle.Fill
         Me.scSongManager.Orientation = System.Windows.Forms.Orientation.Horizontal
-        Me.scSongManager.Size = New System.Drawing.Size(300, 400)
-        Me.scSongManager.SplitterDistance = 280
-        Me.scSongManager.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
+        Me.scSongManager.Size = New System.Drawing.Size(300, 444)
+        Me.scSongManager.SplitterDistance = 300
         Me.scSongManager.Name = "scSongManager"
         '
         'TabControl1
