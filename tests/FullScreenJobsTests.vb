@@ -1,0 +1,114 @@
+' The full-screen performance display and its page annotations, opened from the song list as
+' MDIMain does, on a song whose sheet-music pages come from a two-page PDF (TwoPages.pdf).
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+
+<TestFixture>
+Public Class FullScreenJobsTests
+    Private ss As SelectSong
+
+    <OneTimeSetUp>
+    Public Sub AddSongAndOpenTheSongList()
+        GlobalVar.checkpicfolder()
+        Dim pdf As New imagectl(True)
+        Assert.AreEqual(GdPicture14.GdPictureStatus.OK, pdf.openPDF(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "TwoPages.pdf")))
+        Assert.AreEqual("", ManyPDFs1Each.AddPDFSong(pdf, 1, 2, "Fs Two Pages", New List(Of Author), New List(Of Topic)))
+        pdf.closePDF()
+        GlobalVar.CurrentUser.ShowStartMenu = False
+        GlobalVar.CurrentUser.setpref = True
+        JalriLin.My.MyProject.Forms.MDIMain.Show()
+        Application.DoEvents()
+        JalriLin.My.MyProject.Forms.MDIMain.AllSongsToolStripMenuItem.PerformClick()
+        ss = JalriLin.My.MyProject.Forms.SelectSong
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub CloseMain()
+        JalriLin.My.MyProject.Forms.MDIMain.Close()
+    End Sub
+
+    Private Function openFullScreen() As FullScreenNew
+        ss.lbTitles.SelectedIndex = ss.lbTitles.FindString("Fs Two Pages")
+        ss.DisplayFullScreen(False)
+        Application.DoEvents()
+        Return JalriLin.My.MyProject.Forms.FullScreenNew
+    End Function
+
+    Private Shared Function page(fs As FullScreenNew) As GdPicture14.GdViewer
+        Return fs.Controls.OfType(Of GdPicture14.GdViewer)().First(Function(v) v.Visible)
+    End Function
+
+    ' A left-button event as the control's own mouse handling receives it.
+    Private Shared Sub mouse(c As Control, what As String, x As Integer, y As Integer)
+        GetType(Control).GetMethod("OnMouse" & what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        Application.DoEvents()
+    End Sub
+
+    ' A tap at a screen point: the touch areas read the cursor's screen position, as on a form
+    ' that fills the screen from its origin.
+    Private Shared Sub tap(c As Control, x As Integer, y As Integer)
+        Cursor.Position = New Point(x, y)
+        Dim p As Point = c.PointToClient(Cursor.Position)
+        mouse(c, "Down", p.X, p.Y)
+        mouse(c, "Up", p.X, p.Y)
+    End Sub
+
+    ' A page turn after the pedal's bounce delay has passed.
+    Private Shared Sub turn(fs As FullScreenNew, k As Keys)
+        Threading.Thread.Sleep(GlobalVar.CurrentUser.minDelay + 50)
+        fs.FullScreen_KeyDown(fs, New KeyEventArgs(k))
+    End Sub
+
+    <Test>
+    Public Sub PagesTurnWithTheKeysAndTheTouchAreasButNotOnABounce()
+        Dim fs As FullScreenNew = openFullScreen()
+        Try
+            Assert.AreEqual("1 of 2", fs.lblpaging.Text)
+            turn(fs, Keys.PageDown)
+            Assert.AreEqual("2 of 2", fs.lblpaging.Text)
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.PageUp))
+            Assert.AreEqual("2 of 2", fs.lblpaging.Text, "a second press within minDelay is a bounce")
+            turn(fs, Keys.PageUp)
+            Assert.AreEqual("1 of 2", fs.lblpaging.Text)
+            Threading.Thread.Sleep(GlobalVar.CurrentUser.minDelay + 50)
+            Dim v As GdPicture14.GdViewer = page(fs)
+            tap(v, CInt(fs.Width * 0.95), fs.Height \ 2)
+            Assert.AreEqual("2 of 2", fs.lblpaging.Text)
+        Finally
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub ALineWithChangedWidthAndOpacityIsSavedAndShownAgain()
+        Dim fs As FullScreenNew = openFullScreen()
+        Dim v As GdPicture14.GdViewer = page(fs)
+        Dim mid As Point = v.PointToScreen(New Point(v.Width \ 2, v.Height \ 2))
+        tap(v, mid.X, mid.Y)
+        Assert.IsTrue(fs.tsPanel.Visible, "a tap in the middle of the page starts annotating")
+        fs.tsbStraightline.PerformClick()
+        mouse(v, "Down", 100, 300)
+        mouse(v, "Move", 300, 450)
+        mouse(v, "Up", 300, 450)
+        fs.tsbSelect.PerformClick()
+        mouse(v, "Down", 200, 375)
+        mouse(v, "Up", 200, 375)
+        Assert.IsTrue(fs.pnlProps.Visible, "the selected line shows its properties")
+        fs.nupLineWidth.Value = 0.08D
+        fs.tbOpacity.Value = 4
+        fs.tsmSave.PerformClick()
+        fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))
+
+        fs = openFullScreen()
+        Try
+            v = page(fs)
+            Assert.AreEqual(1, v.GetAnnotationCount())
+            Dim line As GdPicture14.Annotations.Annotation = v.GetAnnotationFromIdx(0)
+            Assert.AreEqual(0.08F, line.BorderWidth, 0.0001)
+            Assert.AreEqual(0.4F, line.Opacity, 0.0001)
+        Finally
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))
+        End Try
+    End Sub
+End Class
