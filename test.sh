@@ -9,7 +9,7 @@ mkdir -p tests/bin/results
 set +e
 # A fresh home folder: the program keeps its settings (~/.mono/registry) and its data folder there.
 HOME=$(mktemp -d) MONO_IOMAP=all xvfb-run -a mono "$runner" tests/bin/Debug/net48/JalriLin.Tests.dll --noheader \
-    --work=tests/bin/results "$@"
+    --work=tests/bin/results --inprocess "$@"
 code=$?
 set -e
 result=tests/bin/results/TestResult.xml
