@@ -165,9 +165,13 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
-    Public Sub SearchingLyricsTextFindsTheSong()
+    Public Sub TypingATitleAndSearchingLyricsTextFindTheSong()
         AddSong("Search Song", "E  B" & vbCrLf & "Zephyrwords in the lyrics")
-        Dim ss = OpenSong("Search Song")
+        Dim ss = OpenSong("")
+        GlobalVar.AutoComplete = True
+        ss.tbtitles.Text = "Search S"
+        Assert.AreEqual("Search Song", ss.tbtitles.Text)
+        Assert.AreEqual("Search Song", ss.curSong.defTitle)
         ss.tcSongs.SelectedIndex = 1
         ss.tbText.Text = "Zephyrwords"
         Assert.AreEqual({"Search Song"}, ss.lbSearch.Items.Cast(Of Object).Select(Function(o) ss.lbSearch.GetItemText(o)).ToArray)
