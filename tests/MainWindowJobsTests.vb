@@ -73,9 +73,18 @@ Public Class MainWindowJobsTests
         Main.tsbRefresh.PerformClick()
         Dim i As Integer = JalriLin.My.MyProject.Forms.SelectSong.lbTitles.FindStringExact(title)
         If i >= 0 Then JalriLin.My.MyProject.Forms.SelectSong.lbTitles.SelectedIndex = i
-        Application.DoEvents()
+        WaitLoaded()
         Return JalriLin.My.MyProject.Forms.SelectSong
     End Function
+
+    ''' <summary>SelectSong loads the chosen song on a background worker; this waits until it is shown.</summary>
+    Private Shared Sub WaitLoaded()
+        Dim until As Date = Now.AddSeconds(10)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Main.StatusStrip.Items(1).Text = "Loading song details ..." AndAlso Now < until
+    End Sub
 
     ''' <summary>Runs act while a timer closes each modal dialog that opens; returns their names (or captions).</summary>
     Private Shared Function Dialogs(act As Action, Optional before As Action(Of Form) = Nothing) As List(Of String)
@@ -103,6 +112,15 @@ Public Class MainWindowJobsTests
     Private Shared Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
     End Function
+
+    <OneTimeTearDown>
+    Public Sub CloseMainWindow()
+        For Each fo As Form In Application.OpenForms.Cast(Of Form).ToList
+            fo.Hide()
+        Next
+        Main.Dispose()
+        Application.DoEvents()
+    End Sub
 
     <Test>
     Public Sub StartUpCopiesTheTemplateDatabaseAndSamples()
@@ -170,6 +188,7 @@ Public Class MainWindowJobsTests
         Dim ss = OpenSong("")
         GlobalVar.AutoComplete = True
         ss.tbtitles.Text = "Search S"
+        WaitLoaded()
         Assert.AreEqual("Search Song", ss.tbtitles.Text)
         Assert.AreEqual("Search Song", ss.curSong.defTitle)
         ss.tcSongs.SelectedIndex = 1
