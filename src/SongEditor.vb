@@ -691,13 +691,11 @@ Public Class SongEditor
                     If (.ThumbnailEx1.ItemCount = 0) Then
                         For i As Integer = 0 To .pImages.Count - 1
 
-                            Dim img As Image = .pImages.Item(i)
                             EditorFullScreen.mySong.Images.Add(.pImages.Item(i))
 
                         Next
                     Else
                         For i As Integer = 0 To .ThumbnailEx1.ItemCount - 1
-                            Dim img As Image = .pImages.Item(i)
                             EditorFullScreen.mySong.Images.Add(.pImages.Item(i))
 
                         Next

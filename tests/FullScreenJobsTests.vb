@@ -81,6 +81,24 @@ Public Class FullScreenJobsTests
     End Sub
 
     <Test>
+    Public Sub TheSongEditorShowsThePagesBeingEditedFullScreen()
+        ss.lbTitles.SelectedIndex = ss.lbTitles.FindString("Fs Two Pages")
+        ss.EditSong()
+        Application.DoEvents()
+        Dim ed As SongEditor = CType(JalriLin.My.MyProject.Forms.MDIMain.ActiveMdiChild, SongEditor)
+        Try
+            ed.DisplayFullScreen()
+            Application.DoEvents()
+            Dim efs As EditorFullScreen = JalriLin.My.MyProject.Forms.EditorFullScreen
+            Assert.IsTrue(efs.Visible)
+            Assert.AreEqual(2, efs.mySong.Images.Count)
+            efs.Close()
+        Finally
+            ed.Close()
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ALineWithChangedWidthAndOpacityIsSavedAndShownAgain()
         Dim fs As FullScreenNew = openFullScreen()
         Dim v As GdPicture14.GdViewer = page(fs)
