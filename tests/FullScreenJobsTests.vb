@@ -14,7 +14,18 @@ Public Class FullScreenJobsTests
         Dim pdf As New imagectl(True)
         Assert.AreEqual(GdPicture14.GdPictureStatus.OK, pdf.openPDF(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "TwoPages.pdf")))
         Assert.AreEqual("", ManyPDFs1Each.AddPDFSong(pdf, 1, 2, "Fs Two Pages", New List(Of Author), New List(Of Topic)))
+        Assert.AreEqual("", ManyPDFs1Each.AddPDFSong(pdf, 1, 1, "Fs Audio Song", New List(Of Author), New List(Of Topic)))
         pdf.closePDF()
+        Dim wav As String = Path.Combine(GlobalVar.audioFolder, "fs_tone.wav")
+        File.WriteAllBytes(wav, New Byte(43) {})
+        Using con As New VistaDB.Provider.VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim cmd As VistaDB.Provider.VistaDBCommand = con.CreateCommand()
+            cmd.CommandText = "Update Songs set AudioPath = @a where SongID in (select SongID from SongTitles where Title = @t)"
+            cmd.Parameters.AddWithValue("@a", wav)
+            cmd.Parameters.AddWithValue("@t", "Fs Audio Song")
+            Assert.AreEqual(1, cmd.ExecuteNonQuery())
+        End Using
         GlobalVar.CurrentUser.ShowStartMenu = False
         GlobalVar.CurrentUser.setpref = True
         JalriLin.My.MyProject.Forms.MDIMain.Show()
@@ -28,8 +39,14 @@ Public Class FullScreenJobsTests
         JalriLin.My.MyProject.Forms.MDIMain.Close()
     End Sub
 
-    Private Function openFullScreen() As FullScreenNew
-        ss.lbTitles.SelectedIndex = ss.lbTitles.FindString("Fs Two Pages")
+    Private Sub choose(title As String)
+        ss.lbTitles.SelectedIndex = ss.lbTitles.FindString(title)
+        Application.DoEvents()
+        Assert.AreEqual(title, ss.curSong.CurrentTitle)
+    End Sub
+
+    Private Function openFullScreen(Optional title As String = "Fs Two Pages") As FullScreenNew
+        choose(title)
         ss.DisplayFullScreen(False)
         Application.DoEvents()
         Return JalriLin.My.MyProject.Forms.FullScreenNew
@@ -81,8 +98,23 @@ Public Class FullScreenJobsTests
     End Sub
 
     <Test>
+    Public Sub TheAKeyPlaysAndPausesTheSongsAudioBesideThePlaylist()
+        Dim fs As FullScreenNew = openFullScreen("Fs Audio Song")
+        Try
+            Assert.AreEqual(WMPLib.WMPPlayState.wmppsStopped, fs.AxWindowsMediaPlayer1.playState)
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.P))
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.A))
+            Assert.AreEqual(WMPLib.WMPPlayState.wmppsPlaying, fs.AxWindowsMediaPlayer1.playState)
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.A))
+            Assert.AreEqual(WMPLib.WMPPlayState.wmppsPaused, fs.AxWindowsMediaPlayer1.playState)
+        Finally
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))
+        End Try
+    End Sub
+
+    <Test>
     Public Sub TheSongEditorShowsThePagesBeingEditedFullScreen()
-        ss.lbTitles.SelectedIndex = ss.lbTitles.FindString("Fs Two Pages")
+        choose("Fs Two Pages")
         ss.EditSong()
         Application.DoEvents()
         Dim ed As SongEditor = CType(JalriLin.My.MyProject.Forms.MDIMain.ActiveMdiChild, SongEditor)
