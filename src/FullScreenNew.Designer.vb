@@ -661,6 +661,7 @@ Partial Class FullScreenNew
         '
         'msOnScreen
         '
+        Me.msOnScreen.Dock = System.Windows.Forms.DockStyle.None
         Me.msOnScreen.Visible = False
         Me.msOnScreen.Name = "msOnScreen"
         '
