@@ -43,7 +43,7 @@ Public Class DatabaseMaint
         End Try
 
         Try
-            objFolder = New IO.DirectoryInfo(strPath & "\pics")
+            objFolder = New IO.DirectoryInfo(strPath & "\Pics")
             Dim lngFileSize As Long
             lngFileSize = 0
             ' Only files directly in the pics folder are counted. If the folder is missing, the

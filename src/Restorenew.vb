@@ -67,9 +67,8 @@ Public Class Restorenew
                 Dim destFile As String = BackToolFolder & "\" & _
                     "PM5Backup" & Format(System.DateTime.Today, "dd_MM_yyyy") & " " & _
                     Replace(TimeString, ":", "_")
-                ' AllDialogs shows the shell progress dialog. Cancelling it throws, which leads to
-                ' the continue-anyway prompt below.
-                My.Computer.FileSystem.CopyFile(dbConnections.curDBase, destFile & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+                ' A failed copy leads to the continue-anyway prompt below.
+                My.Computer.FileSystem.CopyFile(dbConnections.curDBase, destFile & "\PM5jubaldb.vdb5")
             Catch ex As Exception
                 setStatusStrip()
                 ' Yes continues the restore with no safety copy of the current database.

@@ -139,10 +139,10 @@ Module VistaDBConn
             'Backup database before packing
             Dim ts As String = strDBcopyFolder & "\PM5Backup" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString, ":", "_")
             ' Each run copies into a new folder named from the date and time (dd_MM_yyyy
-            ' HH_mm_ss), keeping the file's original name inside it. A failed or cancelled copy
+            ' HH_mm_ss), keeping the file's original name inside it. A failed copy
             ' throws to the outer catch, so no pack is attempted without a backup.
             My.Computer.FileSystem.CopyFile(GlobalVar.dbConnections.curDataPath & "\PM5jubaldb.vdb5",
-                                            ts & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+                                            ts & "\PM5jubaldb.vdb5")
 
             Try
                 ' A failed pack is swallowed: the backup stays, gbPacked stays False and
@@ -187,7 +187,7 @@ Module VistaDBConn
                 Try
                     Dim ts As String = .SelectedPath & "\PM5Backup" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString, ":", "_")
                     My.Computer.FileSystem.CopyFile(GlobalVar.dbConnections.curDataPath & "\PM5jubaldb.vdb5",
-                                                    ts & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+                                                    ts & "\PM5jubaldb.vdb5")
                     setLastBackupDate()
 
                 Catch ex As Exception

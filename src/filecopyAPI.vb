@@ -70,7 +70,12 @@ Module filecopyAPI
         If Not Directory.Exists(destinationFolder) Then Directory.CreateDirectory(destinationFolder)
 
         For Each file As FileInfo In folder.GetFiles()
-            CopyFileEx(file.FullName, destinationFolder & "\" & file.Name, _copyProgressRoutine, Nothing, Nothing, Nothing)
+            Try
+                CopyFileEx(file.FullName, destinationFolder & "\" & file.Name, _copyProgressRoutine, Nothing, Nothing, Nothing)
+            Catch ex As TypeLoadException
+                ' No kernel32 (Mono on Linux): a plain copy, without progress.
+                file.CopyTo(destinationFolder & "\" & file.Name, True)
+            End Try
             ' Added only after a file finishes, so during the copy the callback adds that file's
             ' partial byte count to this total.
             _totalBytesCopied += file.Length
