@@ -1,0 +1,206 @@
+' Jobs 36-44: reports, backup, restore, database maintenance, import and export of songs, bulk PDF
+' import and picture-file housekeeping, driven through their forms; the modal dialogs they open
+' (folder and file pickers, message boxes) are answered from a timer.
+Imports System.Windows.Forms
+Imports VistaDB.Provider
+
+<TestFixture>
+Public Class DataJobsTests
+    Private Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    ''' <summary>Runs act while a timer answers the modal dialogs it opens, in order; each answer is
+    ''' tried on the open modal forms and says whether it took one. A dialog left unanswered is closed.</summary>
+    Private Shared Sub Answer(act As Action, ParamArray answers As Func(Of Form, Boolean)())
+        Dim queue As New Queue(Of Func(Of Form, Boolean))(answers)
+        Dim idle As Integer = 0
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               If idle < 0 Then idle += 1 : Return
+                               Dim open = Application.OpenForms.Cast(Of Form).Where(Function(fo) fo.Modal AndAlso fo.Visible AndAlso fo.IsHandleCreated).ToList
+                               If queue.Count > 0 AndAlso open.Any(Function(fo) queue.Peek()(fo)) Then
+                                   queue.Dequeue() : idle = -3
+                               ElseIf open.Count > 0 Then
+                                   idle += 1
+                                   If idle > 60 Then open.Last.Close() : idle = 0
+                               End If
+                           End Sub
+        t.Start()
+        Try
+            act()
+            Application.DoEvents()
+        Finally
+            t.Stop()
+        End Try
+        Assert.AreEqual(0, queue.Count, "dialogs not seen")
+    End Sub
+
+    ''' <summary>Does act (later, so the timer is free) on a modal form of the named type.</summary>
+    Private Shared Function OnForm(typeName As String, act As Action(Of Form), Optional ready As Func(Of Form, Boolean) = Nothing) As Func(Of Form, Boolean)
+        Return Function(fo)
+                   If fo.GetType.Name <> typeName OrElse (ready IsNot Nothing AndAlso Not ready(fo)) Then Return False
+                   fo.BeginInvoke(act, fo)
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function Press(typeName As String, text As String) As Func(Of Form, Boolean)
+        Return OnForm(typeName, Sub(fo) Buttons(fo).First(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = text).PerformClick())
+    End Function
+
+    Private Shared Function Buttons(c As Control) As IEnumerable(Of Button)
+        Return c.Controls.OfType(Of Button).Concat(c.Controls.Cast(Of Control).SelectMany(Function(k) Buttons(k)))
+    End Function
+
+    ''' <summary>Answers Mono's folder or file picker with the given path.</summary>
+    Private Shared Function Pick(path As String) As Func(Of Form, Boolean)
+        Return OnForm("DialogForm", Sub(fo)
+                                        Dim dlg = fo.GetType.GetField("owner", Flags).GetValue(fo)
+                                        If TypeOf dlg Is FolderBrowserDialog Then
+                                            CType(dlg, FolderBrowserDialog).SelectedPath = path
+                                        Else
+                                            CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(dlg), Control).Text = path
+                                        End If
+                                        Buttons(fo).First(Function(b) {"OK", "Open", "Save"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+                                    End Sub)
+    End Function
+
+    ''' <summary>Writes a small PDF with one line of text on each page.</summary>
+    Private Shared Sub WritePdf(file As String, ParamArray texts As String())
+        Dim objs As New List(Of String) From {"<< /Type /Catalog /Pages 2 0 R >>",
+            "<< /Type /Pages /Kids [" & String.Join(" ", texts.Select(Function(s, i) (4 + 2 * i) & " 0 R")) & "] /Count " & texts.Length & " >>",
+            "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica >>"}
+        For i = 0 To texts.Length - 1
+            Dim s = "BT /F1 36 Tf 30 200 Td (" & texts(i) & ") Tj ET"
+            objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 300 400] /Resources << /Font << /F1 3 0 R >> >> /Contents " & (5 + 2 * i) & " 0 R >>")
+            objs.Add("<< /Length " & s.Length & " >>" & vbLf & "stream" & vbLf & s & vbLf & "endstream")
+        Next
+        Dim sb As New Text.StringBuilder("%PDF-1.4" & vbLf)
+        Dim offsets As New List(Of Integer)
+        For i = 0 To objs.Count - 1
+            offsets.Add(sb.Length)
+            sb.Append((i + 1) & " 0 obj" & vbLf & objs(i) & vbLf & "endobj" & vbLf)
+        Next
+        Dim xref = sb.Length
+        sb.Append("xref" & vbLf & "0 " & (objs.Count + 1) & vbLf & "0000000000 65535 f " & vbLf)
+        For Each o In offsets
+            sb.Append(o.ToString("0000000000") & " 00000 n " & vbLf)
+        Next
+        sb.Append("trailer << /Size " & (objs.Count + 1) & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & xref & vbLf & "%%EOF" & vbLf)
+        IO.File.WriteAllText(file, sb.ToString, Text.Encoding.ASCII)
+    End Sub
+
+    Private Shared Function NewFolder() As String
+        Dim dir = Path.Combine(Path.GetTempPath, "jobsE_" & Guid.NewGuid.ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ''' <summary>Adds a song whose pages are the pages of a PDF of its own, as the bulk PDF import does.</summary>
+    Private Shared Function AddPdfSong(title As String, pages As Integer) As Integer
+        Dim file = Path.Combine(NewFolder(), "song.pdf")
+        WritePdf(file, Enumerable.Range(1, pages).Select(Function(i) "Page " & i).ToArray)
+        Dim pdf As New imagectl(True)
+        Assert.AreEqual(GdPicture14.GdPictureStatus.OK, pdf.openPDF(file))
+        Assert.AreEqual("", ManyPDFs1Each.AddPDFSong(pdf, 1, pages, title, New List(Of Author), New List(Of Topic)))
+        pdf.closePDF()
+        Return SongID(title)
+    End Function
+
+    Private Shared Function Rows(sql As String, ParamArray values As Object()) As DataRowCollection
+        Return ManageAuthors.getTable(sql, values).Rows
+    End Function
+
+    Private Shared Function SongID(title As String) As Integer
+        Dim r = Rows("SELECT SongID FROM Songs WHERE DefaultTitle = @p0", title)
+        Return If(r.Count = 0, 0, CInt(r(0)(0)))
+    End Function
+
+    Private Shared Function Images(id As Integer) As List(Of String)
+        Return Rows("SELECT ImgPath FROM SongImages WHERE SongID = @p0 ORDER BY Posn", id).Cast(Of DataRow).Select(Function(r) r(0).ToString).ToList
+    End Function
+
+    Private Shared Sub DeleteSong(id As Integer)
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            For Each t In {"SongTitles", "SongImages", "TopicLink", "AuthorLink", "SongBook", "[Statistics]", "Songs"}
+                Using cmd As New VistaDBCommand("DELETE FROM " & t & " WHERE SongID = @id", con)
+                    cmd.Parameters.AddWithValue("@id", id)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Copies of the database that restore and pack keep in the data folder's backups.</summary>
+    Private Shared Function SafetyCopies() As Integer
+        Dim dir = Path.Combine(GlobalVar.dbConnections.curDataPath, "backups")
+        Return If(Directory.Exists(dir), Directory.GetFiles(dir, "PM5jubaldb.vdb5", SearchOption.AllDirectories).Length, 0)
+    End Function
+
+    <Test>
+    Public Sub FolderOfPdfsImportsOneSongPerFileWithAPagePerPdfPage()
+        Dim dir = NewFolder()
+        WritePdf(Path.Combine(dir, "Folder Hymn.pdf"), "Verse one", "Verse two")
+        File.WriteAllText(Path.Combine(dir, "notes.txt"), "not a pdf")
+        Using frm As New ManyPDFs1Each
+            frm.Show()
+            Answer(Sub() frm.btnBrowse.PerformClick(), Pick(dir))
+            CollectionAssert.AreEqual({"Folder Hymn.pdf"}, frm.clbFiles.CheckedItems.Cast(Of String).ToArray)
+            Answer(Sub() frm.btnImport.PerformClick(), Press("infoMessage", "OK"))
+        End Using
+        Dim pages = Images(SongID("Folder Hymn"))
+        Assert.AreEqual(2, pages.Count)
+        Using png = File.OpenRead(Path.Combine(GlobalVar.picFolder, pages(0))), page = Drawing.Image.FromStream(png)
+            Assert.AreEqual(625, page.Width, "a 300 pt wide page at 150 dpi")
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub OnePdfIsSplitIntoSongsByPageRangesAndABadRangeIsRefused()
+        Dim file = Path.Combine(NewFolder(), "Songbook.pdf")
+        WritePdf(file, "First 1", "First 2", "Second 1")
+        Using frm As New OnePDFManySongs
+            frm.Show()
+            Answer(Sub() frm.btnBrowse.PerformClick(), Pick(file))
+            Assert.AreEqual("Pages: 3", frm.lblPages.Text)
+            frm.dgvSongs.Rows(0).SetValues("Split First", 1, 4)
+            Answer(Sub() frm.btnImport.PerformClick(), Press("infoMessage", "OK"))
+            Assert.AreEqual(0, SongID("Split First"), "pages beyond the end")
+            frm.dgvSongs.Rows(0).SetValues("Split First", 1, 2)
+            frm.dgvSongs.Rows.Add("Split Second", 3, 3)
+            Answer(Sub() frm.btnImport.PerformClick(), Press("infoMessage", "OK"))
+        End Using
+        Assert.AreEqual(2, Images(SongID("Split First")).Count)
+        Assert.AreEqual(1, Images(SongID("Split Second")).Count)
+    End Sub
+
+    <Test>
+    Public Sub BackupThenRestoreBringsBackADeletedSongAndItsPages()
+        Dim id = AddPdfSong("Backup Carol", 2)
+        Dim pages = Images(id)
+        Dim target = NewFolder()
+        Dim seen As String = ""
+        Answer(Sub() JalriLin.My.MyProject.Forms.Backupnew.ShowDialog(), OnForm("Backupnew", Sub(fo) CType(fo, Backupnew).btnBackup.PerformClick(), Function(fo) CType(fo, Backupnew).lblSpace.Text.EndsWith("Mb")), Pick(target),
+               OnForm("infoMessage", Sub(fo)
+                                         seen = fo.Text & CType(fo, infoMessage).lblmessage.Text
+                                         CType(fo, infoMessage).OK_Button.PerformClick()
+                                     End Sub))
+        Assert.AreEqual("Backup completedBackup completed", seen)
+        Dim backup = Directory.GetDirectories(target).Single
+        StringAssert.StartsWith("VeldaRa_5_Backup", Path.GetFileName(backup))
+        Assert.IsTrue(File.Exists(Path.Combine(backup, "PM5jubaldb.vdb5")))
+        CollectionAssert.IsSubsetOf(pages, Directory.GetFiles(Path.Combine(backup, "Pics")).Select(Function(f) Path.GetFileName(f)).ToList)
+
+        DeleteSong(id)
+        Dim before = SafetyCopies()
+        For Each p In pages
+            File.Delete(Path.Combine(GlobalVar.picFolder, p))
+        Next
+        Answer(Sub() JalriLin.My.MyProject.Forms.Restorenew.ShowDialog(), OnForm("Restorenew", Sub(fo) CType(fo, Restorenew).btnBackup.PerformClick()),
+               Press("MessageBoxForm", "Yes"), Pick(backup), Press("MessageBoxForm", "Yes"), Press("MessageBoxForm", "OK"))
+        Assert.AreEqual(id, SongID("Backup Carol"))
+        CollectionAssert.AreEqual(pages, Images(id))
+        Assert.IsTrue(pages.All(Function(p) File.Exists(Path.Combine(GlobalVar.picFolder, p))))
+        Assert.AreEqual(before + 1, SafetyCopies(), "the database before the restore is kept")
+    End Sub
+End Class
