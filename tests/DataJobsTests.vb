@@ -203,4 +203,63 @@ Public Class DataJobsTests
         Assert.IsTrue(pages.All(Function(p) File.Exists(Path.Combine(GlobalVar.picFolder, p))))
         Assert.AreEqual(before + 1, SafetyCopies(), "the database before the restore is kept")
     End Sub
+    <Test>
+    Public Sub PackKeepsACopyOfTheDatabaseFirstAndReportsSuccess()
+        Dim before = SafetyCopies()
+        Dim status As String = ""
+        Using frm As New DatabaseMaint
+            frm.Show()
+            StringAssert.EndsWith("Kb", frm.lblpicSize.Text)
+            Answer(Sub() frm.btnPack.PerformClick(), Press("MessageBoxForm", "Yes"))
+            status = frm.StatusStrip1.Items(0).Text
+        End Using
+        Assert.AreEqual("Packing completed", status)
+        Assert.IsTrue(GlobalVar.gbPacked)
+        Assert.AreEqual(before + 1, SafetyCopies())
+    End Sub
+
+    <Test>
+    Public Sub ExportedLibraryImportsBackTheSongWithItsPages()
+        Dim id = AddPdfSong("Exported Anthem", 2)
+        AddPdfSong("Not In Library", 1)
+        Dim pages = Images(id)
+        VistaDBConn.createLib("Export Test Library")
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Using cmd As New VistaDBCommand("INSERT INTO SongBook(BookName, SongID) VALUES(@b, @id)", con)
+                cmd.Parameters.AddWithValue("@b", "Export Test Library")
+                cmd.Parameters.AddWithValue("@id", id)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim package = Path.Combine(NewFolder(), "anthem.pmz5")
+        Using frm As New Export
+            frm.Show()
+            frm.cbLibrary.SelectedItem = "Export Test Library"
+            Answer(Sub() frm.btnExport.PerformClick(), Pick(package), Press("MessageBoxForm", "OK"))
+        End Using
+        Using zip = IO.Packaging.ZipPackage.Open(package, FileMode.Open, FileAccess.Read)
+            Dim names = zip.GetParts.Select(Function(pt) pt.Uri.OriginalString).ToList
+            CollectionAssert.IsSubsetOf(pages.Select(Function(pg) "/Pics/" & pg), names)
+            Assert.AreEqual(2, names.Where(Function(n) n.StartsWith("/Pics/")).Count)
+            Using xml As New StreamReader(zip.GetPart(New Uri("/data/Songs.xml", UriKind.Relative)).GetStream)
+                Dim songs = xml.ReadToEnd
+                StringAssert.Contains("Exported Anthem", songs)
+                StringAssert.DoesNotContain("Not In Library", songs)
+            End Using
+        End Using
+
+        DeleteSong(id)
+        Dim imp As New ImportPMzip
+        Answer(Sub() imp.ShowDialog(), OnForm("ImportPMzip", Sub(fo)
+                                                                  imp.tbFile.Text = package
+                                                                  imp.OK_Button.PerformClick()
+                                                              End Sub))
+        Assert.AreEqual(DialogResult.OK, imp.DialogResult)
+        Answer(Sub() GlobalVar.frmImp.ShowDialog(), OnForm("ProcessImport", Sub(fo) CType(fo, ProcessImport).btnAllSongs.PerformClick(),
+                                                           Function(fo) CType(fo, ProcessImport).btnAllSongs.Visible))
+        Dim newId = SongID("Exported Anthem")
+        Assert.Greater(newId, 0)
+        CollectionAssert.AreEqual(pages, Images(newId))
+    End Sub
 End Class
