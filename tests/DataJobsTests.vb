@@ -262,4 +262,65 @@ Public Class DataJobsTests
         Assert.Greater(newId, 0)
         CollectionAssert.AreEqual(pages, Images(newId))
     End Sub
+    <Test>
+    Public Sub SongsOfAnotherDatabaseAreImported()
+        Dim id = AddPdfSong("Other Edition Song", 1)
+        Dim other = Path.Combine(NewFolder(), "PM5jubaldb.vdb5")
+        File.Copy(GlobalVar.dbConnections.curDataPath & "\PM5jubaldb.vdb5", other)
+        DeleteSong(id)
+        Dim frm As New ImportfromExternal2
+        Answer(Sub() frm.ShowDialog(), OnForm("ImportfromExternal2", Sub(fo) frm.btnBrowse.PerformClick()), Pick(other),
+               OnForm("ImportfromExternal2", Sub(fo)
+                                                 For i = 0 To frm.clbSongs.Items.Count - 1
+                                                     frm.clbSongs.SetItemChecked(i, frm.clbSongs.Items(i).ToString = "Other Edition Song")
+                                                 Next
+                                                 frm.OK_Button.PerformClick()
+                                             End Sub, Function(fo) frm.clbSongs.Items.Count > 0))
+        Assert.AreEqual(DialogResult.OK, frm.DialogResult)
+        Answer(Sub() GlobalVar.frmImp.ShowDialog(), OnForm("ProcessImport", Sub(fo) CType(fo, ProcessImport).btnAllSongs.PerformClick(),
+                                                           Function(fo) CType(fo, ProcessImport).btnAllSongs.Visible))
+        Dim newId = SongID("Other Edition Song")
+        Assert.Greater(newId, 0)
+        Assert.AreEqual(1, Images(newId).Count)
+    End Sub
+
+    <Test>
+    Public Sub ReportsListTheSongsAndCountTheirUse()
+        Dim id = AddPdfSong("Reported Psalm", 1)
+        VistaDBConn.curStatsSongs = New Collection
+        VistaDBConn.curDisplayedSongs = New Collection From {New Song With {.SongID = id, .UsageType = 3}}
+        VistaDBConn.AddToStats()
+        Using frm As New RptSongs
+            frm.Show()
+            StringAssert.Contains("Reported Psalm", frm.rtbReport.Text)
+            frm.cbReport.SelectedIndex = 1
+            frm.btnShow.PerformClick()
+            Dim line = frm.rtbReport.Lines.Single(Function(l) l.StartsWith("Reported Psalm"))
+            CollectionAssert.AreEqual({"Reported", "Psalm", "1", "1", "0"}, line.Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+            frm.dtFrom.Value = Date.Today.AddDays(1)
+            Dim seen As String = ""
+            Answer(Sub() frm.btnShow.PerformClick(), OnForm("infoMessage", Sub(fo)
+                                                                              seen = fo.Text
+                                                                              CType(fo, infoMessage).OK_Button.PerformClick()
+                                                                          End Sub))
+            Assert.AreEqual("Invalid date range", seen)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub UnusedPictureFilesAreListedAndDeleted()
+        Dim pages = Images(AddPdfSong("Pictured Hymn", 1))
+        File.WriteAllText(Path.Combine(GlobalVar.picFolder, "orphan_jobsE.png"), "x")
+        Using frm As New Pictures
+            frm.Show()
+            Dim listed = frm.clbFiles.Items.Cast(Of String).ToList
+            Assert.Contains("orphan_jobsE.png", listed)
+            CollectionAssert.IsNotSubsetOf(pages, listed)
+            frm.clbFiles.SetItemChecked(listed.IndexOf("orphan_jobsE.png"), True)
+            Answer(Sub() frm.btnDelete.PerformClick(), Press("MessageBoxForm", "Yes"), Press("infoMessage", "OK"))
+            Assert.IsFalse(frm.clbFiles.Items.Contains("orphan_jobsE.png"))
+        End Using
+        Assert.IsFalse(File.Exists(Path.Combine(GlobalVar.picFolder, "orphan_jobsE.png")))
+        Assert.IsTrue(File.Exists(Path.Combine(GlobalVar.picFolder, pages(0))))
+    End Sub
 End Class
