@@ -210,7 +210,7 @@ Public Class WRSongs
                                     Dim lpos2 As Integer = sline.IndexOf("]", lpos)
                                     If lpos2 > 0 Then
                                         'valid key entry
-                                        lkey = Mid(sline, lpos + 2, sline.Length - lpos2)
+                                        lkey = Mid(sline, lpos + 2, lpos2 - lpos - 1)
                                         Sg.SongKey.CurrentKey = lkey
                                     End If
                                 End If

@@ -96,7 +96,9 @@ Public Class BoxJobsTests
     Public Sub NewUserRegistersUploadsListsDownloadsAndDeletesASong()
         Const title As String = "Box Round Trip Song"
         Dim user As String = "boxuser" & Environment.TickCount
-        Assert.AreEqual("Success", NewUser(user).RegisterUser())
+        Using r As Register = NewUser(user)
+            Assert.AreEqual("Success", r.RegisterUser())
+        End Using
         Dim id As Integer = AddSongWithPages(title)
         PM5WebService.PM5userSoapClient.AccountType = "Lifetime"
         Using answers As New DialogAnswerer(AddressOf LogIn), box As New PMboxIntegration

@@ -38,8 +38,9 @@ Public Class ChartJobsTests
         Dim folder As String = Path.Combine(Path.GetTempPath(), "jalrilin-charts-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(folder, "charts"))
         File.WriteAllText(Path.Combine(folder, "accounts.txt"), "chartfan" & vbTab & "pw12345" & vbTab & "Chart Fan" & vbTab & "fan@example.org" & vbTab & "3" & vbTab & "0" & vbLf)
+        ' The listing gives the key Am; the chart's own key line, Cm, is the one the song takes.
         File.WriteAllText(Path.Combine(folder, "charts", "harbour7.txt"), "{title: Harbour Lights}" & vbLf & "{artist: Quay Band}" & vbLf & "{key: Am}" & vbLf &
-                          "{composer: Rhea Tide}" & vbLf & "{tempo: 88}" & vbLf & vbLf & "[Am]Lights on the [F]harbour, [C]home again" & vbLf)
+                          "Key: [Cm]" & vbLf & "{composer: Rhea Tide}" & vbLf & "{tempo: 88}" & vbLf & vbLf & "[Cm]Lights on the [Ab]harbour, [Eb]home again" & vbLf)
         JalriLin.My.MySettings.Default.Item("ChartApiUrl") = StartServer(folder)
         Using answers As New DialogAnswerer
             Dim login As WRlogin = JalriLin.My.MyProject.Forms.WRlogin
@@ -59,7 +60,7 @@ Public Class ChartJobsTests
                 Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.lblNotice.Text <> ""))
                 Assert.AreEqual("Song Harbour Lights has been downloaded to All Songs.", songs.lblNotice.Text)
             Finally
-                songs.Hide()
+                songs.Close()
                 songs.Dispose()
             End Try
         End Using
@@ -70,7 +71,7 @@ Public Class ChartJobsTests
             Using rd = cmd.ExecuteReader()
                 Assert.IsTrue(rd.Read())
                 Assert.AreEqual("Rhea Tide", rd("Author"))
-                Assert.AreEqual("A", rd("SongKey"))
+                Assert.AreEqual("C", rd("SongKey"))
                 Assert.IsTrue(CBool(rd("Minor")))
                 Assert.AreEqual(88, CInt(rd("Tempo")))
                 StringAssert.Contains("Lights on the", CStr(rd("ChordSheet")))

@@ -59,4 +59,20 @@ Public Class OnlineJobsTests
             StringAssert.DoesNotContain("Success", v.lblSubmit.Text)
         End Using
     End Sub
+
+    <Test>
+    Public Sub ReviewPageRemembersDontAskAgain()
+        Try
+            Using r As New submitreview
+                r.Show()
+                Assert.IsFalse(r.chkDontAsk.Checked)
+                r.chkDontAsk.Checked = True
+                r.Close()
+            End Using
+            Assert.IsFalse(New UserDetails().ShowReview)
+        Finally
+            CurrentUser.ShowReview = True
+            CurrentUser.SaveShowReview()
+        End Try
+    End Sub
 End Class
