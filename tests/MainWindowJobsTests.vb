@@ -115,10 +115,10 @@ Public Class MainWindowJobsTests
 
     <OneTimeTearDown>
     Public Sub CloseMainWindow()
-        For Each fo As Form In Application.OpenForms.Cast(Of Form).ToList
+        For Each fo As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
             fo.Hide()
+            fo.Dispose()
         Next
-        Main.Dispose()
         Application.DoEvents()
     End Sub
 
