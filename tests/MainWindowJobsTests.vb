@@ -301,9 +301,11 @@ Public Class MainWindowJobsTests
         cases = New Dictionary(Of ToolStripItem, String) From {
             {Main.mnuUpdate, "UpdateApp"}, {Main.tsbManageLibs, "ManageLibraries"}, {Main.TopicsToolStripMenuItem, "ManageCats2"},
             {Main.tsmAuthors, "ManageAuthors"}, {Main.tsmImportParts, "NewPart"}, {Main.BackupToolStripMenuItem, "Backupnew"},
-            {Main.tsmDbaseMaint, "DatabaseMaint"}}
+            {Main.tsmDbaseMaint, "DatabaseMaint"}, {Main.PicturesMenuItem, "Pictures"}, {Main.ImportToolStripMenuItem, "ImportPMzip"},
+            {Main.ExportToolStripMenuItem, "Export"}, {Main.RestoreToolStripMenuItem, "Restorenew"}, {Main.tsmRestorePrev, "ImportfromExternal2"},
+            {Main.tsmPDFsingle, "Confirm,ManyPDFs1Each"}, {Main.tsmPDFMultiple, "Confirm,OnePDFManySongs"}}
         For Each c In cases
-            Assert.AreEqual({c.Value}, Dialogs(Sub() c.Key.PerformClick()).ToArray, c.Key.Name)
+            Assert.AreEqual(c.Value.Split(","c), Dialogs(Sub() c.Key.PerformClick()).ToArray, c.Key.Name)
         Next
         Main.ToolBarToolStripMenuItem.PerformClick()
         Assert.IsFalse(Main.ToolStripMain.Visible)
