@@ -1336,12 +1336,14 @@ Partial Class FullScreenNew
         '
         Me.tsSave.Text = "Save"
         Me.tsSave.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsSave.Visible = False
         Me.tsSave.Name = "tsSave"
         '
         'tsCancelEdit
         '
         Me.tsCancelEdit.Text = "Cancel"
         Me.tsCancelEdit.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsCancelEdit.Visible = False
         Me.tsCancelEdit.Name = "tsCancelEdit"
         '
         'Panel1
