@@ -228,6 +228,8 @@ Partial Public Class EditMusic2
           Dim bigfiles As String = ""
 
           For Each filespath As String In OpenFileDialog1.FileNames
+            ' Mono's dialog gives "/" paths; the names below are split at "\".
+            filespath = filespath.Replace("/", "\")
             Dim picfilearr = Split(filespath, "\")
             Dim fexists As Boolean = False
 
