@@ -17,14 +17,21 @@ Public Class SongEditorJobsTests
         End Get
     End Property
 
-    ''' <summary>Runs act while a timer answers each modal dialog that opens: Yes where offered, else it closes.</summary>
-    Private Shared Function Dialogs(act As Action) As List(Of String)
+    ''' <summary>Runs act while a timer answers each modal dialog that opens: a file dialog with the file given, else
+    ''' Yes where offered, else it closes.</summary>
+    Private Shared Function Dialogs(act As Action, Optional file As String = "") As List(Of String)
         Dim seen As New List(Of String)
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, Sub()
                                For Each fo As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If fo.Modal AndAlso fo.Visible Then
                                        seen.Add(If(fo.Name = "", fo.Text, fo.Name))
+                                       Dim name = AllControls(fo).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                       If file <> "" AndAlso name IsNot Nothing Then
+                                           name.Text = file
+                                           AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                           Continue For
+                                       End If
                                        Dim yes = fo.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
                                        If yes IsNot Nothing Then yes.PerformClick() Else fo.Close()
                                    End If
@@ -38,6 +45,14 @@ Public Class SongEditorJobsTests
             t.Stop()
         End Try
         Return seen
+    End Function
+
+    Private Shared Function AllControls(c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each x As Control In c.Controls
+            l.Add(x) : l.AddRange(AllControls(x))
+        Next
+        Return l
     End Function
 
     Private Shared Function Editor() As SongEditor
@@ -60,21 +75,33 @@ Public Class SongEditorJobsTests
     End Function
 
     ''' <summary>File ▸ New song in the main window, a chord sheet and a title typed in, then Save.</summary>
-    Private Shared Function AddSong(title As String, chords As String) As Song
+    Private Shared Function AddSong(title As String, chords As String, Optional fill As Action(Of SongEditor) = Nothing) As Song
+        Dim ed As SongEditor = NewSongEditor()
+        Dim song As Song = ed.maintSong
+        If chords <> "" Then
+            ShowPanel(ed, "nodeChords")
+            ed.pnlChords.rtbSong.Text = chords
+        End If
+        If fill IsNot Nothing Then fill(ed)
+        SaveWithTitle(ed, title)
+        Return song
+    End Function
+
+    Private Shared Function NewSongEditor() As SongEditor
         GlobalVar.CurrentUser.setpref = True
         GlobalVar.CurrentUser.ShowStartMenu = False
         If Not Main.Visible Then Main.Show()
         Main.NewToolStripMenuItem.PerformClick()
-        Dim ed As SongEditor = Editor()
-        Dim song As Song = ed.maintSong
-        ShowPanel(ed, "nodeChords")
-        ed.pnlChords.rtbSong.Text = chords
+        Return Editor()
+    End Function
+
+    Private Shared Sub SaveWithTitle(ed As SongEditor, title As String)
         ShowPanel(ed, "nodeTitles")
         TitleList(ed).Items.Add(title)
         ed.pnlTitles.Tag = "changed"
         Assert.IsEmpty(Dialogs(Sub() ed.btnSave.PerformClick()))
-        Return song
-    End Function
+        Assert.IsTrue(ed.IsDisposed)
+    End Sub
 
     ''' <summary>The song list showing all songs, with the song of this title selected.</summary>
     Private Shared Function SelectInList(title As String) As SelectSong
@@ -136,5 +163,51 @@ Public Class SongEditorJobsTests
         Assert.AreEqual({"Confirm delete", "Song deleted"}, Dialogs(Sub() List.startDeleteSong()).ToArray)
         Assert.AreEqual(0, Count("select count(*) from Songs where SongID = @SongID", added.SongID))
         Assert.AreEqual(0, Count("select count(*) from SongTitles where SongID = @SongID", added.SongID))
+    End Sub
+
+    <Test>
+    Public Sub SheetMusicPagesComeFromAnImageFileAndAPdf()
+        Dim png As String = Path.Combine(Path.GetTempPath(), "jobsC page one.png")
+        Using bmp As New Drawing.Bitmap(300, 400), g = Drawing.Graphics.FromImage(bmp)
+            g.Clear(Drawing.Color.White)
+            g.DrawLine(Drawing.Pens.Black, 20, 100, 280, 100)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim ed As SongEditor = NewSongEditor()
+        Dim song As Song = ed.maintSong
+        ShowPanel(ed, "nodeMusic")
+        Dim music As EditMusic2 = ed.pnlMusic
+        music.tcaMenu.SelectedTab = music.tpImage
+        Dialogs(Sub() music.btnImportImage.PerformClick(), png)
+        Assert.IsTrue(File.Exists(Path.Combine(GlobalVar.picFolder, "jobsC page one.png")))
+        music.tcaMenu.SelectedTab = music.tpPDF
+        Dialogs(Sub() music.tsOpen.PerformClick(), Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "SheetPages.pdf"))
+        Assert.AreEqual(2, music.lvPage.Items.Count)
+        music.tsbSelAllPages.PerformClick()
+        music.tsbAddSelPDF.PerformClick()
+        Dim until As Date = Date.Now.AddSeconds(30)
+        While music.ThumbnailEx1.ItemCount < 3 AndAlso Date.Now < until
+            Application.DoEvents()
+        End While
+        SaveWithTitle(ed, "Sheet Pages Test")
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Assert.AreEqual(1, stored.curDisplay)
+        Assert.AreEqual(3, Count("select count(*) from SongImages where SongID = @SongID", song.SongID))
+    End Sub
+
+    <Test>
+    Public Sub DuplicateIsSavedAsANewSongUnderItsOwnTitle()
+        Dim original As Song = AddSong("Duplicate Source Test", "D        A" & vbLf & "Rivers run to the sea")
+        SelectInList("Duplicate Source Test").CreateDuplicate()
+        Dim ed As SongEditor = Editor()
+        Assert.IsFalse(ed.mbEdit)
+        Dim copy As Song = ed.maintSong
+        SaveWithTitle(ed, "Duplicate Copy Test")
+        Assert.AreNotEqual(original.SongID, copy.SongID)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, copy.SongID)
+        Assert.AreEqual("Duplicate Copy Test", stored.Titles(1))
+        StringAssert.Contains("Rivers run to the sea", stored.Lyrics)
     End Sub
 End Class
