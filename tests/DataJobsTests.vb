@@ -137,6 +137,16 @@ Public Class DataJobsTests
         Return If(Directory.Exists(dir), Directory.GetFiles(dir, "PM5jubaldb.vdb5", SearchOption.AllDirectories).Length, 0)
     End Function
 
+    ''' <summary>The songs these tests add are deleted again, so they are not in the song list of later tests.</summary>
+    <TearDown>
+    Public Sub DeleteTheSongs()
+        For Each title In {"Folder Hymn", "Split First", "Split Second", "Backup Carol", "Exported Anthem", "Not In Library", "Other Edition Song", "Reported Psalm", "Pictured Hymn"}
+            While SongID(title) > 0
+                DeleteSong(SongID(title))
+            End While
+        Next
+    End Sub
+
     <Test>
     Public Sub FolderOfPdfsImportsOneSongPerFileWithAPagePerPdfPage()
         Dim dir = NewFolder()
