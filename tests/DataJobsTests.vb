@@ -333,4 +333,48 @@ Public Class DataJobsTests
         Assert.IsFalse(File.Exists(Path.Combine(GlobalVar.picFolder, "orphan_jobsE.png")))
         Assert.IsTrue(File.Exists(Path.Combine(GlobalVar.picFolder, pages(0))))
     End Sub
+    <Test>
+    Public Sub RestoreRefusesAFolderWithoutADatabaseAndTheDataFolderItself()
+        Dim before = SafetyCopies()
+        Dim size = New FileInfo(GlobalVar.dbConnections.curDBase).Length
+        Dim seen As New List(Of String)
+        Dim note = Function(fo As Form) As Boolean
+                       If fo.GetType.Name <> "MessageBoxForm" Then Return False
+                       seen.Add(fo.Text)
+                       fo.BeginInvoke(Sub() Buttons(fo).First(Function(b) b.Text = "OK").PerformClick())
+                       Return True
+                   End Function
+        For Each folder In {NewFolder(), GlobalVar.dbConnections.curDataPath}
+            Answer(Sub() JalriLin.My.MyProject.Forms.Restorenew.ShowDialog(), OnForm("Restorenew", Sub(fo) CType(fo, Restorenew).btnBackup.PerformClick()),
+                   Press("MessageBoxForm", "Yes"), Pick(folder), note, OnForm("Restorenew", Sub(fo) fo.Close()))
+        Next
+        CollectionAssert.AreEqual({"Invalid backup folder", "Cannot restore to self"}, seen)
+        Assert.AreEqual(before, SafetyCopies())
+        Assert.AreEqual(size, New FileInfo(GlobalVar.dbConnections.curDBase).Length)
+    End Sub
+
+    <Test>
+    Public Sub ImportSkipsASongThatIsNotNewerAndReplacesItWhenAskedTo()
+        Dim id = AddPdfSong("Exported Anthem", 1)
+        Dim package = Path.Combine(NewFolder(), "again.pmz5")
+        Using frm As New Export
+            frm.Show()
+            Answer(Sub() frm.btnExport.PerformClick(), Pick(package), Press("MessageBoxForm", "OK"))
+        End Using
+        For Each always In {False, True}
+            Dim imp As New ImportPMzip
+            Dim log As String = ""
+            Answer(Sub() imp.ShowDialog(), OnForm("ImportPMzip", Sub(fo)
+                                                                      imp.tbFile.Text = package
+                                                                      imp.rbAlways.Checked = always
+                                                                      imp.OK_Button.PerformClick()
+                                                                  End Sub))
+            Answer(Sub() GlobalVar.frmImp.ShowDialog(), OnForm("ProcessImport", Sub(fo)
+                                                                                    log = CType(fo, ProcessImport).rtbPM4.Text
+                                                                                    CType(fo, ProcessImport).btnAllSongs.PerformClick()
+                                                                                End Sub, Function(fo) CType(fo, ProcessImport).btnAllSongs.Visible))
+            StringAssert.Contains(If(always, "Duplicate found, song will be updated", "Duplicate song not newer, not imported: Exported Anthem"), log)
+            Assert.AreEqual(1, Rows("SELECT SongID FROM Songs WHERE DefaultTitle = @p0", "Exported Anthem").Count)
+        Next
+    End Sub
 End Class
