@@ -361,20 +361,26 @@ Public Class DataJobsTests
             frm.Show()
             Answer(Sub() frm.btnExport.PerformClick(), Pick(package), Press("MessageBoxForm", "OK"))
         End Using
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Using cmd As New VistaDBCommand("UPDATE Songs SET Notes = 'changed since' WHERE SongID = @id", con)
+                cmd.Parameters.AddWithValue("@id", id)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
         For Each always In {False, True}
             Dim imp As New ImportPMzip
-            Dim log As String = ""
             Answer(Sub() imp.ShowDialog(), OnForm("ImportPMzip", Sub(fo)
                                                                       imp.tbFile.Text = package
                                                                       imp.rbAlways.Checked = always
                                                                       imp.OK_Button.PerformClick()
                                                                   End Sub))
             Answer(Sub() GlobalVar.frmImp.ShowDialog(), OnForm("ProcessImport", Sub(fo)
-                                                                                    log = CType(fo, ProcessImport).rtbPM4.Text
                                                                                     CType(fo, ProcessImport).btnAllSongs.PerformClick()
                                                                                 End Sub, Function(fo) CType(fo, ProcessImport).btnAllSongs.Visible))
-            StringAssert.Contains(If(always, "Duplicate found, song will be updated", "Duplicate song not newer, not imported: Exported Anthem"), log)
-            Assert.AreEqual(1, Rows("SELECT SongID FROM Songs WHERE DefaultTitle = @p0", "Exported Anthem").Count)
+            Dim songs = Rows("SELECT Notes FROM Songs WHERE DefaultTitle = @p0", "Exported Anthem")
+            Assert.AreEqual(1, songs.Count)
+            Assert.AreEqual(If(always, "", "changed since"), songs(0)(0).ToString)
         Next
     End Sub
 End Class
