@@ -229,6 +229,31 @@ Public Class DataJobsTests
     End Sub
 
     <Test>
+    Public Sub ClosingTheMainWindowPacksWhenTheLastPackIsOverAMonthOld()
+        VistaDBConn.LastPackDate()
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Using cmd As New VistaDBCommand("UPDATE SYSTEM_MAINTENANCE SET LastPacked = @d", con)
+                cmd.Parameters.AddWithValue("@d", Date.Now.AddDays(-31))
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim before = SafetyCopies()
+        GlobalVar.CurrentUser.setpref = True
+        GlobalVar.CurrentUser.ShowStartMenu = False
+        Dim main As New MDIMain
+        main.Show()
+        Application.DoEvents()
+        Try
+            main.Close()
+        Finally
+            GlobalVar.gClosingDown = False
+        End Try
+        Assert.AreEqual(before + 1, SafetyCopies())
+        Assert.AreEqual(Date.Today, VistaDBConn.LastPackDate().Date)
+    End Sub
+
+    <Test>
     Public Sub ExportedLibraryImportsBackTheSongWithItsPages()
         Dim id = AddPdfSong("Exported Anthem", 2)
         AddPdfSong("Not In Library", 1)
