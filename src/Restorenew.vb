@@ -39,8 +39,9 @@ Public Class Restorenew
                     'and call Show, which displays a modeless dialog.
 
                 End With
-                ' Restoring from the live data folder would copy the database onto itself.
-                If pstr = dbConnections.curDataPath Then
+                ' Restoring from the live data folder would copy the database onto itself (and empty
+                ' it); the picker may give the folder with the other separator.
+                If pstr.Replace("\", "/") = dbConnections.curDataPath.Replace("\", "/") Then
                     MsgBox("This is the current location for VeldaRa data!", MsgBoxStyle.Exclamation, "Cannot restore to self")
                     Return
                 End If

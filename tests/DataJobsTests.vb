@@ -138,6 +138,14 @@ Public Class DataJobsTests
     End Function
 
     ''' <summary>The songs these tests add are deleted again, so they are not in the song list of later tests.</summary>
+    ''' <summary>Restore and pack name their copy of the database by the second; two in one second clash.</summary>
+    Private Shared Sub NextSecond()
+        Dim now = Date.Now.ToString("HH:mm:ss")
+        While Date.Now.ToString("HH:mm:ss") = now
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
     <TearDown>
     Public Sub DeleteTheSongs()
         For Each title In {"Folder Hymn", "Split First", "Split Second", "Backup Carol", "Exported Anthem", "Not In Library", "Other Edition Song", "Reported Psalm", "Pictured Hymn"}
@@ -203,6 +211,7 @@ Public Class DataJobsTests
 
         DeleteSong(id)
         Dim before = SafetyCopies()
+        NextSecond()
         For Each p In pages
             File.Delete(Path.Combine(GlobalVar.picFolder, p))
         Next
@@ -216,6 +225,7 @@ Public Class DataJobsTests
     <Test>
     Public Sub PackKeepsACopyOfTheDatabaseFirstAndReportsSuccess()
         Dim before = SafetyCopies()
+        NextSecond()
         Dim status As String = ""
         Using frm As New DatabaseMaint
             frm.Show()
@@ -244,8 +254,9 @@ Public Class DataJobsTests
         Dim main As New MDIMain
         main.Show()
         Application.DoEvents()
+        NextSecond()
         Try
-            main.Close()
+            Answer(Sub() main.Close())
         Finally
             GlobalVar.gClosingDown = False
         End Try
@@ -369,7 +380,7 @@ Public Class DataJobsTests
                        fo.BeginInvoke(Sub() Buttons(fo).First(Function(b) b.Text = "OK").PerformClick())
                        Return True
                    End Function
-        For Each folder In {NewFolder(), GlobalVar.dbConnections.curDataPath}
+        For Each folder In {NewFolder(), GlobalVar.dbConnections.curDataPath.Replace("\", "/")}
             Answer(Sub() JalriLin.My.MyProject.Forms.Restorenew.ShowDialog(), OnForm("Restorenew", Sub(fo) CType(fo, Restorenew).btnBackup.PerformClick()),
                    Press("MessageBoxForm", "Yes"), Pick(folder), note, OnForm("Restorenew", Sub(fo) fo.Close()))
         Next
