@@ -113,15 +113,6 @@ Public Class MainWindowJobsTests
         Return Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
     End Function
 
-    <OneTimeTearDown>
-    Public Sub CloseMainWindow()
-        For Each fo As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
-            fo.Hide()
-            fo.Dispose()
-        Next
-        Application.DoEvents()
-    End Sub
-
     <Test>
     Public Sub StartUpCopiesTheTemplateDatabaseAndSamples()
         Dim dataDir As String = Path.GetDirectoryName(GlobalVar.dbConnections.curDataPath & "\x")
@@ -140,7 +131,13 @@ Public Class MainWindowJobsTests
             frm.btnActivate.PerformClick()
             Assert.AreEqual("Please enter your Product Key!", frm.lblStatus.Text)
             frm.tbKey.Text = "ABCD-EFGH-IJKL-MNOP"
+            frm.tbName.Text = " "
+            frm.btnActivate.PerformClick()
+            Assert.AreEqual("Please enter your full name or organisation!", frm.lblStatus.Text)
             frm.tbName.Text = "Test Church"
+            frm.tbEmail.Text = "music@example"
+            frm.btnActivate.PerformClick()
+            Assert.AreEqual("Invalid email address!", frm.lblStatus.Text)
             frm.tbEmail.Text = "music@example.org"
             Assert.AreEqual({"infoMessage"}, Dialogs(Sub() frm.btnActivate.PerformClick()).ToArray)
             Assert.AreEqual("Incorrect Product Key - please re-enter", frm.lblStatus.Text)
