@@ -97,6 +97,51 @@ Public Class FullScreenJobsTests
         End Try
     End Sub
 
+    Private Shared Function pagePath(posn As Integer) As String
+        Using con As New VistaDB.Provider.VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim cmd As VistaDB.Provider.VistaDBCommand = con.CreateCommand()
+            cmd.CommandText = "select i.ImgPath from SongImages i join SongTitles t on t.SongID = i.SongID where t.Title = @t and i.Posn = @p"
+            cmd.Parameters.AddWithValue("@t", "Fs Two Pages")
+            cmd.Parameters.AddWithValue("@p", posn)
+            Return CStr(cmd.ExecuteScalar())
+        End Using
+    End Function
+
+    <Test>
+    Public Sub ALineBurntInBecomesPartOfThePageImage()
+        Dim before As String = pagePath(2)
+        Dim fs As FullScreenNew = openFullScreen()
+        Try
+            turn(fs, Keys.PageDown)
+            Dim v As GdPicture14.GdViewer = page(fs)
+            Dim mid As Point = v.PointToScreen(New Point(v.Width \ 2, v.Height \ 2))
+            tap(v, mid.X, mid.Y)
+            fs.tsbStraightline.PerformClick()
+            mouse(v, "Down", 100, 300)
+            mouse(v, "Move", 300, 450)
+            mouse(v, "Up", 300, 450)
+            Using answers As New DialogAnswerer
+                fs.tsBurnAnnot.PerformClick()
+                Assert.That(answers.Seen, Has.Some.Contains("burn"))
+            End Using
+            Assert.AreEqual(0, v.GetAnnotationCount())
+        Finally
+            fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))
+        End Try
+        Dim after As String = pagePath(2)
+        StringAssert.StartsWith("PM5_burnAnnot_", after)
+        Using a As New Bitmap(New MemoryStream(File.ReadAllBytes(Path.Combine(GlobalVar.picFolder, before)))), b As New Bitmap(New MemoryStream(File.ReadAllBytes(Path.Combine(GlobalVar.picFolder, after))))
+            Dim darker As Integer = 0
+            For y As Integer = 0 To a.Height - 1 Step 2
+                For x As Integer = 0 To a.Width - 1 Step 2
+                    If b.GetPixel(x, y).GetBrightness() < a.GetPixel(x, y).GetBrightness() - 0.3 Then darker += 1
+                Next
+            Next
+            Assert.Greater(darker, 50, "the line is drawn into the page")
+        End Using
+    End Sub
+
     <Test>
     Public Sub TheAKeyPlaysAndPausesTheSongsAudioBesideThePlaylist()
         Dim fs As FullScreenNew = openFullScreen("Fs Audio Song")
