@@ -27,8 +27,7 @@ Partial Class Annotate_tip
         '
         Me.lblTip.Location = New System.Drawing.Point(12, 12)
         Me.lblTip.Size = New System.Drawing.Size(396, 100)
-        Me.lblTip.Text = "Full screen opens in annotation mode. Pick a tool on the annotation tool bar and draw on the page. Save keeps the annotations with the page
-        Me.lblTip.Cancel leaves the page as it was."
+        Me.lblTip.Text = "In full screen, tap the middle of a page to annotate it. Pick a tool on the annotation tool bar and draw on the page. Save keeps the annotations with the page. Cancel leaves the page as it was."
         Me.lblTip.Name = "lblTip"
         '
         'chkDontShow
