@@ -137,6 +137,16 @@ Public Class DataJobsTests
         Return If(Directory.Exists(dir), Directory.GetFiles(dir, "PM5jubaldb.vdb5", SearchOption.AllDirectories).Length, 0)
     End Function
 
+    ''' <summary>The songs these tests add are deleted again, so they are not in the song list of later tests.</summary>
+    <TearDown>
+    Public Sub DeleteTheSongs()
+        For Each title In {"Folder Hymn", "Split First", "Split Second", "Backup Carol", "Exported Anthem", "Not In Library", "Other Edition Song", "Reported Psalm", "Pictured Hymn"}
+            While SongID(title) > 0
+                DeleteSong(SongID(title))
+            End While
+        Next
+    End Sub
+
     <Test>
     Public Sub FolderOfPdfsImportsOneSongPerFileWithAPagePerPdfPage()
         Dim dir = NewFolder()
@@ -216,6 +226,31 @@ Public Class DataJobsTests
         Assert.AreEqual("Packing completed", status)
         Assert.IsTrue(GlobalVar.gbPacked)
         Assert.AreEqual(before + 1, SafetyCopies())
+    End Sub
+
+    <Test>
+    Public Sub ClosingTheMainWindowPacksWhenTheLastPackIsOverAMonthOld()
+        VistaDBConn.LastPackDate()
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Using cmd As New VistaDBCommand("UPDATE SYSTEM_MAINTENANCE SET LastPacked = @d", con)
+                cmd.Parameters.AddWithValue("@d", Date.Now.AddDays(-31))
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim before = SafetyCopies()
+        GlobalVar.CurrentUser.setpref = True
+        GlobalVar.CurrentUser.ShowStartMenu = False
+        Dim main As New MDIMain
+        main.Show()
+        Application.DoEvents()
+        Try
+            main.Close()
+        Finally
+            GlobalVar.gClosingDown = False
+        End Try
+        Assert.AreEqual(before + 1, SafetyCopies())
+        Assert.AreEqual(Date.Today, VistaDBConn.LastPackDate().Date)
     End Sub
 
     <Test>
@@ -322,5 +357,55 @@ Public Class DataJobsTests
         End Using
         Assert.IsFalse(File.Exists(Path.Combine(GlobalVar.picFolder, "orphan_jobsE.png")))
         Assert.IsTrue(File.Exists(Path.Combine(GlobalVar.picFolder, pages(0))))
+    End Sub
+    <Test>
+    Public Sub RestoreRefusesAFolderWithoutADatabaseAndTheDataFolderItself()
+        Dim before = SafetyCopies()
+        Dim size = New FileInfo(GlobalVar.dbConnections.curDBase).Length
+        Dim seen As New List(Of String)
+        Dim note = Function(fo As Form) As Boolean
+                       If fo.GetType.Name <> "MessageBoxForm" Then Return False
+                       seen.Add(fo.Text)
+                       fo.BeginInvoke(Sub() Buttons(fo).First(Function(b) b.Text = "OK").PerformClick())
+                       Return True
+                   End Function
+        For Each folder In {NewFolder(), GlobalVar.dbConnections.curDataPath}
+            Answer(Sub() JalriLin.My.MyProject.Forms.Restorenew.ShowDialog(), OnForm("Restorenew", Sub(fo) CType(fo, Restorenew).btnBackup.PerformClick()),
+                   Press("MessageBoxForm", "Yes"), Pick(folder), note, OnForm("Restorenew", Sub(fo) fo.Close()))
+        Next
+        CollectionAssert.AreEqual({"Invalid backup folder", "Cannot restore to self"}, seen)
+        Assert.AreEqual(before, SafetyCopies())
+        Assert.AreEqual(size, New FileInfo(GlobalVar.dbConnections.curDBase).Length)
+    End Sub
+
+    <Test>
+    Public Sub ImportSkipsASongThatIsNotNewerAndReplacesItWhenAskedTo()
+        Dim id = AddPdfSong("Exported Anthem", 1)
+        Dim package = Path.Combine(NewFolder(), "again.pmz5")
+        Using frm As New Export
+            frm.Show()
+            Answer(Sub() frm.btnExport.PerformClick(), Pick(package), Press("MessageBoxForm", "OK"))
+        End Using
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Using cmd As New VistaDBCommand("UPDATE Songs SET Notes = 'changed since' WHERE SongID = @id", con)
+                cmd.Parameters.AddWithValue("@id", id)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        For Each always In {False, True}
+            Dim imp As New ImportPMzip
+            Answer(Sub() imp.ShowDialog(), OnForm("ImportPMzip", Sub(fo)
+                                                                      imp.tbFile.Text = package
+                                                                      imp.rbAlways.Checked = always
+                                                                      imp.OK_Button.PerformClick()
+                                                                  End Sub))
+            Answer(Sub() GlobalVar.frmImp.ShowDialog(), OnForm("ProcessImport", Sub(fo)
+                                                                                    CType(fo, ProcessImport).btnAllSongs.PerformClick()
+                                                                                End Sub, Function(fo) CType(fo, ProcessImport).btnAllSongs.Visible))
+            Dim songs = Rows("SELECT Notes FROM Songs WHERE DefaultTitle = @p0", "Exported Anthem")
+            Assert.AreEqual(1, songs.Count)
+            Assert.AreEqual(If(always, "", "changed since"), songs(0)(0).ToString)
+        Next
     End Sub
 End Class

@@ -1,0 +1,213 @@
+' Jobs 17-27: adding, editing, duplicating and deleting songs in the song editor (SongEditor and its panels),
+' libraries and web links; and the database template the start-up steps copy (issues 3 and 4).
+Imports System.Windows.Forms
+Imports VistaDB.Provider
+
+<TestFixture>
+Public Class SongEditorJobsTests
+    Private Shared ReadOnly Property Main As MDIMain
+        Get
+            Return JalriLin.My.MyProject.Forms.MDIMain
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property List As SelectSong
+        Get
+            Return JalriLin.My.MyProject.Forms.SelectSong
+        End Get
+    End Property
+
+    ''' <summary>Runs act while a timer answers each modal dialog that opens: a file dialog with the file given, else
+    ''' Yes where offered, else it closes.</summary>
+    Private Shared Function Dialogs(act As Action, Optional file As String = "") As List(Of String)
+        Dim seen As New List(Of String)
+        Dim t As New Timer With {.Interval = 150}
+        AddHandler t.Tick, Sub()
+                               For Each fo As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If fo.Modal AndAlso fo.Visible Then
+                                       seen.Add(If(fo.Name = "", fo.Text, fo.Name))
+                                       Dim name = AllControls(fo).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                       If file <> "" AndAlso name IsNot Nothing Then
+                                           name.Text = file
+                                           AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                           Continue For
+                                       End If
+                                       Dim yes = fo.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+                                       If yes IsNot Nothing Then yes.PerformClick() Else fo.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+            Application.DoEvents()
+        Finally
+            t.Stop()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Function AllControls(c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each x As Control In c.Controls
+            l.Add(x) : l.AddRange(AllControls(x))
+        Next
+        Return l
+    End Function
+
+    Private Shared Function Editor() As SongEditor
+        Application.DoEvents()
+        Return Application.OpenForms.OfType(Of SongEditor).Last()
+    End Function
+
+    Private Shared Sub ShowPanel(ed As SongEditor, node As String)
+        For Each n As TreeNode In ed.tvSelect.Nodes
+            If n.Name = node Then ed.tvSelect.SelectedNode = n
+            For Each c As TreeNode In n.Nodes
+                If c.Name = node Then ed.tvSelect.SelectedNode = c
+            Next
+        Next
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function TitleList(ed As SongEditor) As ListBox
+        Return CType(ed.pnlTitles.Controls.Find("lbItems", True)(0), ListBox)
+    End Function
+
+    ''' <summary>File ▸ New song in the main window, a chord sheet and a title typed in, then Save.</summary>
+    Private Shared Function AddSong(title As String, chords As String, Optional fill As Action(Of SongEditor) = Nothing) As Song
+        Dim ed As SongEditor = NewSongEditor()
+        Dim song As Song = ed.maintSong
+        If chords <> "" Then
+            ShowPanel(ed, "nodeChords")
+            ed.pnlChords.rtbSong.Text = chords
+        End If
+        If fill IsNot Nothing Then fill(ed)
+        SaveWithTitle(ed, title)
+        Return song
+    End Function
+
+    Private Shared Function NewSongEditor() As SongEditor
+        GlobalVar.CurrentUser.setpref = True
+        GlobalVar.CurrentUser.ShowStartMenu = False
+        If Not Main.Visible Then Main.Show()
+        Main.NewToolStripMenuItem.PerformClick()
+        Return Editor()
+    End Function
+
+    Private Shared Sub SaveWithTitle(ed As SongEditor, title As String)
+        ShowPanel(ed, "nodeTitles")
+        TitleList(ed).Items.Add(title)
+        ed.pnlTitles.Tag = "changed"
+        Assert.IsEmpty(Dialogs(Sub() ed.btnSave.PerformClick()))
+        Assert.IsTrue(ed.IsDisposed)
+    End Sub
+
+    ''' <summary>The song list showing all songs, with the song of this title selected.</summary>
+    Private Shared Function SelectInList(title As String) As SelectSong
+        Main.DisplayAllTitles()
+        Main.tsbRefresh.PerformClick()
+        List.lbTitles.SelectedIndex = List.lbTitles.FindStringExact(title)
+        Application.DoEvents()
+        Return List
+    End Function
+
+    Private Shared Function Count(sql As String, id As Integer) As Integer
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim cmd As VistaDBCommand = con.CreateCommand()
+            cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@SongID", id)
+            Return CInt(cmd.ExecuteScalar())
+        End Using
+    End Function
+
+    Private Shared Function Png() As Byte()
+        Using bmp As New Drawing.Bitmap(16, 16), ms As New MemoryStream
+            bmp.Save(ms, Drawing.Imaging.ImageFormat.Png)
+            Return ms.ToArray()
+        End Using
+    End Function
+
+    <Test>
+    Public Sub TemplateIsAcceptedAndItsProceduresRun()
+        Assert.IsFalse(GlobalVar.gDBnotfound)
+        Assert.IsTrue(GlobalVar.dbConnections.CreateColumns(GlobalVar.CurrentUser.userGUID))
+        Assert.Greater(GlobalVar.CurrentUser.userID, 0)
+        Dim icon As New LinkIcon With {.DefaultName = "Template check", .DefaultURL = "https://example.org/", .iconGUID = Guid.NewGuid.ToString, .gj = Png()}
+        Assert.IsTrue(icon.spLinkIconUpdated("insert"))
+        Assert.Greater(icon.iconID, 0)
+    End Sub
+
+    <Test>
+    Public Sub NewSongIsSavedReadBackEditedAndDeleted()
+        Dim added As Song = AddSong("Dawn Chorus Test", "C        G" & vbLf & "Dawn is breaking" & vbLf & "Am       F" & vbLf & "over the hills")
+        Assert.Greater(added.SongID, 0)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, added.SongID)
+        Assert.AreEqual("Dawn Chorus Test", stored.Titles(1))
+        Assert.AreEqual("Dawn Chorus Test", stored.FirstLine)
+        StringAssert.Contains("Dawn is breaking", stored.Lyrics)
+
+        SelectInList("Dawn Chorus Test").EditSong()
+        Dim ed As SongEditor = Editor()
+        Assert.IsTrue(ed.mbEdit)
+        ShowPanel(ed, "nodeCopy")
+        ed.pnlTitles.tbcopyright.Text = "Test Music 2026"
+        Assert.IsEmpty(Dialogs(Sub() ed.btnSave.PerformClick()))
+        stored = New Song
+        VistaDBConn.setThisSong(stored, added.SongID)
+        Assert.AreEqual("Test Music 2026", stored.CopyInfo)
+
+        SelectInList("Dawn Chorus Test")
+        Assert.AreEqual({"Confirm delete", "Song deleted"}, Dialogs(Sub() List.startDeleteSong()).ToArray)
+        Assert.AreEqual(0, Count("select count(*) from Songs where SongID = @SongID", added.SongID))
+        Assert.AreEqual(0, Count("select count(*) from SongTitles where SongID = @SongID", added.SongID))
+    End Sub
+
+    <Test>
+    Public Sub SheetMusicPagesComeFromAnImageFileAndAPdf()
+        Dim png As String = Path.Combine(Path.GetTempPath(), "jobsC page one.png")
+        Using bmp As New Drawing.Bitmap(300, 400), g = Drawing.Graphics.FromImage(bmp)
+            g.Clear(Drawing.Color.White)
+            g.DrawLine(Drawing.Pens.Black, 20, 100, 280, 100)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim ed As SongEditor = NewSongEditor()
+        Dim song As Song = ed.maintSong
+        ShowPanel(ed, "nodeMusic")
+        Dim music As EditMusic2 = ed.pnlMusic
+        music.tcaMenu.SelectedTab = music.tpImage
+        Dialogs(Sub() music.btnImportImage.PerformClick(), png)
+        Assert.IsTrue(File.Exists(Path.Combine(GlobalVar.picFolder, "jobsC page one.png")))
+        music.tcaMenu.SelectedTab = music.tpPDF
+        Dialogs(Sub() music.tsOpen.PerformClick(), Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "SheetPages.pdf"))
+        Assert.AreEqual(2, music.lvPage.Items.Count)
+        music.tsbSelAllPages.PerformClick()
+        music.tsbAddSelPDF.PerformClick()
+        Dim until As Date = Date.Now.AddSeconds(30)
+        While music.ThumbnailEx1.ItemCount < 3 AndAlso Date.Now < until
+            Application.DoEvents()
+        End While
+        SaveWithTitle(ed, "Sheet Pages Test")
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Assert.AreEqual(1, stored.curDisplay)
+        Assert.AreEqual(3, Count("select count(*) from SongImages where SongID = @SongID", song.SongID))
+    End Sub
+
+    <Test>
+    Public Sub DuplicateIsSavedAsANewSongUnderItsOwnTitle()
+        Dim original As Song = AddSong("Duplicate Source Test", "D        A" & vbLf & "Rivers run to the sea")
+        SelectInList("Duplicate Source Test").CreateDuplicate()
+        Dim ed As SongEditor = Editor()
+        Assert.IsFalse(ed.mbEdit)
+        Dim copy As Song = ed.maintSong
+        SaveWithTitle(ed, "Duplicate Copy Test")
+        Assert.AreNotEqual(original.SongID, copy.SongID)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, copy.SongID)
+        Assert.AreEqual("Duplicate Copy Test", stored.Titles(1))
+        StringAssert.Contains("Rivers run to the sea", stored.Lyrics)
+    End Sub
+End Class
