@@ -19,13 +19,20 @@ Public Class SongEditorJobsTests
 
     ''' <summary>Runs act while a timer answers each modal dialog that opens: a file dialog with the file given, else
     ''' Yes where offered, else it closes.</summary>
-    Private Shared Function Dialogs(act As Action, Optional file As String = "") As List(Of String)
+    Private Shared Function Dialogs(act As Action, Optional file As String = "", Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, Sub()
                                For Each fo As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If fo.Modal AndAlso fo.Visible Then
+                                       If fo.Tag Is "answered" Then Continue For
                                        seen.Add(If(fo.Name = "", fo.Text, fo.Name))
+                                       If answer IsNot Nothing Then
+                                           fo.Tag = "answered"
+                                           Dim this As Form = fo
+                                           fo.BeginInvoke(Sub() answer(this))
+                                           Continue For
+                                       End If
                                        Dim name = AllControls(fo).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                                        If file <> "" AndAlso name IsNot Nothing Then
                                            name.Text = file
@@ -74,7 +81,7 @@ Public Class SongEditorJobsTests
         Return CType(ed.pnlTitles.Controls.Find("lbItems", True)(0), ListBox)
     End Function
 
-    ''' <summary>File ▸ New song in the main window, a chord sheet and a title typed in, then Save.</summary>
+    ''' <summary>New song from the main window (OpenSongEditor, as File ▸ New does), a chord sheet and a title typed in, then Save.</summary>
     Private Shared Function AddSong(title As String, chords As String, Optional fill As Action(Of SongEditor) = Nothing) As Song
         Dim ed As SongEditor = NewSongEditor()
         Dim song As Song = ed.maintSong
@@ -91,7 +98,7 @@ Public Class SongEditorJobsTests
         GlobalVar.CurrentUser.setpref = True
         GlobalVar.CurrentUser.ShowStartMenu = False
         If Not Main.Visible Then Main.Show()
-        Main.NewToolStripMenuItem.PerformClick()
+        Main.OpenSongEditor()
         Return Editor()
     End Function
 
@@ -209,5 +216,33 @@ Public Class SongEditorJobsTests
         VistaDBConn.setThisSong(stored, copy.SongID)
         Assert.AreEqual("Duplicate Copy Test", stored.Titles(1))
         StringAssert.Contains("Rivers run to the sea", stored.Lyrics)
+    End Sub
+
+    <Test>
+    Public Sub SongJoinsANewLibraryAndLeavesIt()
+        Dim song As Song = AddSong("Library Member Test", "E        B" & vbLf & "Evening falls")
+        Dim inLibrary = Function() Count("select count(*) from SongBook where SongID = @SongID and BookName = 'Evening Hymns Test'", song.SongID)
+        Dim seen = Dialogs(Sub() SelectInList("Library Member Test").AddToLibraryToolStripMenuItem.PerformClick(), answer:=
+            Sub(fo)
+                If TypeOf fo Is NewLibrary Then
+                    Dim dlg = CType(fo, NewLibrary)
+                    If dlg.lbLibraries.FindStringExact("Evening Hymns Test") < 0 Then
+                        GetType(NewLibrary).GetMethod("llAddAuthor_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg, {dlg.llAddAuthor, New LinkLabelLinkClickedEventArgs(dlg.llAddAuthor.Links(0))})
+                    End If
+                    dlg.lbLibraries.SelectedIndex = dlg.lbLibraries.FindStringExact("Evening Hymns Test")
+                    dlg.OK_Button.PerformClick()
+                Else
+                    AllControls(fo).OfType(Of TextBox).First().Text = "Evening Hymns Test"
+                    AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                End If
+            End Sub)
+        Assert.AreEqual({"NewLibrary", "Create Library"}, seen.ToArray)
+        Assert.AreEqual(1, inLibrary())
+        Main.ClickHandler(New ToolStripButton("Evening Hymns Test"), EventArgs.Empty)
+        Assert.AreEqual({"Library Member Test"}, List.lbTitles.Items.Cast(Of Object).Select(Function(o) List.lbTitles.GetItemText(o)).ToArray)
+        List.lbTitles.SelectedIndex = 0
+        Assert.AreEqual({"Confirm remove"}, Dialogs(Sub() List.RemoveFromLibraryToolStripMenuItem.PerformClick()).ToArray)
+        Assert.AreEqual(0, inLibrary())
+        Main.ClickHandler(New ToolStripButton(LanguageStrings.getLangString("All Songs")), EventArgs.Empty)
     End Sub
 End Class
