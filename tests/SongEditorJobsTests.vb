@@ -245,4 +245,37 @@ Public Class SongEditorJobsTests
         Assert.AreEqual(0, inLibrary())
         Main.ClickHandler(New ToolStripButton(LanguageStrings.getLangString("All Songs")), EventArgs.Empty)
     End Sub
+
+    <Test>
+    Public Sub NewLinkIconIsAssignedToASongAsAWebLink()
+        Dim png As String = Path.Combine(Path.GetTempPath(), "jobsC link icon.png")
+        Using bmp As New Drawing.Bitmap(64, 64), g = Drawing.Graphics.FromImage(bmp)
+            g.Clear(Drawing.Color.SteelBlue)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim song As Song = AddSong("Web Link Test", "F        C" & vbLf & "Bells are ringing")
+        Dim answer As Action(Of Form) =
+            Sub(fo)
+                If TypeOf fo Is ManageLinkIcons Then
+                    Dim dlg = CType(fo, ManageLinkIcons)
+                    dlg.tsbNew.PerformClick()
+                    dlg.tbName.Text = "Rehearsal Track Test"
+                    dlg.tbURL.Text = "https://example.org/rehearsal"
+                    dlg.tsbSave.PerformClick()
+                    dlg.Close()
+                ElseIf TypeOf fo Is assignLinkIcons Then
+                    Dim dlg = CType(fo, assignLinkIcons)
+                    Dim item As ListViewItem = dlg.lvIcons.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Rehearsal Track Test")
+                    item.Selected = True : item.Selected = False : item.Selected = True
+                    dlg.tsbAssign.PerformClick()
+                Else
+                    AllControls(fo).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = png
+                    AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                End If
+            End Sub
+        Assert.AreEqual({"ManageLinkIcons", "Open"}, Dialogs(Sub() Main.tsmManageLinkIcons.PerformClick(), answer:=answer).ToArray)
+        Assert.AreEqual({"assignLinkIcons"}, Dialogs(Sub() SelectInList("Web Link Test").AddWebLinkToolStripMenuItem.PerformClick(), answer:=answer).ToArray)
+        Assert.AreEqual(1, Count("select count(*) from SongLinks where SongID = @SongID and LinkURL = 'https://example.org/rehearsal'", song.SongID))
+        Assert.AreEqual(1, List.flLinks.Controls.Count)
+    End Sub
 End Class
