@@ -278,4 +278,31 @@ Public Class SongEditorJobsTests
         Assert.AreEqual(1, Count("select count(*) from SongLinks where SongID = @SongID and LinkURL = 'https://example.org/rehearsal'", song.SongID))
         Assert.AreEqual(1, List.flLinks.Controls.Count)
     End Sub
+
+    <Test>
+    Public Sub NewAuthorAndTempoAreSavedWithTheSong()
+        Dim song As Song = AddSong("Author Tempo Test", "G        D" & vbLf & "Wind across the water", Sub(ed)
+            ShowPanel(ed, "nodeAuthors")
+            Dim seen = Dialogs(Sub() ed.pnlAuthors.AddToList(), answer:=
+                Sub(fo)
+                    If TypeOf fo Is NewAuthor Then
+                        Dim dlg = CType(fo, NewAuthor)
+                        GetType(NewAuthor).GetMethod("llAddAuthor_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg, {dlg.llAddAuthor, New LinkLabelLinkClickedEventArgs(dlg.llAddAuthor.Links(0))})
+                        dlg.btnOK.PerformClick()
+                    Else
+                        Dim add = CType(fo, AddAuthor)
+                        add.txtFname.Text = "Ada"
+                        add.txtSname.Text = "Songwright"
+                        add.OK_Button.PerformClick()
+                    End If
+                End Sub)
+            Assert.AreEqual({"NewAuthor", "AddAuthor"}, seen.ToArray)
+            ed.pnlDetails.nTempo.Value = 132
+        End Sub)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Assert.AreEqual(132, stored.Tempo)
+        Assert.AreEqual(1, stored.mySongAuthors.Count)
+        StringAssert.Contains("Songwright", stored.mySongAuthors(0).AuthorName)
+    End Sub
 End Class
