@@ -305,4 +305,43 @@ Public Class SongEditorJobsTests
         Assert.AreEqual(1, stored.mySongAuthors.Count)
         StringAssert.Contains("Songwright", stored.mySongAuthors(0).AuthorName)
     End Sub
+
+    <Test>
+    Public Sub ChordSheetTransposedInTheEditorIsSavedInTheNewKey()
+        Dim song As Song = AddSong("Transposed Sheet Test", "C        G" & vbLf & "Lanterns in the harbour" & vbLf & "Am       F" & vbLf & "guide the boats",
+            Sub(ed) ed.pnlChords.cbaChgKey.SelectedIndex += 2)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Dim sheet As New RichTextBox With {.Rtf = stored.SongFile}
+        Assert.AreEqual({"A#       F", "Lanterns in the harbour", "Gm       D#", "guide the boats"}, sheet.Lines.Where(Function(l) l <> "").ToArray)
+    End Sub
+
+    <Test>
+    Public Sub LyricsAreTakenFromTheChordSheetWithoutItsChordLines()
+        Dim song As Song = AddSong("Lyrics Panel Test", "D        A" & vbLf & "Stars above the meadow" & vbLf & "Bm       G" & vbLf & "shining on the hay",
+            Sub(ed)
+                ShowPanel(ed, "nodeLyrics")
+                ed.pnlLyrics.tsbChords.PerformClick()
+                Assert.AreEqual({"Stars above the meadow", "shining on the hay"}, ed.pnlLyrics.rtbLyrics.Lines.Where(Function(l) l <> "").ToArray)
+                ed.pnlLyrics.Tag = "changed"
+            End Sub)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Assert.AreEqual({"Stars above the meadow", "shining on the hay"}, stored.Lyrics.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
+    <Test>
+    Public Sub PreviewShowsTheChordSheetBeingEdited()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        ed.pnlChords.rtbSong.Text = "E        B" & vbLf & "Snow on the mountain"
+        ed.Button1.PerformClick()
+        Application.DoEvents()
+        Dim preview As EditorFullScreen = Application.OpenForms.OfType(Of EditorFullScreen).Single()
+        Assert.IsTrue(preview.Visible)
+        preview.Close()
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
 End Class
