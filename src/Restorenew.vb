@@ -39,8 +39,9 @@ Public Class Restorenew
                     'and call Show, which displays a modeless dialog.
 
                 End With
-                ' Restoring from the live data folder would copy the database onto itself.
-                If pstr = dbConnections.curDataPath Then
+                ' Restoring from the live data folder would copy the database onto itself (and empty
+                ' it); the picker may give the folder with the other separator.
+                If pstr.Replace("\", "/") = dbConnections.curDataPath.Replace("\", "/") Then
                     MsgBox("This is the current location for VeldaRa data!", MsgBoxStyle.Exclamation, "Cannot restore to self")
                     Return
                 End If
@@ -67,9 +68,8 @@ Public Class Restorenew
                 Dim destFile As String = BackToolFolder & "\" & _
                     "PM5Backup" & Format(System.DateTime.Today, "dd_MM_yyyy") & " " & _
                     Replace(TimeString, ":", "_")
-                ' AllDialogs shows the shell progress dialog. Cancelling it throws, which leads to
-                ' the continue-anyway prompt below.
-                My.Computer.FileSystem.CopyFile(dbConnections.curDBase, destFile & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+                ' A failed copy leads to the continue-anyway prompt below.
+                My.Computer.FileSystem.CopyFile(dbConnections.curDBase, destFile & "\PM5jubaldb.vdb5")
             Catch ex As Exception
                 setStatusStrip()
                 ' Yes continues the restore with no safety copy of the current database.
