@@ -19,13 +19,20 @@ Public Class SongEditorJobsTests
 
     ''' <summary>Runs act while a timer answers each modal dialog that opens: a file dialog with the file given, else
     ''' Yes where offered, else it closes.</summary>
-    Private Shared Function Dialogs(act As Action, Optional file As String = "") As List(Of String)
+    Private Shared Function Dialogs(act As Action, Optional file As String = "", Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, Sub()
                                For Each fo As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If fo.Modal AndAlso fo.Visible Then
+                                       If fo.Tag Is "answered" Then Continue For
                                        seen.Add(If(fo.Name = "", fo.Text, fo.Name))
+                                       If answer IsNot Nothing Then
+                                           fo.Tag = "answered"
+                                           Dim this As Form = fo
+                                           fo.BeginInvoke(Sub() answer(this))
+                                           Continue For
+                                       End If
                                        Dim name = AllControls(fo).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                                        If file <> "" AndAlso name IsNot Nothing Then
                                            name.Text = file
@@ -74,7 +81,7 @@ Public Class SongEditorJobsTests
         Return CType(ed.pnlTitles.Controls.Find("lbItems", True)(0), ListBox)
     End Function
 
-    ''' <summary>File ▸ New song in the main window, a chord sheet and a title typed in, then Save.</summary>
+    ''' <summary>New song from the main window (OpenSongEditor, as File ▸ New does), a chord sheet and a title typed in, then Save.</summary>
     Private Shared Function AddSong(title As String, chords As String, Optional fill As Action(Of SongEditor) = Nothing) As Song
         Dim ed As SongEditor = NewSongEditor()
         Dim song As Song = ed.maintSong
@@ -91,7 +98,7 @@ Public Class SongEditorJobsTests
         GlobalVar.CurrentUser.setpref = True
         GlobalVar.CurrentUser.ShowStartMenu = False
         If Not Main.Visible Then Main.Show()
-        Main.NewToolStripMenuItem.PerformClick()
+        Main.OpenSongEditor()
         Return Editor()
     End Function
 
@@ -209,5 +216,132 @@ Public Class SongEditorJobsTests
         VistaDBConn.setThisSong(stored, copy.SongID)
         Assert.AreEqual("Duplicate Copy Test", stored.Titles(1))
         StringAssert.Contains("Rivers run to the sea", stored.Lyrics)
+    End Sub
+
+    <Test>
+    Public Sub SongJoinsANewLibraryAndLeavesIt()
+        Dim song As Song = AddSong("Library Member Test", "E        B" & vbLf & "Evening falls")
+        Dim inLibrary = Function() Count("select count(*) from SongBook where SongID = @SongID and BookName = 'Evening Hymns Test'", song.SongID)
+        Dim seen = Dialogs(Sub() SelectInList("Library Member Test").AddToLibraryToolStripMenuItem.PerformClick(), answer:=
+            Sub(fo)
+                If TypeOf fo Is NewLibrary Then
+                    Dim dlg = CType(fo, NewLibrary)
+                    If dlg.lbLibraries.FindStringExact("Evening Hymns Test") < 0 Then
+                        GetType(NewLibrary).GetMethod("llAddAuthor_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg, {dlg.llAddAuthor, New LinkLabelLinkClickedEventArgs(dlg.llAddAuthor.Links(0))})
+                    End If
+                    dlg.lbLibraries.SelectedIndex = dlg.lbLibraries.FindStringExact("Evening Hymns Test")
+                    dlg.OK_Button.PerformClick()
+                Else
+                    AllControls(fo).OfType(Of TextBox).First().Text = "Evening Hymns Test"
+                    AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                End If
+            End Sub)
+        Assert.AreEqual({"NewLibrary", "Create Library"}, seen.ToArray)
+        Assert.AreEqual(1, inLibrary())
+        Main.ClickHandler(New ToolStripButton("Evening Hymns Test"), EventArgs.Empty)
+        Assert.AreEqual({"Library Member Test"}, List.lbTitles.Items.Cast(Of Object).Select(Function(o) List.lbTitles.GetItemText(o)).ToArray)
+        List.lbTitles.SelectedIndex = 0
+        Assert.AreEqual({"Confirm remove"}, Dialogs(Sub() List.RemoveFromLibraryToolStripMenuItem.PerformClick()).ToArray)
+        Assert.AreEqual(0, inLibrary())
+        Main.ClickHandler(New ToolStripButton(LanguageStrings.getLangString("All Songs")), EventArgs.Empty)
+    End Sub
+
+    <Test>
+    Public Sub NewLinkIconIsAssignedToASongAsAWebLink()
+        Dim png As String = Path.Combine(Path.GetTempPath(), "jobsC link icon.png")
+        Using bmp As New Drawing.Bitmap(64, 64), g = Drawing.Graphics.FromImage(bmp)
+            g.Clear(Drawing.Color.SteelBlue)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim song As Song = AddSong("Web Link Test", "F        C" & vbLf & "Bells are ringing")
+        Dim answer As Action(Of Form) =
+            Sub(fo)
+                If TypeOf fo Is ManageLinkIcons Then
+                    Dim dlg = CType(fo, ManageLinkIcons)
+                    dlg.tsbNew.PerformClick()
+                    dlg.tbName.Text = "Rehearsal Track Test"
+                    dlg.tbURL.Text = "https://example.org/rehearsal"
+                    dlg.tsbSave.PerformClick()
+                    dlg.Close()
+                ElseIf TypeOf fo Is assignLinkIcons Then
+                    Dim dlg = CType(fo, assignLinkIcons)
+                    Dim item As ListViewItem = dlg.lvIcons.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Rehearsal Track Test")
+                    item.Selected = True : item.Selected = False : item.Selected = True
+                    dlg.tsbAssign.PerformClick()
+                Else
+                    AllControls(fo).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = png
+                    AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                End If
+            End Sub
+        Assert.AreEqual({"ManageLinkIcons", "Open"}, Dialogs(Sub() Main.tsmManageLinkIcons.PerformClick(), answer:=answer).ToArray)
+        Assert.AreEqual({"assignLinkIcons"}, Dialogs(Sub() SelectInList("Web Link Test").AddWebLinkToolStripMenuItem.PerformClick(), answer:=answer).ToArray)
+        Assert.AreEqual(1, Count("select count(*) from SongLinks where SongID = @SongID and LinkURL = 'https://example.org/rehearsal'", song.SongID))
+        Assert.AreEqual(1, List.flLinks.Controls.Count)
+    End Sub
+
+    <Test>
+    Public Sub NewAuthorAndTempoAreSavedWithTheSong()
+        Dim song As Song = AddSong("Author Tempo Test", "G        D" & vbLf & "Wind across the water", Sub(ed)
+            ShowPanel(ed, "nodeAuthors")
+            Dim seen = Dialogs(Sub() ed.pnlAuthors.AddToList(), answer:=
+                Sub(fo)
+                    If TypeOf fo Is NewAuthor Then
+                        Dim dlg = CType(fo, NewAuthor)
+                        GetType(NewAuthor).GetMethod("llAddAuthor_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg, {dlg.llAddAuthor, New LinkLabelLinkClickedEventArgs(dlg.llAddAuthor.Links(0))})
+                        dlg.btnOK.PerformClick()
+                    Else
+                        Dim add = CType(fo, AddAuthor)
+                        add.txtFname.Text = "Ada"
+                        add.txtSname.Text = "Songwright"
+                        add.OK_Button.PerformClick()
+                    End If
+                End Sub)
+            Assert.AreEqual({"NewAuthor", "AddAuthor"}, seen.ToArray)
+            ed.pnlDetails.nTempo.Value = 132
+        End Sub)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Assert.AreEqual(132, stored.Tempo)
+        Assert.AreEqual(1, stored.mySongAuthors.Count)
+        StringAssert.Contains("Songwright", stored.mySongAuthors(0).AuthorName)
+    End Sub
+
+    <Test>
+    Public Sub ChordSheetTransposedInTheEditorIsSavedInTheNewKey()
+        Dim song As Song = AddSong("Transposed Sheet Test", "C        G" & vbLf & "Lanterns in the harbour" & vbLf & "Am       F" & vbLf & "guide the boats",
+            Sub(ed) ed.pnlChords.cbaChgKey.SelectedIndex += 2)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Dim sheet As New RichTextBox With {.Rtf = stored.SongFile}
+        Assert.AreEqual({"A#       F", "Lanterns in the harbour", "Gm       D#", "guide the boats"}, sheet.Lines.Where(Function(l) l <> "").ToArray)
+    End Sub
+
+    <Test>
+    Public Sub LyricsAreTakenFromTheChordSheetWithoutItsChordLines()
+        Dim song As Song = AddSong("Lyrics Panel Test", "D        A" & vbLf & "Stars above the meadow" & vbLf & "Bm       G" & vbLf & "shining on the hay",
+            Sub(ed)
+                ShowPanel(ed, "nodeLyrics")
+                ed.pnlLyrics.tsbChords.PerformClick()
+                Assert.AreEqual({"Stars above the meadow", "shining on the hay"}, ed.pnlLyrics.rtbLyrics.Lines.Where(Function(l) l <> "").ToArray)
+                ed.pnlLyrics.Tag = "changed"
+            End Sub)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Assert.AreEqual({"Stars above the meadow", "shining on the hay"}, stored.Lyrics.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
+    <Test>
+    Public Sub PreviewShowsTheChordSheetBeingEdited()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        ed.pnlChords.rtbSong.Text = "E        B" & vbLf & "Snow on the mountain"
+        ed.Button1.PerformClick()
+        Application.DoEvents()
+        Dim preview As EditorFullScreen = Application.OpenForms.OfType(Of EditorFullScreen).Single()
+        Assert.IsTrue(preview.Visible)
+        preview.Close()
+        gCancel = True
+        ed.Close()
+        gCancel = False
     End Sub
 End Class
