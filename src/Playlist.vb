@@ -39,6 +39,9 @@ Public Class Playlist
                                        .Details.SongFile, .Details.SongKey.keyFlat, .Title, .PLTransVal, .PLCapoKey.TransposeKey, .PLDisplayCapoChords)
                     End With
                 Next
+                ' exportPL and the import match songs by the rows' songGUID, which Insert does not take.
+                cmd.CommandText = "UPDATE PlaylistDetails SET songGUID = (SELECT songGUID FROM Songs WHERE Songs.SongID = PlaylistDetails.SongID) WHERE PLID = @PLID"
+                cmd.ExecuteNonQuery()
                 trans.Commit()
                 FromDB = True
             Catch ex As Exception
