@@ -191,8 +191,8 @@ Public Class SongEditor
         MDIMain.FileMenu.Enabled = False
         mbMusicDisposed = False
         ' Mono drops a TreeNode's Name when it reads the node from the resources.
-        Dim nodeNames() As String = {"nodeChords", "nodeMusic", "nodeLyrics", "nodeDetails", "nodeTitles", "nodeFL", "nodeCopy", "nodeAuthors", "nodeCategories", "nodeBiblerefs", "nodeCCLI", "nodeLibraries", "nodeLinks"}
-        For i As Integer = 0 To 12
+        Dim nodeNames() As String = {"nodeChords", "nodeMusic", "nodeLyrics", "nodeDetails", "nodeTitles", "nodeFL", "nodeCopy", "nodeAuthors", "nodeCategories", "nodeBiblerefs", "nodeCCLI", "nodeLibraries", "nodeLinks", "nodeOther"}
+        For i As Integer = 0 To 13
             If i < 4 Then tvSelect.Nodes(i).Name = nodeNames(i) Else tvSelect.Nodes(3).Nodes(i - 4).Name = nodeNames(i)
         Next
         Me.Icon = New System.Drawing.Icon(Me.Icon, Me.Icon.Size)
