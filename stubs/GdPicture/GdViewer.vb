@@ -796,6 +796,21 @@ Namespace GdPicture14
             MyBase.Dispose(disposing)
         End Sub
 
+        ' Mono remakes a panel's window when its BorderStyle changes and leaves the old windows of its
+        ' children on screen; the viewer drops its own window first, so no stale page stays beside it.
+        Private holder As Control
+
+        Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+            If holder IsNot Nothing Then RemoveHandler holder.HandleDestroyed, AddressOf HolderHandleDestroyed
+            holder = Parent
+            If holder IsNot Nothing Then AddHandler holder.HandleDestroyed, AddressOf HolderHandleDestroyed
+            MyBase.OnParentChanged(e)
+        End Sub
+
+        Private Sub HolderHandleDestroyed(ByVal sender As Object, ByVal e As EventArgs)
+            If holder.RecreatingHandle AndAlso IsHandleCreated Then DestroyHandle()
+        End Sub
+
     End Class
 
 End Namespace
