@@ -93,6 +93,7 @@ Namespace Syncfusion.Windows.Forms
         Public Sub ShowPopup(location As Point)
             If host Is Nothing Then
                 host = New ToolStripDropDown With {.Padding = Padding.Empty}
+                Me.Location = Point.Empty
                 item = New ToolStripControlHost(Me) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False}
                 host.Items.Add(item)
             End If
