@@ -88,7 +88,7 @@ Namespace Syncfusion.Windows.Forms.Tools
         End Sub
     End Class
 
-    ''' <summary>A label that keeps itself beside its LabeledControl (to its left, moved by DX and DY).</summary>
+    ''' <summary>A label that keeps itself at DX, DY from its LabeledControl's top-left corner.</summary>
     Public Class AutoLabel
         Inherits Label
         Private labeled As Control
@@ -143,7 +143,7 @@ Namespace Syncfusion.Windows.Forms.Tools
         End Sub
 
         Private Sub Follow()
-            If labeled IsNot Nothing AndAlso labeled.Parent Is Parent Then Location = New Point(labeled.Left - Width + dxValue, labeled.Top + dyValue)
+            If labeled IsNot Nothing AndAlso labeled.Parent Is Parent Then Location = New Point(labeled.Left + dxValue, labeled.Top + dyValue)
         End Sub
     End Class
 
