@@ -52,6 +52,7 @@ Public Class OnlineJobsTests
     Public Sub AVoucherIsAnsweredNotValidAndNothingIsDownloaded()
         Using answers As New DialogAnswerer, v As New RedeemVoucher
             v.Show()
+            v.pnlVoucher.Visible = True ' as a sign-in shows it
             v.txtVoucher.Text = "SONGBOOK-1234"
             v.btnSubmitVoucher.PerformClick()
             CollectionAssert.Contains(answers.Seen, "Error applying voucher: This voucher is not valid.")
