@@ -504,7 +504,7 @@ Partial Public Class SelectSong
                 End If
 
                 ' PLID stays in the grid's data for lookups but is hidden from view.
-                dgSavedPL.Columns("PLID").Visible = False
+                dgSavedPL.Columns("PLIDDataGridViewTextBoxColumn").Visible = False
 
 
             Catch
