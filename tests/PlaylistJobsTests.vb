@@ -1,5 +1,5 @@
-' Master lists (libraries, authors) and instrument parts, driven through the program's forms; the dialogs they open are
-' answered from a timer.
+' Master lists (libraries, authors) and instrument parts, and the playlist jobs 30-32 on the song list the main window
+' opens (SelectSong), driven through the program's forms; the dialogs they open are answered from a timer.
 Imports System.Windows.Forms
 
 <TestFixture>
@@ -111,5 +111,233 @@ Public Class PlaylistJobsTests
             frm.tsbDelete.PerformClick()
             Assert.AreEqual(0, CInt(sql("SELECT count(*) FROM PartsTable WHERE PartName LIKE 'PL %'")))
         End Using
+    End Sub
+
+    ' ---- Playlists (jobs 30-32) on the SelectSong that MDIMain opens, with three one-page songs.
+    Private Shared ReadOnly Property List As SelectSong
+        Get
+            Return JalriLin.My.MyProject.Forms.SelectSong
+        End Get
+    End Property
+
+    Private Shared Function OpenList() As SelectSong
+        ' The song list loads songs on a BackgroundWorker, whose completion needs the UI thread's context (NUnit
+        ' restores a plain one for each test).
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        If Not JalriLin.My.MyProject.Forms.MDIMain.Visible Then
+            Dim pdf As New imagectl(True)
+            Assert.AreEqual(GdPicture14.GdPictureStatus.OK, pdf.openPDF(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "TwoPages.pdf")))
+            For Each title As String In {"PLJ Alpha", "PLJ Beta", "PLJ Gamma"}
+                Assert.AreEqual("", ManyPDFs1Each.AddPDFSong(pdf, 1, 1, title, New List(Of Author), New List(Of Topic)))
+            Next
+            pdf.closePDF()
+            GlobalVar.CurrentUser.setpref = True
+            GlobalVar.CurrentUser.ShowStartMenu = False
+            JalriLin.My.MyProject.Forms.MDIMain.Show()
+            Application.DoEvents()
+            JalriLin.My.MyProject.Forms.MDIMain.DisplayAllTitles()
+        End If
+        Using New DialogAnswerer
+            List.tcPL.SelectedIndex = 0
+            List.tsNewPL.PerformClick()
+        End Using
+        Assert.AreEqual(0, List.lbPlaylist.Items.Count)
+        Return List
+    End Function
+
+    ''' <summary>Selects the title in the song list, waits for it to load, and adds it with the tool-strip button.</summary>
+    Private Shared Sub AddTitle(title As String, Optional add As Boolean = True)
+        List.tcSongs.SelectedIndex = 0
+        List.lbTitles.SelectedIndex = List.lbTitles.FindStringExact(title)
+        Assert.IsTrue(DialogAnswerer.WaitFor(Function() List.curSong IsNot Nothing AndAlso List.curSong.CurrentTitle = title AndAlso
+                                                 JalriLin.My.MyProject.Forms.MDIMain.StatusStrip.Items(1).Text <> "Loading song details ...", 10), title)
+        If add Then List.tsbAddtoPL.PerformClick()
+    End Sub
+
+    Private Shared Function Shown() As String()
+        Return List.lbPlaylist.Items.Cast(Of Object).Select(Function(o) o.ToString).ToArray
+    End Function
+
+    Private Shared Function Kept() As String()
+        Return GlobalVar.curPlaylist.SongList.Cast(Of PLSong).Select(Function(s) s.Title).ToArray
+    End Function
+
+    Private Shared Function Stored(plid As Integer, Optional column As String = "Title") As String()
+        Return ManageAuthors.getTable("SELECT " & column & " FROM PlaylistDetails WHERE PLID = @p0 ORDER BY posn", plid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString).ToArray
+    End Function
+
+    Private previewed As New List(Of String)
+
+    ''' <summary>Answers the dialog titled pairs(i) by typing pairs(i + 1) (a name or file) and pressing its
+    ''' OK/Save/Open button; others get Yes/OK. The export form is left to run; a preview's titles are noted.</summary>
+    Private Function Replies(ParamArray pairs As String()) As DialogAnswerer
+        Dim left As New List(Of String)(pairs)
+        Dim done As New HashSet(Of Form)
+        Return New DialogAnswerer(Function(f)
+                                      If TypeOf f Is ExportPLsongs OrElse done.Contains(f) Then Return True
+                                      If TypeOf f Is ViewPlaylist Then previewed = CType(f, ViewPlaylist).lbSongs.Items.Cast(Of Object).Select(Function(o) o.ToString).ToList
+                                      Dim i As Integer = left.IndexOf(f.Text)
+                                      If i < 0 OrElse i Mod 2 = 1 Then Return False
+                                      Dim text As String = left(i + 1)
+                                      left.RemoveRange(i, 2)
+                                      done.Add(f)
+                                      f.BeginInvoke(Sub()
+                                                        Dim ctls As List(Of Control) = allControls(f)
+                                                        Try
+                                                            ctls.First(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown).Text = text
+                                                            ctls.OfType(Of Button).First(Function(b) b.Visible AndAlso {"OK", "Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+                                                        Catch
+                                                            f.Close()
+                                                        End Try
+                                                    End Sub)
+                                      Return True
+                                  End Function)
+    End Function
+
+    <Test>
+    Public Sub APlaylistIsBuiltReorderedTrimmedCopiedAndCleared()
+        Dim ss As SelectSong = OpenList()
+        AddTitle("PLJ Alpha")
+        AddTitle("PLJ Beta", False)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ss.lbTitles, {EventArgs.Empty})
+        AddTitle("PLJ Gamma")
+        Assert.AreEqual({"PLJ Alpha", "PLJ Beta", "PLJ Gamma"}, Shown())
+        ss.lbPlaylist.SelectedIndex = 2
+        ss.tsUp.PerformClick()
+        ss.lbPlaylist.SelectedIndex = 0
+        ss.tsDown.PerformClick()
+        Assert.AreEqual({"PLJ Gamma", "PLJ Alpha", "PLJ Beta"}, Shown())
+        Assert.AreEqual(Shown(), Kept())
+        ss.lbPlaylist.SelectedIndex = 1
+        ss.tsDelete.PerformClick()
+        Assert.AreEqual({"PLJ Gamma", "PLJ Beta"}, Kept())
+        Assert.AreEqual(0, ss.lbPlaylist.SelectedIndex)
+        ss.tsCopy.PerformClick()
+        Assert.AreEqual("PLJ Gamma" & vbCrLf & "PLJ Beta", Clipboard.GetText())
+        Using answers As New DialogAnswerer
+            ss.tsNewPL.PerformClick()
+            Assert.IsTrue(answers.Seen.Any(Function(s) s.StartsWith("Confirm clear playlist")))
+        End Using
+        Assert.AreEqual(0, Kept().Length + Shown().Length)
+    End Sub
+
+    <Test>
+    Public Sub APlaylistIsSavedListedWithoutItsIDPreviewedAndOpened()
+        Dim ss As SelectSong = OpenList()
+        AddTitle("PLJ Beta")
+        AddTitle("PLJ Alpha")
+        Using Replies("Name of Playlist", "PLJ Sunday")
+            ss.tsSave.PerformClick()
+        End Using
+        Dim plid As Integer = GlobalVar.curPlaylist.PLID
+        Assert.AreEqual({"PLJ Beta", "PLJ Alpha"}, Stored(plid))
+        Assert.AreEqual("PLJ Sunday", ss.lblPlaylist.Text)
+        ss.tcPL.SelectedIndex = 1
+        ss.tsbRefreshPL.PerformClick()
+        Assert.AreEqual({"Name", "Playlist", "Created", "Changed"}, ss.dgSavedPL.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray)
+        ss.dgSavedPL.CurrentCell = ss.dgSavedPL.Rows(ss.PlaylistsBindingSource.Find("PLID", plid)).Cells(0)
+        Using Replies()
+            ss.tsbPreviewPL.PerformClick()
+        End Using
+        Assert.AreEqual({"PLJ Beta", "PLJ Alpha"}, previewed)
+        Assert.AreEqual({"PLJ Beta", "PLJ Alpha"}, Shown())
+        Assert.AreEqual(Shown(), Kept())
+        Assert.AreEqual(plid, GlobalVar.curPlaylist.PLID)
+        Assert.IsTrue(GlobalVar.curPlaylist.FromDB)
+        Assert.AreEqual(0, ss.tcPL.SelectedIndex)
+    End Sub
+
+    <Test>
+    Public Sub RenamingTheOpenPlaylistCutsTheNameAndDeletingItKeepsItsSongsUnsaved()
+        Dim ss As SelectSong = OpenList()
+        AddTitle("PLJ Gamma")
+        Using Replies("Name of Playlist", "PLJ To Rename")
+            ss.tsSavePLas.PerformClick()
+        End Using
+        Dim plid As Integer = GlobalVar.curPlaylist.PLID
+        ss.tcPL.SelectedIndex = 1
+        ss.dgSavedPL.CurrentCell = ss.dgSavedPL.Rows(ss.PlaylistsBindingSource.Find("PLID", plid)).Cells(0)
+        Using Replies("Name of Playlist", "PLJ Renamed with a name over thirty")
+            ss.tsbRenamePL.PerformClick()
+        End Using
+        Assert.AreEqual("PLJ Renamed with a name over t", sql("SELECT PLName FROM Playlists WHERE PLID = @p0", plid))
+        Assert.AreEqual("PLJ Renamed with a name over t", ss.lblPlaylist.Text)
+        Assert.AreEqual(plid, ss.PlaylistsBindingSource.Current("PLID"))
+        Using answers As New DialogAnswerer
+            ss.tsbDeleteSelPL.PerformClick()
+            Assert.IsTrue(answers.Seen.Any(Function(s) s.StartsWith("Confirm delete")))
+        End Using
+        Assert.AreEqual(0, CInt(sql("SELECT count(*) FROM Playlists WHERE PLID = @p0", plid)))
+        Assert.AreEqual(0, Stored(plid).Length)
+        Assert.AreEqual({"PLJ Gamma"}, Shown())
+        Assert.IsFalse(GlobalVar.curPlaylist.FromDB)
+        Assert.IsTrue(ss.mbChangePlaylist)
+    End Sub
+
+    <Test>
+    Public Sub APlaylistIsExportedImportedBackAndItsSongsPackaged()
+        Dim ss As SelectSong = OpenList()
+        Dim dir As String = Path.Combine(Path.GetTempPath, "plj_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(dir)
+        AddTitle("PLJ Gamma")
+        AddTitle("PLJ Alpha")
+        Using Replies("Name of Playlist", "PLJ Export", "Export Playlist", Path.Combine(dir, "pl.xml"))
+            ss.tsExportPL.PerformClick()
+        End Using
+        Dim exported As Integer = GlobalVar.curPlaylist.PLID
+        StringAssert.Contains("<PLName>PLJ Export</PLName>", File.ReadAllText(Path.Combine(dir, "pl.xml")))
+        Using Replies("Browse to Playlist", Path.Combine(dir, "pl.xml"))
+            ss.tsImportPL.PerformClick()
+        End Using
+        Assert.AreNotEqual(exported, GlobalVar.curPlaylist.PLID)
+        Assert.AreEqual("PLJ Export", GlobalVar.curPlaylist.PlaylistName)
+        Assert.AreEqual({"PLJ Gamma", "PLJ Alpha"}, Stored(GlobalVar.curPlaylist.PLID))
+        Assert.AreEqual({"PLJ Gamma", "PLJ Alpha"}, Shown())
+        Using answers = Replies("Export Playlist songs", Path.Combine(dir, "songs.pmz5"))
+            ss.tsExportPLsongs.PerformClick()
+            Assert.IsTrue(answers.Seen.Any(Function(s) s.StartsWith("Export Successful")), String.Join("|", answers.Seen))
+        End Using
+        Using zip = IO.Packaging.ZipPackage.Open(Path.Combine(dir, "songs.pmz5"), FileMode.Open, FileAccess.Read)
+            Assert.AreEqual(2, zip.GetParts.Where(Function(pt) pt.Uri.OriginalString.StartsWith("/Pics/")).Count)
+            Using xml As New StreamReader(zip.GetPart(New Uri("/data/SongTitles.xml", UriKind.Relative)).GetStream)
+                Dim titles As String = xml.ReadToEnd
+                StringAssert.Contains("PLJ Gamma", titles)
+                StringAssert.DoesNotContain("PLJ Beta", titles)
+            End Using
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub AnImportKeepsOnlySongsKnownByGuidAndOneWithNoneIsRefused()
+        Dim ss As SelectSong = OpenList()
+        For Each title As String In {"PLJ Alpha", "PLJ Beta", "PLJ Gamma"}
+            AddTitle(title)
+        Next
+        Using Replies("Name of Playlist", "PLJ Foreign")
+            ss.tsSave.PerformClick()
+        End Using
+        Dim ids() As String = Stored(GlobalVar.curPlaylist.PLID, "SongID")
+        Dim guids() As String = Stored(GlobalVar.curPlaylist.PLID, "songGUID")
+        Dim plFile As String = Path.Combine(Path.GetTempPath, "plj_" & Guid.NewGuid.ToString("N") & ".xml")
+        Call New xmlIO().exportPL(GlobalVar.curPlaylist.PLID, plFile)
+        ' As from another library: other song IDs, and Alpha unknown here.
+        Dim xml As String = File.ReadAllText(plFile)
+        For Each id As String In ids
+            xml = xml.Replace("<SongID>" & id & "</SongID>", "<SongID>" & (CInt(id) + 5000) & "</SongID>")
+        Next
+        File.WriteAllText(plFile, xml.Replace(guids(0), Guid.NewGuid.ToString))
+        Dim playlists As Integer = CInt(sql("SELECT count(*) FROM Playlists"))
+        Using New DialogAnswerer
+            ss.ImportPlaylist(plFile)
+        End Using
+        Assert.AreEqual(playlists + 1, CInt(sql("SELECT count(*) FROM Playlists")))
+        Assert.AreEqual({"PLJ Beta", "PLJ Gamma"}, Shown())
+        Assert.AreEqual({ids(1), ids(2)}, Stored(GlobalVar.curPlaylist.PLID, "SongID"))
+        File.WriteAllText(plFile, guids.Aggregate(xml, Function(x, g) x.Replace(g, Guid.NewGuid.ToString)))
+        Using answers As New DialogAnswerer
+            ss.ImportPlaylist(plFile)
+            Assert.IsTrue(answers.Seen.Any(Function(s) s.StartsWith("Playlist not imported")), String.Join("|", answers.Seen))
+        End Using
+        Assert.AreEqual(playlists + 1, CInt(sql("SELECT count(*) FROM Playlists")))
     End Sub
 End Class
