@@ -90,10 +90,26 @@ Namespace Syncfusion.Windows.Forms
             End Set
         End Property
 
+        ''' <summary>Keeps a tool strip's layout style when its Dock changes, as Windows does (Mono's Dock setter resets it).</summary>
+        Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            Dim strip = TryCast(e.Control, ToolStrip)
+            If strip Is Nothing Then Return
+            Dim kept = strip.LayoutStyle, docking = False
+            AddHandler strip.DockChanged, Sub() docking = True
+            AddHandler strip.LayoutStyleChanged, Sub()
+                                                     If docking Then
+                                                         docking = False
+                                                         strip.LayoutStyle = kept
+                                                     End If
+                                                     kept = strip.LayoutStyle
+                                                 End Sub
+        End Sub
+
         Public Sub ShowPopup(location As Point)
             If host Is Nothing Then
                 host = New ToolStripDropDown With {.Padding = Padding.Empty}
-                item = New ToolStripControlHost(Me) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False}
+                item = New ToolStripControlHost(Me) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .ControlAlign = ContentAlignment.TopLeft}
                 host.Items.Add(item)
             End If
             If AutoSize Then Size = PreferredSize
