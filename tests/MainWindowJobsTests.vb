@@ -170,7 +170,14 @@ Public Class MainWindowJobsTests
         VistaDBConn.setLibraries()
         Main.createLibMenu()
         Try
-            Main.tsLib.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "List Hymnal").PerformClick()
+            Main.tsbLibSongs.PerformClick()
+            Dim entry = Main.tsLib.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "List Hymnal")
+            Assert.IsTrue(Main.popuplib.IsShowing)
+            Dim shown As New Drawing.Rectangle(Main.ToolStripMain.PointToScreen(New Drawing.Point(10, Main.ToolStripMain.Height)), Main.popuplib.Size)
+            Assert.IsTrue(shown.Contains(Main.tsLib.RectangleToScreen(entry.Bounds)), "entry inside the popup at the button")
+            Assert.Greater(entry.Bounds.Top, Main.tsLib.Items(0).Bounds.Bottom)
+            entry.PerformClick()
+            Assert.IsFalse(Main.popuplib.IsShowing)
             Assert.AreEqual({"List Song Beta"}, titles().ToArray)
             Assert.AreEqual("List Hymnal", Main.tsbLibSongs.Text)
         Finally

@@ -94,7 +94,7 @@ Namespace Syncfusion.Windows.Forms
         Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
             MyBase.OnControlAdded(e)
             Dim strip = TryCast(e.Control, ToolStrip)
-            If strip Is Nothing Then Return
+            If strip Is Nothing OrElse Type.GetType("Mono.Runtime") Is Nothing Then Return
             Dim kept = strip.LayoutStyle, docking = False
             AddHandler strip.DockChanged, Sub() docking = True
             AddHandler strip.LayoutStyleChanged, Sub()
