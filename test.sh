@@ -13,7 +13,7 @@ passed=0 failed=0
 for class in $(grep -l '<Test>' tests/*.vb | xargs grep -ho '^Public Class [A-Za-z0-9_]*' | cut -d' ' -f3 | sort); do
     HOME=$(mktemp -d) MONO_IOMAP=all timeout 600 xvfb-run -a mono "$runner" tests/bin/Debug/net48/JalriLin.Tests.dll \
         --noheader --inprocess --where "class == JalriLin.Tests.$class" --work="$results" --result="$class.xml" "$@" \
-        > "$results/$class.log" 2>&1
+        > "$results/$class.log" 2>&1 || true
     run=$(grep -so '<test-run [^>]*' "$results/$class.xml" || true)
     p=$(echo "$run" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*' || true)
     f=$(echo "$run" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*' || true)
