@@ -430,6 +430,7 @@ Public Class SongEditor
         MDIMain.tsbMagnify.Visible = False
         MDIMain.enableEditbuttons(False)
         MDIMain.enablePrintButtons(False)
+        MDIMain.ToolStripMain.PerformLayout()
     End Sub
     ''' <summary>
     ''' Packs the three pages-per-screen settings into one integer: 100000 if "both" is selected,
