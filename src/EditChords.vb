@@ -2120,9 +2120,10 @@ Public Class EditChords
                 If i = 0 Then
                     s = RTrim(.Lines(i))
                 Else
-                    ' Lines are rejoined with a bare CR after right-trimming, and assigning Text
-                    ' drops any formatting left in rtbCopy.
-                    s &= vbCr & RTrim(.Lines(i))
+                    ' Lines are rejoined with a bare LF after right-trimming (Mono's RichTextBox
+                    ' takes no bare CR as a line break), and assigning Text drops any formatting
+                    ' left in rtbCopy.
+                    s &= vbLf & RTrim(.Lines(i))
                 End If
 
             Next
