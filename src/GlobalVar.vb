@@ -585,7 +585,8 @@ Partial Module GlobalVar
         End Try
         ' After trailing blank lines are removed, each page ends at the last line whose text is
         ' exactly "" at or before intpg lines past the previous break, and that line becomes
-        ' "<page break>". If there is no such line, a break is inserted at index n + intpg + 1.
+        ' "<page break>". If there is no such line, a break is inserted intpg lines past the
+        ' previous break (at index intpg on the first page, which has no break before it).
         ' Example: with intpg 20 and a blank at 17, index 17 is marked and the next search starts
         ' from 38.
         Try
@@ -603,7 +604,7 @@ Partial Module GlobalVar
                         lastpglength -= 1
                     Loop
                     If lastpglength = n Then
-                        lastpglength = n + intpg + 1
+                        lastpglength = n + intpg + If(n = 0, 0, 1)
                         llist.Insert(lastpglength, New songlines With {.IsItalic = False, .IsChordLine = False, .LineText = "<page break>"})
                         pagecnt += 1
                     Else
