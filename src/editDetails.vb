@@ -268,10 +268,11 @@ Public Class editDetails
                         Exit Sub
                     End If
                 End If
-                Dim aP As String() = Split(ofile.FileName, "\")
+                ' Mono's dialog gives "/" paths; the name is split, and PlaySongAudio tells a full path, at "\".
+                Dim aP As String() = Split(ofile.FileName.Replace("/", "\"), "\")
                 strAFile = aP(aP.Length - 1)
                 Try
-                    pAudioPath = ofile.FileName
+                    pAudioPath = ofile.FileName.Replace("/", "\")
                     MDIMain.tbAudio.Enabled = True
                     MDIMain.mnuAudio.Enabled = True
                     pbAudio.Visible = True
