@@ -206,4 +206,37 @@ Public Class FullScreenJobsTests
             fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))
         End Try
     End Sub
+
+    <Test>
+    Public Sub ASymbolAMarkAndAPageJumpPickedFromThePalettesArePlacedOnThePage()
+        Dim fs As FullScreenNew = openFullScreen()
+        Dim v As GdPicture14.GdViewer = page(fs)
+        Dim mid As Point = v.PointToScreen(New Point(v.Width \ 2, v.Height \ 2))
+        tap(v, mid.X, mid.Y)
+        Dim click = Sub(c As Control) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Dim place = Sub(tool As ToolStripItem, gallery As String, y As Integer, prepare As Action(Of Form))
+                        tool.PerformClick()
+                        Dim palette As Form = fs.OwnedForms.Last(Function(f) f.Visible)
+                        prepare?.Invoke(palette)
+                        click(palette.Controls.Find(gallery, True)(0).Controls(0))
+                        mouse(v, "Down", 150, y)
+                        mouse(v, "Up", 150, y)
+                        click(v)
+                    End Sub
+        Dim before As Integer = v.GetAnnotationCount()
+        Try
+            place(fs.tsbGallery, "flpSymbols", 250, Nothing)
+            place(fs.tsbMarkers, "flpMarks", 350, Sub(f)
+                                                      CType(f, InsertMark).txtMark.Text = "3"
+                                                      CType(f, InsertMark).chkPrimary.Checked = True
+                                                  End Sub)
+            place(fs.tsPageJump, "flpPages", 450, Sub(f) CType(f, InsertGoTo).nudPage.Value = 2)
+            Assert.AreEqual({"", "3", ""}, Enumerable.Range(before, 3).Select(Function(i) CStr(v.GetAnnotationFromIdx(i).Tag)).ToArray)
+            Assert.AreEqual("2", v.GetAnnotationFromIdx(before + 2).ClientTag)
+        Finally
+            Using New DialogAnswerer
+                fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))
+            End Using
+        End Try
+    End Sub
 End Class

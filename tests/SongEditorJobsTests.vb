@@ -344,4 +344,92 @@ Public Class SongEditorJobsTests
         ed.Close()
         gCancel = False
     End Sub
+
+    <Test>
+    Public Sub PartsAreAddedAndChangedInTheMusicEditorThroughNewPart()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeMusic")
+        Dim music As EditMusic2 = ed.pnlMusic
+        Dim pick = Function(name As String) Sub(fo As Form)
+                                                 Dim dlg = CType(fo, NewPart)
+                                                 dlg.lbParts.SelectedIndex = dlg.lbParts.FindStringExact(name)
+                                                 dlg.btnOK.PerformClick()
+                                             End Sub
+        GlobalVar.dbConnections.getPartIDfromName("Violin Test")
+        GlobalVar.dbConnections.getPartIDfromName("Cello Test")
+        Assert.AreEqual({"NewPart"}, Dialogs(Sub() music.tsAddPart.PerformClick(), answer:=pick("Violin Test")).ToArray)
+        Assert.AreEqual("Violin Test", music.lbParts.Text)
+        Dialogs(Sub() music.tsChangePart.PerformClick(), answer:=pick("Cello Test"))
+        Assert.AreEqual({"Default", "Cello Test"}, music.lbParts.Items.Cast(Of Object).Select(Function(o) music.lbParts.GetItemText(o)).ToArray)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
+    Public Sub BibleReferencePickedInTheEditorIsSavedWithTheSong()
+        Dim song As Song = AddSong("Bible Reference Test", "A        E" & vbLf & "Beside still waters", Sub(ed)
+            ShowPanel(ed, "nodeBiblerefs")
+            Assert.AreEqual({"AddBible"}, Dialogs(Sub() ed.pnlBible.AddToList(), answer:=
+                Sub(fo)
+                    Dim dlg = CType(fo, AddBible)
+                    dlg.cbBook.SelectedIndex = dlg.cbBook.FindStringExact("Psalms")
+                    dlg.nudChapter.Value = 23
+                    dlg.txtVerses.Text = "1-4"
+                    dlg.OK_Button.PerformClick()
+                End Sub).ToArray)
+        End Sub)
+        Dim stored As New Song
+        VistaDBConn.setThisSong(stored, song.SongID)
+        Assert.AreEqual("Psalms 23:1-4", stored.mySongBiblerefs(0).BibleString)
+    End Sub
+
+    <Test>
+    Public Sub PdfTextImportedIntoTheChordSheetKeepsItsLinesAndIsRePaged()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim chords As EditChords = ed.pnlChords
+        Dim pdf As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "ChordSheet.pdf")
+        Assert.AreEqual({"Open", "ImportChordsPDF2"}, Dialogs(Sub() chords.tsmpdf.PerformClick(), answer:=
+            Sub(fo)
+                If TypeOf fo Is ImportChordsPDF2 Then
+                    CType(fo, ImportChordsPDF2).OK_Button.PerformClick()
+                Else
+                    AllControls(fo).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = pdf
+                    AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                End If
+            End Sub).ToArray)
+        Dim lines = Function() chords.rtbSong.Lines.Select(Function(l) Trim(l)).Where(Function(l) l <> "").ToArray
+        Assert.AreEqual(6, lines().Length)
+        Assert.AreEqual("Morning light upon the river", lines()(1))
+        Dialogs(Sub() chords.btnAuto.PerformClick(), answer:=
+            Sub(fo)
+                Dim dlg = CType(fo, ChordLayout)
+                dlg.nudPage.Value = 4
+                dlg.btnDone.PerformClick()
+            End Sub)
+        Assert.AreEqual({"carry me along the shore", "<page break>", "G          D"}, lines().Skip(3).Take(3).ToArray)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
+    Public Sub FindSelectsEachMatchInTheChordSheet()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "C        G" & vbLf & "River deep" & vbLf & "F        C" & vbLf & "river wide"
+        ed.pnlChords.tsbFind.PerformClick()
+        Dim find As frmReplace = Application.OpenForms.OfType(Of frmReplace).Last()
+        find.txtSearchTerm.Text = "river"
+        find.btnFind.PerformClick()
+        Assert.AreEqual({11, 5}, {sheet.SelectionStart, sheet.SelectionLength})
+        find.btnFindNext.PerformClick()
+        Assert.AreEqual({sheet.Text.IndexOf("river wide"), 5}, {sheet.SelectionStart, sheet.SelectionLength})
+        find.Close()
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
 End Class
