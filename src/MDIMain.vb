@@ -258,6 +258,8 @@ Partial Class MDIMain
                     Dim ps As New PrintDialog
                     ps.Document = PrintDocument2
                     ps.ShowDialog()
+                    ' Mono's PrintDialog wraps the document's controller, which makes the preview print to the printer.
+                    PrintDocument2.PrintController = New StandardPrintController
                     With PrintPreviewDialog2
                         .WindowState = FormWindowState.Maximized
                         .UseAntiAlias = True
@@ -273,6 +275,7 @@ Partial Class MDIMain
             If frm IsNot Nothing Then
                 If frm.Name = "SelectSong" AndAlso mbPrintPlaylist = False Then
                     PrintDialog1.ShowDialog()
+                    PrintDocument1.PrintController = New StandardPrintController
                     ' Page breaks default to off. Only the print size dialog on the first tab can
                     ' turn them on.
                     mbPageBreak = False
@@ -342,6 +345,7 @@ Partial Class MDIMain
                 ' This flag makes PrintPage print the playlist titles instead of the current song.
                 ' It stays set until the next preview or song print clears it.
                 mbPrintPlaylist = True
+                PrintDocument1.PrintController = New StandardPrintController
                 PrintDocument1.Print()
             Catch ex As Exception
                 gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"))

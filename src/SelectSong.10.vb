@@ -81,6 +81,7 @@ Partial Public Class SelectSong
         End If
         PrintDialog1.Document = PrintDocument1
         PrintDialog1.ShowDialog()
+        PrintDocument1.PrintController = New Drawing.Printing.StandardPrintController
         ' The size dialog sets mbPageBreak before the preview, which drives the page-break
         ' handling in PrintPage.
         PrintSizeDialog.ShowDialog()
