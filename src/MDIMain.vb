@@ -140,7 +140,7 @@ Partial Class MDIMain
             Using imagePrint
                 ' imageCount is 1-based while the image list is 0-based. Each page prints the
                 ' image at position imageCount - 1.
-                imagePrint = Image.FromFile(picFolder & "\" & PrintSong.Images(imageCount - 1).thisImagePath)
+                imagePrint = Image.FromFile((picFolder & "\" & PrintSong.Images(imageCount - 1).thisImagePath).Replace("\"c, IO.Path.DirectorySeparatorChar))
 
                 'Must maintain aspect ratio, start x at left margin and y at top margin If imgwidth > width of page
                 secondStart = 30
@@ -217,7 +217,8 @@ Partial Class MDIMain
                                 ' PrintDocument2 prints.
                                 PrintSong = CType(frm, SelectSong).curSong
                                 Using imagePrint
-                                    imagePrint = Image.FromFile(picFolder & "\" & PrintSong.Images(0).thisImagePath)
+                                    ' Mono's image loader takes no backslash paths.
+                                    imagePrint = Image.FromFile((picFolder & "\" & PrintSong.Images(0).thisImagePath).Replace("\"c, IO.Path.DirectorySeparatorChar))
                                     ' The first image decides the orientation for every page of
                                     ' the job.
                                     If imagePrint.Width > imagePrint.Height Then
