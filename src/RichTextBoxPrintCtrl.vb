@@ -6,6 +6,16 @@ Imports System.Drawing.Printing
 Public Class RichTextBoxPrintCtrl
     Inherits RichTextBox
 
+    ''' <summary>Mono's RTF reader makes \page a line end; here it stays the form feed that RichEdit makes of it, which ends a printed page.</summary>
+    Public Shadows Property Rtf As String
+        Get
+            Return MyBase.Rtf
+        End Get
+        Set(value As String)
+            MyBase.Rtf = System.Text.RegularExpressions.Regex.Replace(value, "\\page(?![a-z]) ?", "\'0c")
+        End Set
+    End Property
+
     Private Shared Function isEnd(ch As Char) As Boolean
         Return ch = vbLf OrElse ch = vbCr OrElse ch = ChrW(12)
     End Function
