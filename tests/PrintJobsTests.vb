@@ -111,13 +111,14 @@ Public Class PrintJobsTests
     End Function
 
     ''' <summary>The answers for the print, page-size and preview dialogs: OK on the print dialog (as a user does, which is
-    ''' where Mono wraps the document's print controller), the page-break choice, and the preview closed once drawn.</summary>
+    ''' where Mono wraps the document's print controller), the page-break choice, and the preview closed once drawn (or after 5 s).</summary>
     Private Function PrintAnswers(pageBreaks As Boolean, drawn As Func(Of Boolean)) As DialogAnswerer
-        Dim done As New HashSet(Of Form)
+        Dim done As New HashSet(Of Form), until As Date = Date.MaxValue
         Return New DialogAnswerer(Function(f)
                                       If done.Contains(f) Then Return True
                                       If TypeOf f Is PrintPreviewDialog Then
-                                          If Not drawn() Then Return True
+                                          If until = Date.MaxValue Then until = Now.AddSeconds(5)
+                                          If Not drawn() AndAlso Now < until Then Return True
                                           f.BeginInvoke(Sub() f.Close())
                                       ElseIf TypeOf f Is PrintSizeDialog Then
                                           Press(f, "OK", Sub() Ctl(f, "chkPage").Checked = pageBreaks)
@@ -233,6 +234,9 @@ Public Class PrintJobsTests
     Public Sub SheetMusicPreviewDrawsAPagePerImage()
         Choose("Pj Sheet Music")
         Dim main As MDIMain = JalriLin.My.MyProject.Forms.MDIMain
+        Using New DialogAnswerer
+            Assert.IsTrue(CBool(GetType(MDIMain).GetMethod("IsGraphicPrint", Flags).Invoke(main, Nothing)), "the song's pages can not be read")
+        End Using
         Assert.AreEqual({2, 0}, Pages(main.PrintDocument2, AddressOf main.PrintPreview))
     End Sub
 
