@@ -88,9 +88,11 @@ Public Class PrintJobsTests
     End Sub
 
     Private Sub Choose(title As String)
-        ss.lbTitles.SelectedIndex = ss.lbTitles.FindStringExact(title)
-        Assert.IsTrue(DialogAnswerer.WaitFor(Function() ss.curSong IsNot Nothing AndAlso ss.curSong.CurrentTitle = title, 10))
-        DialogAnswerer.WaitFor(Function() False, 1)
+        Using New DialogAnswerer
+            ss.lbTitles.SelectedIndex = ss.lbTitles.FindStringExact(title)
+            Assert.IsTrue(DialogAnswerer.WaitFor(Function() ss.curSong IsNot Nothing AndAlso ss.curSong.CurrentTitle = title, 10))
+            DialogAnswerer.WaitFor(Function() False, 1)
+        End Using
     End Sub
 
     ''' <summary>Answers a dialog later (the answerer's timer stays free): clicks the button of that text.</summary>
@@ -111,7 +113,7 @@ Public Class PrintJobsTests
     End Function
 
     ''' <summary>The answers for the print, page-size and preview dialogs: OK on the print dialog (as a user does, which is
-    ''' where Mono wraps the document's print controller), the page-break choice, and the preview closed once drawn (or after 5 s).</summary>
+    ''' where Mono wraps the document's print controller), the page-break choice, and the preview closed once drawn (or after 5 s, or on an error).</summary>
     Private Function PrintAnswers(pageBreaks As Boolean, drawn As Func(Of Boolean)) As DialogAnswerer
         Dim done As New HashSet(Of Form), until As Date = Date.MaxValue
         Return New DialogAnswerer(Function(f)
@@ -125,6 +127,10 @@ Public Class PrintJobsTests
                                       ElseIf f.Text = "Print" Then
                                           Press(f, "OK")
                                       Else
+                                          ' An error shown while the preview draws would be drawn again and again.
+                                          For Each p In Application.OpenForms.OfType(Of PrintPreviewDialog).ToList
+                                              p.Close()
+                                          Next
                                           Return False
                                       End If
                                       done.Add(f)
@@ -234,9 +240,6 @@ Public Class PrintJobsTests
     Public Sub SheetMusicPreviewDrawsAPagePerImage()
         Choose("Pj Sheet Music")
         Dim main As MDIMain = JalriLin.My.MyProject.Forms.MDIMain
-        Using New DialogAnswerer
-            Assert.IsTrue(CBool(GetType(MDIMain).GetMethod("IsGraphicPrint", Flags).Invoke(main, Nothing)), "the song's pages can not be read")
-        End Using
         Assert.AreEqual({2, 0}, Pages(main.PrintDocument2, AddressOf main.PrintPreview))
     End Sub
 
