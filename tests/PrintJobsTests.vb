@@ -238,6 +238,7 @@ Public Class PrintJobsTests
 
     <Test>
     Public Sub SheetMusicPreviewDrawsAPagePerImage()
+        Choose("Pj Alpha")
         Choose("Pj Sheet Music")
         Dim main As MDIMain = JalriLin.My.MyProject.Forms.MDIMain
         Assert.AreEqual({2, 0}, Pages(main.PrintDocument2, AddressOf main.PrintPreview))
