@@ -84,7 +84,8 @@ Public Class PrintJobsTests
         Using New DialogAnswerer
             JalriLin.My.MyProject.Forms.MDIMain.Close()
         End Using
-        If cupsd IsNot Nothing AndAlso Not cupsd.HasExited Then cupsd.Kill()
+        If cupsd IsNot Nothing AndAlso Not cupsd.HasExited Then cupsd.Kill() : cupsd.WaitForExit(5000)
+        Directory.Delete(dir, True)
     End Sub
 
     Private Sub Choose(title As String)
