@@ -140,7 +140,7 @@ Partial Class MDIMain
             Using imagePrint
                 ' imageCount is 1-based while the image list is 0-based. Each page prints the
                 ' image at position imageCount - 1.
-                imagePrint = Image.FromFile(picFolder & "\" & PrintSong.Images(imageCount - 1).thisImagePath)
+                imagePrint = Image.FromFile((picFolder & "\" & PrintSong.Images(imageCount - 1).thisImagePath).Replace("\"c, IO.Path.DirectorySeparatorChar))
 
                 'Must maintain aspect ratio, start x at left margin and y at top margin If imgwidth > width of page
                 secondStart = 30
@@ -217,7 +217,8 @@ Partial Class MDIMain
                                 ' PrintDocument2 prints.
                                 PrintSong = CType(frm, SelectSong).curSong
                                 Using imagePrint
-                                    imagePrint = Image.FromFile(picFolder & "\" & PrintSong.Images(0).thisImagePath)
+                                    ' Mono's image loader takes no backslash paths.
+                                    imagePrint = Image.FromFile((picFolder & "\" & PrintSong.Images(0).thisImagePath).Replace("\"c, IO.Path.DirectorySeparatorChar))
                                     ' The first image decides the orientation for every page of
                                     ' the job.
                                     If imagePrint.Width > imagePrint.Height Then
@@ -258,6 +259,8 @@ Partial Class MDIMain
                     Dim ps As New PrintDialog
                     ps.Document = PrintDocument2
                     ps.ShowDialog()
+                    ' Mono's PrintDialog wraps the document's controller, which makes the preview print to the printer.
+                    PrintDocument2.PrintController = New StandardPrintController
                     With PrintPreviewDialog2
                         .WindowState = FormWindowState.Maximized
                         .UseAntiAlias = True
@@ -273,6 +276,7 @@ Partial Class MDIMain
             If frm IsNot Nothing Then
                 If frm.Name = "SelectSong" AndAlso mbPrintPlaylist = False Then
                     PrintDialog1.ShowDialog()
+                    PrintDocument1.PrintController = New StandardPrintController
                     ' Page breaks default to off. Only the print size dialog on the first tab can
                     ' turn them on.
                     mbPageBreak = False
@@ -342,6 +346,7 @@ Partial Class MDIMain
                 ' This flag makes PrintPage print the playlist titles instead of the current song.
                 ' It stays set until the next preview or song print clears it.
                 mbPrintPlaylist = True
+                PrintDocument1.PrintController = New StandardPrintController
                 PrintDocument1.Print()
             Catch ex As Exception
                 gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"))
