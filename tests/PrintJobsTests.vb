@@ -89,6 +89,9 @@ Public Class PrintJobsTests
     End Sub
 
     Private Sub Choose(title As String)
+        ' The song loads on a BackgroundWorker, whose completion must run on the UI thread's context (NUnit restores a
+        ' plain one for each test), else it builds and disposes the viewers from a pool thread.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         Using New DialogAnswerer
             ss.lbTitles.SelectedIndex = ss.lbTitles.FindStringExact(title)
             Assert.IsTrue(DialogAnswerer.WaitFor(Function() ss.curSong IsNot Nothing AndAlso ss.curSong.CurrentTitle = title, 10))
@@ -239,7 +242,6 @@ Public Class PrintJobsTests
 
     <Test>
     Public Sub SheetMusicPreviewDrawsAPagePerImage()
-        Choose("Pj Alpha")
         Choose("Pj Sheet Music")
         Dim main As MDIMain = JalriLin.My.MyProject.Forms.MDIMain
         Assert.AreEqual({2, 0}, Pages(main.PrintDocument2, AddressOf main.PrintPreview))
