@@ -14,6 +14,8 @@ Public Class CheckReg
             ' the chord list.
             If CurrentUser.FontIndex > pfc.Families.Length - 1 Then CurrentUser.FontIndex = pfc.Families.Length - 1
             ff = pfc.Families(CurrentUser.FontIndex)
+            ' libgdiplus can't make a Font from a private collection's family: take the installed one of that name where there is one
+            If FontFamily.Families.Any(Function(f) f.Name = ff.Name) Then ff = New FontFamily(ff.Name)
             subChords = New Collection
             With subChords
                 .Add("m") : .Add("min") : .Add("M") : .Add("maj") : .Add("sus") : .Add("aug") : .Add("dim") : .Add("add") : .Add(Chr(176)) 'Chr(176) = °

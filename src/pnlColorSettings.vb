@@ -99,6 +99,7 @@ Public Class pnlColorSettings
                 .fstyle = If(cbBold.Checked, FontStyle.Bold, FontStyle.Regular)
                 .saveFontFamily()
                 ff = GlobalVar.pfc.Families(.FontIndex)
+                If FontFamily.Families.Any(Function(f) f.Name = ff.Name) Then ff = New FontFamily(ff.Name)
                 gChgFont = True
             End If
         End With
