@@ -215,13 +215,18 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
-    Public Sub SelectedSongShowsItsChordSheetInItsOwnKeyAndTransposes()
+    Public Sub SelectedSongShowsItsChordSheetInItsOwnKeyWithCapoChordsAndTransposes()
         AddSong("Transpose Song", "C       G" & vbCrLf & "Amazing line")
         Dim ss = OpenSong("Transpose Song")
         Assert.AreEqual("Transpose Song", ss.curSong.defTitle)
         StringAssert.StartsWith("0 (C)", ss.cbachgKey.Text)
         StringAssert.StartsWith("C       G", ss.rtbSong.Text)
         StringAssert.Contains("Amazing line", ss.rtbSong.Text)
+        ss.chkCapo.Checked = True
+        ss.cbaCapoKey.SelectedItem = "A"
+        Dim capo = CType(GetType(SelectSong).GetField("rtbCapo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ss), RichTextBox)
+        StringAssert.StartsWith("C(A)    G(E)", capo.Text)
+        ss.chkCapo.Checked = False
         ss.cbachgKey.SelectedIndex = 4
         StringAssert.StartsWith("D       A", ss.rtbSong.Text)
     End Sub
