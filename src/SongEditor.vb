@@ -62,6 +62,7 @@ Public Class SongEditor
                 MDIMain.FileMenu.Enabled = True
                 MDIMain.enableOpenButtons(True)
                 MDIMain.enableSaveButton(False)
+                MDIMain.ToolStripMain.PerformLayout()
             Else
                 If mbMusicDisposed = False Then
                     Try
