@@ -284,6 +284,37 @@ Public Class MainWindowJobsTests
         frm.Close()
     End Sub
 
+    ''' <summary>Power of one frequency in the first second of a 16-bit mono WAV stream.</summary>
+    Private Shared Function Power(wav As Stream, hz As Double) As Double
+        Dim b(CInt(wav.Length) - 1) As Byte
+        wav.Position = 0
+        wav.Read(b, 0, b.Length)
+        Dim rate As Integer = BitConverter.ToInt32(b, 24), c As Double, s As Double
+        For i As Integer = 0 To Math.Min(rate, (b.Length - 44) \ 2) - 1
+            c += BitConverter.ToInt16(b, 44 + 2 * i) * Math.Cos(2 * Math.PI * hz * i / rate)
+            s += BitConverter.ToInt16(b, 44 + 2 * i) * Math.Sin(2 * Math.PI * hz * i / rate)
+        Next
+        Return c * c + s * s
+    End Function
+
+    <Test>
+    Public Sub EachStringClickedOnTheTunersNeckPlaysItsOwnPitch()
+        Dim heard As New List(Of Integer)
+        Dialogs(Sub() Main.tsbTuner.PerformClick(),
+                Sub(f)
+                    Dim neck As PictureBox = CType(f, Tuner).PictureBox1
+                    Dim player = CType(GetType(Tuner).GetField("SoundPlayer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Media.SoundPlayer)
+                    For Each band In {(98, 82.41), (111, 110.0), (124, 146.83), (137, 196.0), (150, 246.94), (163, 329.63)}
+                        If Not neck.ClientRectangle.Contains(250, band.Item1) Then Continue For
+                        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(neck, {New MouseEventArgs(MouseButtons.Left, 1, 250, band.Item1, 0)})
+                        If player.Stream Is Nothing Then Continue For
+                        Dim p As Double = Power(player.Stream, band.Item2)
+                        If p > Power(player.Stream, band.Item2 * 0.97) AndAlso p > Power(player.Stream, band.Item2 * 1.03) Then heard.Add(CInt(band.Item2))
+                    Next
+                End Sub)
+        Assert.AreEqual({82, 110, 147, 196, 247, 330}, heard.ToArray)
+    End Sub
+
     <Test>
     Public Sub MenuItemsAndButtonsReachTheirForms()
         OpenSong("")
