@@ -200,6 +200,10 @@ Partial Public Class MDIMain
             If gChgLib Then SelectSong.RefreshData()
             SelectSong.Activate()
         Else
+            ' Under Mono an MDI child keeps a normal size only if it is Normal when it joins the parent; shown
+            ' maximized from the start, it shrinks to a title bar whenever another child (the song editor) is
+            ' maximized, and its title list, with no room for a row, throws when it is bound to a single row.
+            SelectSong.WindowState = FormWindowState.Normal
             SelectSong.MdiParent = Me
             SelectSong.WindowState = FormWindowState.Maximized
             SelectSong.Show()

@@ -280,6 +280,21 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub FirstSongSavedIntoTheEmptiedSongListIsListed()
+        AddSong("Soon Deleted Test", "C        G" & vbLf & "Here for a while")
+        SelectInList("Soon Deleted Test")
+        While List.lbTitles.Items.Count > 0
+            Dim before As Integer = List.lbTitles.Items.Count
+            List.lbTitles.ClearSelected()
+            List.lbTitles.SelectedIndex = 0
+            Dialogs(Sub() List.startDeleteSong())
+            Assert.Less(List.lbTitles.Items.Count, before)
+        End While
+        AddSong("First Again Test", "G        D" & vbLf & "Starting over")
+        Assert.AreEqual({"First Again Test"}, List.lbTitles.Items.Cast(Of Object).Select(Function(o) List.lbTitles.GetItemText(o)).ToArray)
+    End Sub
+
+    <Test>
     Public Sub NewAuthorAndTempoAreSavedWithTheSong()
         Dim song As Song = AddSong("Author Tempo Test", "G        D" & vbLf & "Wind across the water", Sub(ed)
             ShowPanel(ed, "nodeAuthors")
