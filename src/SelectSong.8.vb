@@ -94,16 +94,45 @@ exitSub:
         If curSong IsNot Nothing Then
             Select Case tcSongs.SelectedIndex
                 Case 0
-                    If lbTitles.SelectedItem IsNot Nothing Then
-                    End If
+                    If lbTitles.SelectedItem IsNot Nothing Then RemoveSongLink()
                 Case 1
-                    If lbSearch.SelectedItem IsNot Nothing Then
-                    End If
+                    If lbSearch.SelectedItem IsNot Nothing Then RemoveSongLink()
                 Case 2
-                    If lbIndex.SelectedItem IsNot Nothing Then
-                    End If
+                    If lbIndex.SelectedItem IsNot Nothing Then RemoveSongLink()
             End Select
         End If
+    End Sub
+    ''' <summary>
+    ''' Deletes one of the song's links from SongLinks. A song with more than one link has the user
+    ''' pick it from a popup list of the link names at the mouse.
+    ''' </summary>
+    Private Sub RemoveSongLink()
+        Dim i As Integer = 0
+        If curSong.SLinks.Count = 0 Then Exit Sub
+        If curSong.SLinks.Count > 1 Then
+            Dim linkNames As New Collection
+            For Each tLink As LinkIcon In curSong.SLinks
+                linkNames.Add(tLink.LinkName)
+            Next
+            Using pSel As New PopupContainer(linkNames, lbTitles.Font.Size, ForeColor, BackColor, -1, 300)
+                pSel.Location = MousePosition
+                If pSel.ShowDialog <> DialogResult.OK Then Exit Sub
+                i = pSel.gSelItem.itemIndex
+            End Using
+        End If
+        Try
+            Using vistaDBConSong As New VistaDB.Provider.VistaDBConnection(dbConnections.curConString)
+                vistaDBConSong.Open()
+                Dim VistaDBRemoveLinkCmd As VistaDB.Provider.VistaDBCommand = vistaDBConSong.CreateCommand
+                VistaDBRemoveLinkCmd.CommandText = "Delete from SongLinks where LinkID = @linkID"
+                VistaDBRemoveLinkCmd.Parameters.AddWithValue("@linkID", curSong.SLinks(i).LinkID)
+                VistaDBRemoveLinkCmd.ExecuteNonQuery()
+            End Using
+            curSong.SLinks = Nothing
+            displaySongLinks()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, LanguageStrings.getLangMessage("Error"))
+        End Try
     End Sub
 
     Public Sub resizeDisplay()

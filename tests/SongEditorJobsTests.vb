@@ -280,6 +280,24 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub RemoveWebLinkDeletesTheLinkPicked()
+        Dim song As Song = AddSong("Two Links Test", "A        D" & vbLf & "Two roads to town")
+        For Each name As String In {"Chart Link Test", "Video Link Test"}
+            Dim icon As New LinkIcon With {.DefaultName = name, .LinkName = name, .iconGUID = Guid.NewGuid.ToString, .gj = Png()}
+            Assert.IsTrue(icon.spLinkIconUpdated("insert") AndAlso icon.spSongLinkUpdated("insert", song.SongID))
+        Next
+        Dim pick As Action(Of Form) = Sub(fo)
+                                          Dim lb As ListBox = CType(fo, PopupContainer).ctlItems.lbCtl
+                                          lb.SelectedIndex = lb.FindStringExact("Video Link Test")
+                                          GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lb, {EventArgs.Empty})
+                                      End Sub
+        Assert.AreEqual({"PopupContainer"}, Dialogs(Sub() SelectInList("Two Links Test").RemoveWebLinkToolStripMenuItem.PerformClick(), answer:=pick).ToArray)
+        Assert.AreEqual(0, Count("select count(*) from SongLinks where SongID = @SongID and LinkName = 'Video Link Test'", song.SongID))
+        Assert.AreEqual(1, Count("select count(*) from SongLinks where SongID = @SongID", song.SongID))
+        Assert.AreEqual(1, List.flLinks.Controls.Count)
+    End Sub
+
+    <Test>
     Public Sub FirstSongSavedIntoTheEmptiedSongListIsListed()
         AddSong("Soon Deleted Test", "C        G" & vbLf & "Here for a while")
         SelectInList("Soon Deleted Test")
