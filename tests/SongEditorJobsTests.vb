@@ -280,6 +280,39 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub RemoveWebLinkDeletesTheLinkPicked()
+        Dim song As Song = AddSong("Two Links Test", "A        D" & vbLf & "Two roads to town")
+        For Each name As String In {"Chart Link Test", "Video Link Test"}
+            Dim icon As New LinkIcon With {.DefaultName = name, .LinkName = name, .iconGUID = Guid.NewGuid.ToString, .gj = Png()}
+            Assert.IsTrue(icon.spLinkIconUpdated("insert") AndAlso icon.spSongLinkUpdated("insert", song.SongID))
+        Next
+        Dim pick As Action(Of Form) = Sub(fo)
+                                          Dim lb As ListBox = CType(fo, PopupContainer).ctlItems.lbCtl
+                                          lb.SelectedIndex = lb.FindStringExact("Video Link Test")
+                                          GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lb, {EventArgs.Empty})
+                                      End Sub
+        Assert.AreEqual({"PopupContainer"}, Dialogs(Sub() SelectInList("Two Links Test").RemoveWebLinkToolStripMenuItem.PerformClick(), answer:=pick).ToArray)
+        Assert.AreEqual(0, Count("select count(*) from SongLinks where SongID = @SongID and LinkName = 'Video Link Test'", song.SongID))
+        Assert.AreEqual(1, Count("select count(*) from SongLinks where SongID = @SongID", song.SongID))
+        Assert.AreEqual(1, List.flLinks.Controls.Count)
+    End Sub
+
+    <Test>
+    Public Sub FirstSongSavedIntoTheEmptiedSongListIsListed()
+        AddSong("Soon Deleted Test", "C        G" & vbLf & "Here for a while")
+        SelectInList("Soon Deleted Test")
+        While List.lbTitles.Items.Count > 0
+            Dim before As Integer = List.lbTitles.Items.Count
+            List.lbTitles.ClearSelected()
+            List.lbTitles.SelectedIndex = 0
+            Dialogs(Sub() List.startDeleteSong())
+            Assert.Less(List.lbTitles.Items.Count, before)
+        End While
+        AddSong("First Again Test", "G        D" & vbLf & "Starting over")
+        Assert.AreEqual({"First Again Test"}, List.lbTitles.Items.Cast(Of Object).Select(Function(o) List.lbTitles.GetItemText(o)).ToArray)
+    End Sub
+
+    <Test>
     Public Sub NewAuthorAndTempoAreSavedWithTheSong()
         Dim song As Song = AddSong("Author Tempo Test", "G        D" & vbLf & "Wind across the water", Sub(ed)
             ShowPanel(ed, "nodeAuthors")
