@@ -280,6 +280,38 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub WebLinkAndPartAssignedInTheEditorAreSavedWithTheSong()
+        Dim icon As New LinkIcon With {.DefaultName = "Editor Link Test", .DefaultURL = "https://example.org/editor", .iconGUID = Guid.NewGuid.ToString, .gj = Png(), .canAssignIcon = True}
+        Assert.IsTrue(icon.spLinkIconUpdated("insert"))
+        Dim flute As Integer = GlobalVar.dbConnections.getPartIDfromName("Flute Test")
+        Dim page As String = Path.Combine(Path.GetTempPath(), "jobsC flute page.png")
+        Using bmp As New Drawing.Bitmap(300, 400)
+            bmp.Save(page, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim song As Song = AddSong("Editor Link Test", "B        F#" & vbLf & "Harbour lights", Sub(ed)
+            ShowPanel(ed, "nodeLinks")
+            Assert.AreEqual({"assignLinkIcons"}, Dialogs(Sub() ed.pnlLinks.AddToList(), answer:=
+                Sub(fo)
+                    Dim dlg = CType(fo, assignLinkIcons)
+                    Dim item As ListViewItem = dlg.lvIcons.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Editor Link Test")
+                    item.Selected = True : item.Selected = False : item.Selected = True
+                    dlg.tsbAssign.PerformClick()
+                End Sub).ToArray)
+            ShowPanel(ed, "nodeMusic")
+            Dialogs(Sub() ed.pnlMusic.tsAddPart.PerformClick(), answer:=
+                Sub(fo)
+                    Dim dlg = CType(fo, NewPart)
+                    dlg.lbParts.SelectedIndex = dlg.lbParts.FindStringExact("Flute Test")
+                    dlg.btnOK.PerformClick()
+                End Sub)
+            ed.pnlMusic.tcaMenu.SelectedTab = ed.pnlMusic.tpImage
+            Dialogs(Sub() ed.pnlMusic.btnImportImage.PerformClick(), page)
+        End Sub)
+        Assert.AreEqual(1, Count("select count(*) from SongLinks where SongID = @SongID and LinkURL = 'https://example.org/editor'", song.SongID))
+        Assert.AreEqual(flute, Count("select PartID from UserSongParts where SongID = @SongID", song.SongID))
+    End Sub
+
+    <Test>
     Public Sub NewAuthorAndTempoAreSavedWithTheSong()
         Dim song As Song = AddSong("Author Tempo Test", "G        D" & vbLf & "Wind across the water", Sub(ed)
             ShowPanel(ed, "nodeAuthors")

@@ -90,7 +90,8 @@ Namespace VistaDB.Provider
             OpenRunner().Dispose()
         End Sub
 
-        ' Commands join the open transaction of their connection (SQLite transactions belong to the connection).
+        ' Commands join the open transaction of their connection (SQLite transactions belong to the connection), or
+        ' that of the connection of this thread holding one on the same file (VistaDBConnection.Engine).
         Private Function OpenConnection() As VistaDBConnection
             Dim con = If(mConnection, If(mTransaction IsNot Nothing, mTransaction.Connection, Nothing))
             If con Is Nothing OrElse con.Inner Is Nothing Then Throw New InvalidOperationException("The command needs an open connection.")
@@ -98,7 +99,7 @@ Namespace VistaDB.Provider
         End Function
 
         Private Function OpenRunner() As TSqlRunner
-            Return New TSqlRunner(OpenConnection().Inner, Me)
+            Return New TSqlRunner(OpenConnection().Engine, Me)
         End Function
 
         Public Overrides Function ExecuteNonQuery() As Integer

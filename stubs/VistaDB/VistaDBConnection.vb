@@ -1,7 +1,10 @@
 ' Stand-in for VistaDB (embedded database engine): connection and transaction. The database file is an SQLite
-' file opened through Mono.Data.Sqlite; all commands on a connection share its open transaction.
+' file opened through Mono.Data.Sqlite; all commands on a connection share its open transaction. While a connection
+' holds a transaction, the other connections of its thread to the same file run their commands on its SQLite
+' connection, inside that transaction (as on VistaDB's one in-process engine), instead of waiting for its lock.
 Imports System.Data.Common
 Imports System.IO
+Imports System.Threading
 Imports Mono.Data.Sqlite
 Imports VistaDB.Diagnostic
 
@@ -12,6 +15,9 @@ Namespace VistaDB.Provider
         Private mConString As String = ""
         Friend Inner As SqliteConnection
         Friend CurrentTransaction As VistaDBTransaction
+        Private Shared ReadOnly Holders As New Dictionary(Of String, VistaDBConnection)
+        Private mHolderKey As String
+        Private mHolderThread As Integer
 
         Public Sub New()
         End Sub
@@ -88,6 +94,25 @@ Namespace VistaDB.Provider
             Return c
         End Function
 
+        ' The SQLite connection this connection's commands run on: that of the connection of this thread holding a
+        ' transaction on the same file, else its own.
+        Friend ReadOnly Property Engine As SqliteConnection
+            Get
+                Dim holder As VistaDBConnection = Nothing
+                SyncLock Holders
+                    If Inner IsNot Nothing AndAlso Holders.TryGetValue(IO.Path.GetFullPath(DataSource), holder) AndAlso holder.mHolderThread = Thread.CurrentThread.ManagedThreadId Then Return holder.Inner
+                End SyncLock
+                Return Inner
+            End Get
+        End Property
+
+        Friend Sub ReleaseHolder()
+            SyncLock Holders
+                If mHolderKey IsNot Nothing Then Holders.Remove(mHolderKey)
+                mHolderKey = Nothing
+            End SyncLock
+        End Sub
+
         Public Overrides Sub Open()
             If Inner IsNot Nothing Then Throw New InvalidOperationException("The connection is already open.")
             Inner = OpenFile(DataSource, IsReadOnlyMode)
@@ -96,6 +121,7 @@ Namespace VistaDB.Provider
 
         Public Overrides Sub Close()
             If Inner Is Nothing Then Return
+            ReleaseHolder()
             Inner.Dispose()
             Inner = Nothing
             CurrentTransaction = Nothing
@@ -119,6 +145,14 @@ Namespace VistaDB.Provider
         Protected Overrides Function BeginDbTransaction(isolationLevel As IsolationLevel) As DbTransaction
             If Inner Is Nothing Then Throw New InvalidOperationException("The connection is not open.")
             CurrentTransaction = New VistaDBTransaction(Me, Inner.BeginTransaction())
+            Dim key = IO.Path.GetFullPath(DataSource)
+            SyncLock Holders
+                If Not Holders.ContainsKey(key) Then
+                    Holders(key) = Me
+                    mHolderKey = key
+                    mHolderThread = Thread.CurrentThread.ManagedThreadId
+                End If
+            End SyncLock
             Return CurrentTransaction
         End Function
 
@@ -164,6 +198,7 @@ Namespace VistaDB.Provider
             If mInner Is Nothing Then Throw New InvalidOperationException("The transaction has already been committed or rolled back.")
             If commit Then mInner.Commit() Else mInner.Rollback()
             mInner = Nothing
+            mConnection.ReleaseHolder()
             If mConnection.CurrentTransaction Is Me Then mConnection.CurrentTransaction = Nothing
         End Sub
 
