@@ -130,7 +130,8 @@ Public Class EditLinks
       End Try
 
       With pmySong
-         .SLinks = Nothing
+         ' An edited song's links are read again; a new song keeps those it was given (a duplicate's).
+         If mbEdit Then .SLinks = Nothing
          Dim nLinks As Integer = .SLinks.Count
          If nLinks > 0 Then
             For i As Integer = 0 To .SLinks.Count - 1

@@ -243,11 +243,13 @@ Partial Public Class SelectSong
             Dim iL As LinkIcon
             For t = 0 To curSong.SLinks.Count - 1
                 iL = New LinkIcon
+                iL.iconID = curSong.SLinks(t).iconID
                 iL.iconGUID = curSong.SLinks(t).iconGUID
                 iL.gj = curSong.SLinks(t).gj
                 iL.LinkName = curSong.SLinks(t).LinkName
                 iL.LinkURL = curSong.SLinks(t).LinkURL
                 iL.canEditSongLink = curSong.SLinks(t).canEditSongLink
+                f.maintSong.SLinks.Add(iL)
             Next
         End If
         f.maintSong.ppsMusic = curSong.ppsMusic
