@@ -28,6 +28,7 @@ Public Class imagectl
     Private pWidth, pHeight As Integer
     Private pagePath As String = ""
     Private pageThreshold As Integer, pageBack As Color = Color.White, pageText As Color = Color.Black
+    Private lens As PictureBox
 
     Public ReadOnly Property hRes As Single
         Get
@@ -52,6 +53,33 @@ Public Class imagectl
 
     Public Sub New()
         mypb = New GdViewer
+        AddHandler mypb.MouseMove, AddressOf magnify
+        AddHandler mypb.MouseLeave, Sub() If lens IsNot Nothing Then lens.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' While MagnifyOn, a lens beside the pointer, on the viewer's parent, shows the viewer's
+    ''' picture around the pointer at twice its size; leaving the viewer hides it.
+    ''' </summary>
+    Private Sub magnify(sender As Object, e As MouseEventArgs)
+        If Not MagnifyOn OrElse ctl_CurrentImage = 0 OrElse mypb.Parent Is Nothing Then
+            If lens IsNot Nothing Then lens.Visible = False
+            Exit Sub
+        End If
+        If lens Is Nothing Then lens = New PictureBox With {.Size = New Size(240, 160), .BorderStyle = BorderStyle.FixedSingle}
+        Dim zoomed As New Bitmap(lens.Width, lens.Height)
+        Using shot As New Bitmap(mypb.Width, mypb.Height), g As Graphics = Graphics.FromImage(zoomed)
+            mypb.DrawToBitmap(shot, New Rectangle(0, 0, shot.Width, shot.Height))
+            g.Clear(mypb.BackColor)
+            g.DrawImage(shot, New Rectangle(0, 0, zoomed.Width, zoomed.Height), New Rectangle(e.X - zoomed.Width \ 4, e.Y - zoomed.Height \ 4, zoomed.Width \ 2, zoomed.Height \ 2), GraphicsUnit.Pixel)
+        End Using
+        If lens.Image IsNot Nothing Then lens.Image.Dispose()
+        lens.Image = zoomed
+        lens.Parent = mypb.Parent
+        Dim p As Point = mypb.Parent.PointToClient(mypb.PointToScreen(e.Location))
+        lens.Location = New Point(If(p.X + 20 + lens.Width > mypb.Parent.Width, p.X - 20 - lens.Width, p.X + 20), p.Y + 20)
+        lens.Visible = True
+        lens.BringToFront()
     End Sub
     ''' <summary>Image and file work only, with no viewer.</summary>
     Public Sub New(noViewer As Boolean)

@@ -208,7 +208,7 @@ Public Class FullScreenJobsTests
     End Sub
 
     <Test>
-    Public Sub ASymbolAMarkAndAPageJumpPickedFromThePalettesArePlacedOnThePage()
+    Public Sub ASymbolAMarkAndAPageJumpPickedFromThePalettesArePlacedOnThePageAndTheJumpIsFollowed()
         Dim fs As FullScreenNew = openFullScreen()
         Dim v As GdPicture14.GdViewer = page(fs)
         Dim mid As Point = v.PointToScreen(New Point(v.Width \ 2, v.Height \ 2))
@@ -233,6 +233,10 @@ Public Class FullScreenJobsTests
             place(fs.tsPageJump, "flpPages", 450, Sub(f) CType(f, InsertGoTo).nudPage.Value = 2)
             Assert.AreEqual({"", "3", ""}, Enumerable.Range(before, 3).Select(Function(i) CStr(v.GetAnnotationFromIdx(i).Tag)).ToArray)
             Assert.AreEqual("2", v.GetAnnotationFromIdx(before + 2).ClientTag)
+            fs.tsmSave.PerformClick()
+            Dim jump As Point = v.PointToScreen(New Point(150, 450))
+            tap(v, jump.X, jump.Y)
+            Assert.AreEqual("2 of 2", fs.lblpaging.Text, "a tap on the saved page jump shows its page")
         Finally
             Using New DialogAnswerer
                 fs.FullScreen_KeyDown(fs, New KeyEventArgs(Keys.Escape))

@@ -117,4 +117,25 @@ Public Class ImageCtlTests
         Assert.AreNotEqual(GdPicture14.GdPictureStatus.OK, ic.openPDF(Path.Combine(dir, "none.pdf")))
         Assert.AreEqual(0, ic.returnImageFromPDF(150, False, 0, 1, 90, Color.White, Color.Black, True))
     End Sub
+
+    <Test>
+    Public Sub TheMagnifierShowsThePageUnderThePointerTwiceAsLargeWhileOn()
+        Dim file As String = Path.Combine(dir, "page.png")
+        page(0).Save(file)
+        Dim host As New Panel With {.Width = 400, .Height = 600}
+        Dim ic As New imagectl(0, 600, host, 1)
+        ic.displayPicImage(file, 0, Color.Black, Color.White, True)
+        Dim move = Sub() GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ic.mypb, {New MouseEventArgs(MouseButtons.None, 0, 200, 52, 0)})
+        ic.MagnifyOn = True
+        move()
+        Dim lens As PictureBox = host.Controls.OfType(Of PictureBox).Single()
+        Assert.IsTrue(lens.Visible)
+        Using shown As New Bitmap(lens.Image)
+            Dim dark As Integer = Enumerable.Range(40, 80).Count(Function(y) shown.GetPixel(shown.Width \ 2, y).GetBrightness() < 0.5)
+            Assert.AreEqual(8, dark, 1, "the 4-pixel bar under the pointer, twice as tall")
+        End Using
+        ic.MagnifyOn = False
+        move()
+        Assert.IsFalse(lens.Visible)
+    End Sub
 End Class

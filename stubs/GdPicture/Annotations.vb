@@ -22,7 +22,7 @@ Namespace GdPicture14.Annotations
             AnnotationTypeFreeHand = 10
             AnnotationTypeFreeHandHighlighter = 11
             AnnotationTypeLink = 13
-            AnnotationType_Link = 13
+            AnnotationType_Link = 7
             GdPictureAnnotationTypeAnnotationRectangleHighlighter = 2
             GdPictureAnnotationTypeAnnotationLineArrow = 4
             GdPictureAnnotationTypeAnnotationText = 8
