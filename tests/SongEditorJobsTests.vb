@@ -204,8 +204,10 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
-    Public Sub DuplicateIsSavedAsANewSongUnderItsOwnTitle()
+    Public Sub DuplicateIsSavedAsANewSongUnderItsOwnTitleWithItsWebLinks()
         Dim original As Song = AddSong("Duplicate Source Test", "D        A" & vbLf & "Rivers run to the sea")
+        Dim icon As New LinkIcon With {.DefaultName = "Duplicate Link Test", .LinkName = "Duplicate Link Test", .iconGUID = Guid.NewGuid.ToString, .gj = Png()}
+        Assert.IsTrue(icon.spLinkIconUpdated("insert") AndAlso icon.spSongLinkUpdated("insert", original.SongID))
         SelectInList("Duplicate Source Test").CreateDuplicate()
         Dim ed As SongEditor = Editor()
         Assert.IsFalse(ed.mbEdit)
@@ -216,6 +218,7 @@ Public Class SongEditorJobsTests
         VistaDBConn.setThisSong(stored, copy.SongID)
         Assert.AreEqual("Duplicate Copy Test", stored.Titles(1))
         StringAssert.Contains("Rivers run to the sea", stored.Lyrics)
+        Assert.AreEqual(1, Count("select count(*) from SongLinks where SongID = @SongID and LinkName = 'Duplicate Link Test'", copy.SongID))
     End Sub
 
     <Test>
