@@ -286,10 +286,8 @@ Public Class dbConClass
                             End If
                             structName = "PM5Backup_preparts_" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(DateAndTime.TimeString(), ":", "_")
                             strdestFile = strBackupDir & "\" & structName
-                            ' AllDialogs shows the copy progress and any error dialogs to the
-                            ' user. Errors and cancellation are caught below, and the upgrade goes
-                            ' on without a backup.
-                            My.Computer.FileSystem.CopyFile(pcurPath & "\PM5jubaldb.vdb5", strdestFile & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+                            ' A failed copy is caught below, and the upgrade goes on without a backup.
+                            My.Computer.FileSystem.CopyFile(pcurPath & "\PM5jubaldb.vdb5", strdestFile & "\PM5jubaldb.vdb5")
 
                         Catch ex As System.Exception
                             'problem trying to backup the original database

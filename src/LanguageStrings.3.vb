@@ -46,7 +46,7 @@ Partial Module LanguageStrings
                     Case "French"
                         Return " titres, "
                     Case "German"
-                        Return "Titel, "
+                        Return " Titel, "
                 End Select
             Case " titles"
                 Select Case GlobalVar.CurrentUser.UserLanguage

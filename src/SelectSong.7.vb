@@ -140,7 +140,7 @@ Partial Public Class SelectSong
 
             ' On tab 0 nothing happens. The other tabs only act on rtbLyrics2.
             If tcDisplayType.SelectedIndex <> 0 Then
-                rtbLyrics2.SelectAll()
+                rtbLyrics2.Select(0, rtbLyrics2.TextLength)
                 rtbLyrics2.Focus()
             End If
 

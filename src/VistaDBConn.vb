@@ -2175,6 +2175,7 @@ Module VistaDBConn
                         & " and BookName = '" & Replace(strImpLibrary, "'", "''") & "') Insert into SongBook(songID, songNo, BookName) Values(" _
                         & intID & ", '', '" & Replace(strImpLibrary, "'", "''") & "')"
 
+                    cmd.ExecuteNonQuery()
                     UpdateSongLibraries = "True"
                 End With
             Catch ex As Exception

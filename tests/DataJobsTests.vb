@@ -296,9 +296,11 @@ Public Class DataJobsTests
         End Using
 
         DeleteSong(id)
+        VistaDBConn.createLib("Import Test Library")
         Dim imp As New ImportPMzip
         Answer(Sub() imp.ShowDialog(), OnForm("ImportPMzip", Sub(fo)
                                                                   imp.tbFile.Text = package
+                                                                  imp.cbLibrary.SelectedItem = "Import Test Library"
                                                                   imp.OK_Button.PerformClick()
                                                               End Sub))
         Assert.AreEqual(DialogResult.OK, imp.DialogResult)
@@ -307,6 +309,7 @@ Public Class DataJobsTests
         Dim newId = SongID("Exported Anthem")
         Assert.Greater(newId, 0)
         CollectionAssert.AreEqual(pages, Images(newId))
+        Assert.AreEqual(1, Rows("SELECT count(*) FROM SongBook WHERE SongID = @p0 AND BookName = 'Import Test Library'", newId)(0)(0))
     End Sub
     <Test>
     Public Sub SongsOfAnotherDatabaseAreImported()

@@ -123,6 +123,19 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
+    Public Sub OldDatabaseIsBackedUpBeforeItsUpgrade()
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim cmd As VistaDBCommand = con.CreateCommand()
+            cmd.CommandText = "ALTER TABLE Songs DROP COLUMN songnumber"
+            cmd.ExecuteNonQuery()
+        End Using
+        GlobalVar.initialisedb()
+        Dim backups = Path.Combine(GlobalVar.dbConnections.curDataPath, "backups")
+        Assert.AreEqual(1, Directory.GetFiles(backups, "PM5jubaldb.vdb5", SearchOption.AllDirectories).Length)
+    End Sub
+
+    <Test>
     Public Sub UnregisteredCopyIsRefusedByActivation()
         Assert.IsFalse(New UserRegistration().IsRegistered)
         JalriLin.My.MySettings.Default.Item("PingHost") = "127.0.0.1"
@@ -187,6 +200,18 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
+    Public Sub GermanSongCountReadsTitel()
+        AddSong("Count Song", "G" & vbCrLf & "x")
+        GlobalVar.CurrentUser.UserLanguage = "German"
+        Try
+            Dim ss = OpenSong("Count Song")
+            StringAssert.StartsWith(ss.lbTitles.Items.Count & " Titel, ", ss.lblRecs.Text)
+        Finally
+            GlobalVar.CurrentUser.UserLanguage = "English"
+        End Try
+    End Sub
+
+    <Test>
     Public Sub TypingATitleAndSearchingLyricsTextFindTheSong()
         AddSong("Search Song", "E  B" & vbCrLf & "Zephyrwords in the lyrics")
         Dim ss = OpenSong("")
@@ -224,6 +249,16 @@ Public Class MainWindowJobsTests
         StringAssert.Contains("Amazing line", ss.rtbSong.Text)
         ss.cbachgKey.SelectedIndex = 4
         StringAssert.StartsWith("D       A", ss.rtbSong.Text)
+    End Sub
+
+    <Test>
+    Public Sub SelectAllThenCopyOnTheLyricsTabCopiesTheLyrics()
+        AddSong("Copy Song", "C       G" & vbCrLf & "Copied line" & vbCrLf)
+        Dim ss = OpenSong("Copy Song")
+        ss.tcDisplayType.SelectedIndex = 1
+        ss.cmSelAll.PerformClick()
+        ss.cmCopy.PerformClick()
+        StringAssert.StartsWith("Copied line", Clipboard.GetText())
     End Sub
 
     <Test>
