@@ -893,9 +893,10 @@ Partial Public Class SelectSong
         ' Remember the position so the selection stays near the deleted song after the reload.
         Dim i As Integer = lb.SelectedIndex
         ' mbFirst is False during the reload, so selection changes made by code are treated as
-        ' such.
+        ' such. The selection is cleared, so the reselect below loads the song now at that place.
         mbFirst = False
         RefreshData()
+        lb.ClearSelected()
         mbFirst = True
         ' The active search is run again so the list no longer holds the deleted song.
         Select Case lb.Name

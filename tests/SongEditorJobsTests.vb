@@ -306,8 +306,6 @@ Public Class SongEditorJobsTests
         SelectInList("Soon Deleted Test")
         While List.lbTitles.Items.Count > 0
             Dim before As Integer = List.lbTitles.Items.Count
-            List.lbTitles.ClearSelected()
-            List.lbTitles.SelectedIndex = 0
             Dialogs(Sub() List.startDeleteSong())
             Assert.Less(List.lbTitles.Items.Count, before)
         End While
