@@ -119,7 +119,7 @@ Public Class AddLinkIcon
                 ' Read the image file into a byte array
                 Dim fs As New System.IO.FileStream(filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                 Dim br As New System.IO.BinaryReader(fs)
-                Dim imgbin(fs.Length) As Byte
+                Dim imgbin(fs.Length - 1) As Byte
 
                 br.Read(imgbin, 0, fs.Length)
                 fs.Close()
@@ -146,7 +146,7 @@ Public Class AddLinkIcon
                         curIcon = newIcon
                         If curIcons Is Nothing Then curIcons = New Collection
                         ' Collection keys must be unique, so a duplicate iconID key throws here;
-                        ' the empty handler below swallows it and the dialog stays open.
+                        ' the handler below reports it and the dialog stays open.
                         curIcons.Add(curIcon, curIcon.iconID.ToString)
                         enablectls(True)
                         DialogResult = System.Windows.Forms.DialogResult.OK
@@ -157,7 +157,7 @@ Public Class AddLinkIcon
                 End With
 
             Catch ex As Exception
-                'ignore
+                ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
 
             End Try
 
