@@ -95,7 +95,8 @@ Public Class Backupnew
                             statusbar.Items(0).Text = "File missing: " & picFolder & "\" & .allImages.Item(i).ToString
                         End If
                     Catch ex As Exception
-                        statusbar.Items(0).Text = strMessage & "Error copying: " & picFolder & "\" & .allImages.Item(i).ToString
+                        strMessage = strMessage & "Error copying: " & picFolder & "\" & .allImages.Item(i).ToString & " (" & ex.Message & ")" & vbCrLf
+                        statusbar.Items(0).Text = "Error copying: " & picFolder & "\" & .allImages.Item(i).ToString
                     End Try
 
                     ' Uses totNumber, not Count. The value must stay within 0 to 100, so totNumber
@@ -144,14 +145,18 @@ Public Class Backupnew
                 lngFolderSize = finfo.Length + pimagesclass.totSize
 
                 ' now get all annotations
-                Dim finfoforAnnot() As FileInfo
-                finfoforAnnot = .GetDirectoryInfo(picFolder & "\Annotations").GetFiles()
-                For Each finfo In finfoforAnnot
-                    lngFolderSize += finfo.Length
-                Next
+                If .DirectoryExists(picFolder & "\Annotations") Then
+                    Dim finfoforAnnot() As FileInfo
+                    finfoforAnnot = .GetDirectoryInfo(picFolder & "\Annotations").GetFiles()
+                    For Each finfo In finfoforAnnot
+                        lngFolderSize += finfo.Length
+                    Next
+                End If
 
             End With
         Catch ex As Exception
+            gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")   ' "Error"
+            Throw
         End Try
 
         ' Divides bytes by 1,000,000, so 2,500,000 shows as "2.50Mb".
@@ -167,7 +172,7 @@ Public Class Backupnew
         Dim expectedSize As Integer
         With Me.statusbar
             expectedSize = .Size.Width - 20
-            If .Items(0).Visible And expectedSize > 20 And .Items(0).Size.Width < expectedSize Then
+            If .Items(0).Visible And expectedSize > 20 And .Items(0).Size.Width >= expectedSize Then
                 While (.Items(0).Size.Width >= expectedSize)
                     Try
                         .Items(0).Text = Mid(.Items(0).Text, 1, .Items(0).Text.Length - 2)
@@ -189,10 +194,10 @@ Public Class Backupnew
             ' Runs in Shown rather than Load so the form is visible while sizes are computed. The
             ' backup button is enabled only afterwards.
             getPropertiesNew()
+            btnBackup.Enabled = True
         Catch ex As Exception
         End Try
         Me.Cursor = Cursors.Default
         setStatusStrip()
-        btnBackup.Enabled = True
     End Sub
 End Class
