@@ -47,7 +47,7 @@ Public Class DatabaseMaint
             Dim lngFileSize As Long
             lngFileSize = 0
             ' Only files directly in the pics folder are counted. If the folder is missing, the
-            ' error is swallowed and lblpicSize keeps its previous text.
+            ' error is swallowed and lblpicSize is cleared.
             For Each fi As System.IO.FileInfo In objFolder.GetFiles()
                 lngFolderSize += fi.Length
                 lngFileSize += fi.Length
@@ -55,7 +55,7 @@ Public Class DatabaseMaint
 
             lblpicSize.Text = Format(lngFileSize / 1024, "0.00") & "Kb"
         Catch ex As Exception
-
+            lblpicSize.Text = ""
         End Try
 
     End Sub
