@@ -73,7 +73,7 @@ Public Class EditAuthors
         If Me.ctlMain.lbItems.Items.Count = 0 Then
             Me.ctlMain.btnRemove.Enabled = False
         End If
-        mbFirst = False
+        mbFirst = True
     End Sub
 
     Public Sub New(ByVal thisEdit As Boolean, ByVal thisSong As Song)
