@@ -203,7 +203,7 @@ Public Class EditBibleRefs
             End Try
 
         End If
-        If pBible.Count > 0 Then
+        If pBible.Count > 0 Or mySong.mySongBiblerefs.Count > 0 Then
             'add the array to the database
             Try
                 With cmd
