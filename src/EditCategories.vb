@@ -157,7 +157,6 @@ Public Class EditCategories
             ' row changes SelectedIndex.
             pTopics.Remove(pTopics.Item(ctlMain.lbItems.SelectedIndex))
             ctlMain.lbItems.Items.Remove(ctlMain.lbItems.SelectedItem)
-            ctlMain.lbItems.Items.Remove(ctlMain.lbItems.SelectedItem)
             If ctlMain.lbItems.Items.Count = 0 Then ctlMain.btnRemove.Enabled = False
             mbChanged = True
             Me.Tag = "changed" 'raise the tagchanged event
