@@ -766,8 +766,8 @@ Public Class EditChords
             .SelectionColor = GlobalVar.CurrentUser.userRTFColour.ChordCol
             .SelectedText = strChord
             '----if nothing or bracket follows then add space
-            str = Mid(.Text, .SelectionStart, 1)
-            If InStr(" |:(" & vbTab, str & vbCrLf) <= 0 Then
+            str = Mid(.Text, .SelectionStart + 1, 1)
+            If InStr(" |:(" & vbTab & vbCrLf, str) <= 0 Then
                 .SelectedText = " "
                 fCharIndex += 1
             End If
@@ -1669,6 +1669,7 @@ Public Class EditChords
                         rtbCopy.SelectedText = pdfDialog.rtbText.Text
                         getCopyText()
                     End If
+                    pdfDialog.Dispose()
                 End If
             End With
 
@@ -1822,19 +1823,19 @@ Public Class EditChords
             .SelectedText = strchar
             ' For "()" the caret is stepped back one so the next chord goes between the brackets.
             If strchar.Length > 1 Then .SelectionStart -= 1
-            If .GetLineFromCharIndex(.SelectionStart) >= firstline Then
-                ' dont bother if new line does not cause new line or scroll
-                Dim lastline As Integer = MoveDisplay.FirstVisibleLine(rtbSong) '-- user last visible line.
-                Try
-                    MoveDisplay.ScrollTo(rtbTrans, firstline - lastline)
-                Catch
-                    'not important if fails leave the text where it is.
-                End Try
-            End If
         End With
         rtbSong.Rtf = rtbTrans.Rtf
         rtbSong.SelectionStart = rtbTrans.SelectionStart
         rtbSong.Focus()
+        If rtbSong.GetLineFromCharIndex(rtbSong.SelectionStart) >= firstline Then
+            ' dont bother if new line does not cause new line or scroll
+            Dim lastline As Integer = MoveDisplay.FirstVisibleLine(rtbSong) '-- user last visible line.
+            Try
+                MoveDisplay.ScrollTo(rtbSong, firstline - lastline)
+            Catch
+                'not important if fails leave the text where it is.
+            End Try
+        End If
 
     End Sub
 
@@ -2146,7 +2147,7 @@ Public Class EditChords
     Private Sub btnAuto_Click(sender As System.Object, e As EventArgs) Handles btnAuto.Click
         Dim PageNum As Integer
 
-        If rtbSong.Text = strText Or Trim(rtbSong.Text = "") Then
+        If rtbSong.Text = strText Or Trim(rtbSong.Text) = "" Then
             GlobalVar.showWarningMessagbox("Please add text", "No text", "OK", "")
             Exit Sub
         End If
@@ -2175,6 +2176,7 @@ Public Class EditChords
                     pps = GlobalVar.gppschords
                 End If
             End If
+            applyChords.Dispose()
 
         End If
 
