@@ -224,6 +224,7 @@ Public Class EditLinks
          Me.Tag = "changed"
          Try
             curIcon = Nothing
+            curlvItem = Nothing
             If ctlMain.lvIcons.Items.Count > 0 Then
                ' After a removal the previous item is selected. Removing item 3 selects item 2;
                ' removing item 0 selects the new first item.
