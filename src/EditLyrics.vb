@@ -280,10 +280,10 @@ Public Class EditLyrics
                 Case ".txt"
                     ' File.OpenText reads the file as UTF-8 unless a byte order mark says
                     ' otherwise.
-                    Dim tw As System.IO.StreamReader = System.IO.File.OpenText(strFile)
                     Dim read As String
-                    read = tw.ReadToEnd
-                    tw.Close()
+                    Using tw As System.IO.StreamReader = System.IO.File.OpenText(strFile)
+                        read = tw.ReadToEnd
+                    End Using
                     If read <> "" Then
                         rtbLyrics.SelectedText = read
                         rtbLyrics.SelectionStart = 0
