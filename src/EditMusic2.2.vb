@@ -214,7 +214,7 @@ Partial Public Class EditMusic2
                 Try
                     setthissongpart(oPart)
                 Catch ex As Exception
-
+                    pPMParts = mySong.PMParts
                 End Try
             End If
         Else
@@ -233,7 +233,7 @@ Partial Public Class EditMusic2
                     Try
                         setthissongpart(oPart)
                     Catch ex As Exception
-
+                        pPMParts = pmySong.PMParts
                     End Try
                 End If
                 Tag = "changed"
