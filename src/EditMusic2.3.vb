@@ -99,11 +99,12 @@ Partial Public Class EditMusic2
             End If
         End If
         ' Images are written only after the song row update succeeded and something marked the
-        ' panel "changed". An exception from UpdateImages is swallowed and leaves pErrmsg empty.
+        ' panel "changed". An exception from UpdateImages is reported through pErrmsg.
         If pErrmsg = "" And Me.Tag.ToString.ToLower = "changed" Then
             Try
                 pErrmsg = VistaDBConn.UpdateImages(cmd, mySong.SongID, pPMParts, mySong, mySong.MusicKey, strKey)
             Catch ex As Exception
+                pErrmsg = ex.Message
             End Try
         End If
         If pErrmsg = "" Then
@@ -417,6 +418,7 @@ Partial Public Class EditMusic2
     Private Sub tsbCancel_Click(sender As Object, e As EventArgs) Handles tsbCancel.Click
         ' Any nonzero ID counts as True here.
         If clonedImageID Then oGdPictureImaging.ReleaseGdPictureImage(clonedImageID)
+        clonedImageID = 0
         pImageCtl.clearImage()
         resetEffects()
         pccAdjust.HidePopup()
@@ -767,7 +769,13 @@ Partial Public Class EditMusic2
                     If (ThumbnailEx1.GetItemSelectState(itemXsel) = False) Then Exit Sub
                     If (picViewer.IsRect = True) Then mImageCtl.imgCrop()
                     Dim strfname = ""
-                    strfname = "PM5_modify_" & Format(Now, "yyMMdd_hh_mm_ss") & ".png"
+                    Dim strbase As String = "PM5_modify_" & Format(Now, "yyMMdd_hh_mm_ss")
+                    strfname = strbase & ".png"
+                    Dim n As Integer = 0
+                    Do While My.Computer.FileSystem.FileExists(GlobalVar.picFolder & "\" & strfname)
+                        n += 1
+                        strfname = strbase & "_" & n & ".png"
+                    Loop
                     mImageCtl.savePNG(GlobalVar.picFolder & "\" & strfname)
                     pImages.Item(itemXsel).thisImagePath = strfname
                     ThumbnailEx1.SetItemBitmap(itemXsel, mImageCtl.ctl_CurrentImage)
@@ -777,6 +785,7 @@ Partial Public Class EditMusic2
                         Me.Tag = "changed"
                     End If
                 Catch ex As Exception
+                    GlobalVar.ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
                 End Try
             End If
         End If
