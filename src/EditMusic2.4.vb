@@ -29,7 +29,7 @@ Partial Public Class EditMusic2
             End If
             Dim pgPath As String = ""
 
-            pgPath = "PM5_modify_" & Format(Now(), "yyMMdd_hh_mm_ss") & ".png"
+            pgPath = "PM5_modify_" & Format(Now(), "yyMMdd_HH_mm_ss") & ".png"
             mImageCtl.savePNG(GlobalVar.picFolder & "\" & pgPath)
 
             pImages(itemXsel).thisImagePath = pgPath
@@ -387,7 +387,7 @@ Partial Public Class EditMusic2
                 .FormBorderStyle = FormBorderStyle.FixedSingle
                 .TopMost = True
                 .Left = Me.Width \ 3
-                .Top = Me.Width \ 3
+                .Top = Me.Height \ 3
                 .Show()
             End With
             Application.DoEvents()
@@ -601,6 +601,8 @@ Partial Public Class EditMusic2
             End If
         Catch ex As Exception
             GlobalVar.gMsgResult = GlobalVar.ShowMessageBox(ex.Message, "Error", "OK", "")
+        Finally
+            p.Dispose()
         End Try
         ' The preview has closed by now because ShowDialog is modal, so the rendered image can be
         ' released.
