@@ -167,6 +167,7 @@ Partial Public Class EditMusic2
                         ' released here on the worker.
                         oGdPictureImaging.ResizeWidthRatio(clonedImageID, 100, Drawing2D.InterpolationMode.Low)
                         drv.pageImageID = clonedImageID
+                        clonedImageID = 0
                     Catch ex As Exception
                         strRTBmessage = ex.Message & vbCrLf
                         AddtoMessage()
@@ -671,6 +672,7 @@ Partial Public Class EditMusic2
                 Try
                     ImageID = oGdPictureImaging.WiaAcquireToGdPictureImage
                 Catch
+                    Throw
                 End Try
                 Me.Cursor = Cursors.Default
                 Try
