@@ -69,7 +69,7 @@ Partial Public Class EditMusic2
       try
         if cbWebCam.SelectedIndex >= 0 Then
           mStream = _localStreams(cbWebCam.selectedIndex)
-          ' Errors here are swallowed, so the catch in selectWebCam never sees a failure to start.
+          ' Errors here are passed on to the catch in selectWebCam.
           StreamControl1.AttachStream(_stream)
           _stream.Start()
           ' The user's camera name is saved only when it differs from the stored one.
@@ -79,6 +79,7 @@ Partial Public Class EditMusic2
           End If
         end if
       catch ex as exception
+        Throw
       end try
     End Sub
 
@@ -251,7 +252,7 @@ Partial Public Class EditMusic2
                 picfilearr = Split(newbasefilename, ".")
                 If picfilearr.Length > 1 Then
                   Newext = "." + picfilearr(picfilearr.Length - 1)
-                  newbasefilename = picfilearr(picfilearr.Length - 2)
+                  newbasefilename = String.Join(".", picfilearr, 0, picfilearr.Length - 1)
                 End If
 
                 ' The first free suffix wins. If "score.png" exists, "score_1.png", then
@@ -320,6 +321,8 @@ Partial Public Class EditMusic2
 
       Catch ex As Exception
         MessageBox.Show(ex.Message)
+      Finally
+        OpenFileDialog1.Dispose()
       End Try
     End Sub
 
@@ -602,7 +605,7 @@ Partial Public Class EditMusic2
     Private Sub setPartImages()
       Dim coll As New Collection
       Try
-        For i = 1 To ThumbnailEx1.ItemCount - 1
+        For i = 1 To ThumbnailEx1.ItemCount
           Dim Mp As New MusicPage()
           Mp.PageNoPart = i
           Mp.PageNoImg = pImages(i - 1).PageNoImg
@@ -677,7 +680,7 @@ Partial Public Class EditMusic2
         pPMParts.Remove(num + 1)
         refreshlbparts()
         lbParts.SetSelected(num, True)
-        lblPart.Text = pPartold.PMPartName
+        lblPart.Text = pPart.PMPartName
         mbPartsFirst = True
 
         pPartold = Nothing
