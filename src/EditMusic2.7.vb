@@ -142,7 +142,7 @@ Partial Public Class EditMusic2
             ' Entry i of cbAfter is page number i+1, which is thumbnail index i. The destination
             ' is the slot after it, kept within the last index.
             Dim iAfter As Integer = cbAfter.SelectedIndex
-            If iAfter + 1 = ThumbnailEx1.ItemCount Then 'dropped at end of list
+            If iAfter + 1 = ThumbnailEx1.ItemCount OrElse itemXsel <= iAfter Then 'dropped at end of list, or page taken from ahead of the target
                 MoveThisPage(itemXsel, iAfter)
             Else
                 MoveThisPage(itemXsel, iAfter + 1)
@@ -151,9 +151,10 @@ Partial Public Class EditMusic2
     End Sub
     Private Sub moveBefore()
         If cbBefore.SelectedIndex >= 0 Then
-            ' Entry i of cbBefore is page number i+2. The selected index is used directly as the
-            ' destination.
+            ' Entry i of cbBefore is page number i+2. The selected index is the destination when
+            ' the page comes from ahead of it, and the next slot otherwise.
             Dim iBefore As Integer = cbBefore.SelectedIndex
+            If itemXsel > iBefore Then iBefore += 1
             MoveThisPage(itemXsel, iBefore)
         End If
     End Sub
