@@ -54,7 +54,6 @@ Public Class EditPLNotes
                         ' @SongID and @Notes.
                         dbVistaComm.Parameters.RemoveAt("@PLID")
                     End If
-                    mbSuccess = True
                     'change playlist line notes for playlist line
                     For Each s In GlobalVar.curPlaylist.SongList
                         If s.Details.SongID = thisSong.SongID Then
