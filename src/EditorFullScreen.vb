@@ -234,12 +234,14 @@ Public Class EditorFullScreen
         Dim p As New frmCanvas
         p.BackColor = Color.Black
         p.ShowDialog()
+        p.Dispose()
     End Sub
 
     Private Sub WhiteScreen()
         Dim p As New frmCanvas
         p.BackColor = Color.White
         p.ShowDialog()
+        p.Dispose()
     End Sub
 
 
@@ -266,8 +268,8 @@ Public Class EditorFullScreen
                     pImageCtl.intExtraWidth = startx
                     ic += 1
                     ' Music viewers are sized by their image and chord viewers by their chords. In
-                    ' layout 2, only the first ppsMusic viewers count as music.
-                    If (mySong.curDisplay = 2 And ic <= mySong.ppsMusic) Or mySong.curDisplay = 1 Then
+                    ' layout 2, only the first ppsBoth viewers count as music.
+                    If (mySong.curDisplay = 2 And ic <= mySong.ppsBoth) Or mySong.curDisplay = 1 Then
                         pImageCtl.intExtraWidth = startx
                         pb.Location = New Point(xpos, ypos)
                         If ic = imgToPage And mySong.curDisplay = 2 Then
@@ -460,7 +462,9 @@ Public Class EditorFullScreen
             Loop
         End With
         ' Wipes whatever was drawn on the form around the removed viewers.
-        Me.CreateGraphics().Clear(BackColor)
+        Using g As Graphics = Me.CreateGraphics()
+            g.Clear(BackColor)
+        End Using
     End Sub
 
     ''' <summary>
