@@ -72,6 +72,8 @@ Public Class ExportPLsongs
 
                     If backupXML.SaveValid Then
                         backupSongs()
+                    Else
+                        intTime = 110
                     End If
                 Case 40
                     If backupXML.SaveValid Then
