@@ -125,14 +125,14 @@ Public Class FindSong
                     lbList.ClearSelected()
 
                 End If
-                ' A bad expression throws here and leaves the previous list shown.
+                ' A bad expression throws here, and the list is then cleared.
                 dv.RowFilter = sfilt
                 lbList.DataSource = dv
 
                 lbList.DisplayMember = "Title"
                 lbList.ValueMember = "SongID"
             Catch ex As Exception
-
+                lbList.DataSource = Nothing
             End Try
 
         Else
@@ -216,6 +216,7 @@ Public Class FindSong
             End Using
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
         lblDetails.Text = findsongstr("Select from the list to view song details")
@@ -250,7 +251,7 @@ Public Class FindSong
                 ' For example, author Bach, category Hymn, CCLI 123 and archive 7 give "Bach;
                 ' Hymn; CCLI#: 123; Archive No.: 7", with the archive label taken from
                 ' gettagstring.
-                If str <> "" Then
+                If str <> "" AndAlso Trim(str1) <> "" Then
                     str = str & "; "
                 End If
                 If Trim(str1) <> "" Then
