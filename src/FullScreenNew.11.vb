@@ -10,11 +10,11 @@ Partial Public Class FullScreenNew
         Dim sresult As Integer = 0
         Dim blok As Boolean = False
         Dim sBurnImage As String = ""
-        ' The name changes once per second and uses a 12-hour clock (hh). The XMP name below
-        ' shares the same timestamp.
-        sBurnImage = "PM5_burnAnnot_" & Format(Now, "yyMMdd_hh_mm_ss") & ".png"
+        ' The name changes once per millisecond and uses a 24-hour clock (HH). The XMP name below
+        ' shares the same timestamp format.
+        sBurnImage = "PM5_burnAnnot_" & Format(Now, "yyMMdd_HH_mm_ss_fff") & ".png"
         Dim sTempXMP As String = ""
-        sTempXMP = Format(Now, "yyMMdd_hh_mm_ss") & ".xmp"
+        sTempXMP = Format(Now, "yyMMdd_HH_mm_ss_fff") & ".xmp"
         Dim burnpic As New imagectl
         If My.Computer.FileSystem.DirectoryExists(GlobalVar.picFolder & "\Annotations") = False Then
             My.Computer.FileSystem.CreateDirectory(GlobalVar.picFolder & "\Annotations")
@@ -52,7 +52,7 @@ Partial Public Class FullScreenNew
                     lcmd.Parameters.AddWithValue("@posn", picviewer.songPageNo)
                     lcmd.CommandType = CommandType.Text
                     sresult = lcmd.ExecuteNonQuery
-                    blok = True
+                    blok = (sresult = 1)
                 Catch ex As Exception
                     blok = False
                     MessageBox.Show(ex.Message, LanguageStrings.getAnnotMessage("Failed to burn annotation"))
@@ -71,7 +71,7 @@ Partial Public Class FullScreenNew
 
                 ' By now sresult holds the row count of the maintdate update, because that was the
                 ' last statement run. blok carries the outcome of the SongImages update.
-                If blok = True AndAlso sresult = 1 Then
+                If blok = True Then
                     ' The PNG is written only after the database has accepted the new file name,
                     ' so the file is named by sBurnImage.
                     burnpic.savePNG(GlobalVar.picFolder & "\" & sBurnImage)
@@ -97,8 +97,7 @@ Partial Public Class FullScreenNew
         Return blok
     End Function
     ''' <summary>
-    ''' Any exception in the burn flow is swallowed here, so no error reaches the user from this
-    ''' handler.
+    ''' Any exception in the burn flow is caught here and its message is shown to the user.
     ''' </summary>
     Private Sub tsBurn_Click(sender As System.Object, e As System.EventArgs) Handles tsBurnAnnot.Click
         Dim i As Integer
@@ -140,7 +139,7 @@ Partial Public Class FullScreenNew
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, LanguageStrings.getAnnotMessage("Failed to burn annotation"))
         End Try
 
     End Sub
