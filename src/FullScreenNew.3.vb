@@ -570,7 +570,7 @@ Partial Public Class FullScreenNew
             rtbfNotes.Rtf = rtbNotes.Rtf
             rtbfNotes.SelectionStart = 0
             rtbfNotes.SelectionLength = rtbfNotes.TextLength
-            rtbfNotes.SelectionFont = New Font(rtbNotes.SelectionFont.FontFamily, CurrentUser.nSize, FontStyle.Regular)
+            rtbfNotes.SelectionFont = New Font(If(rtbNotes.SelectionFont IsNot Nothing, rtbNotes.SelectionFont.FontFamily, rtbNotes.Font.FontFamily), CurrentUser.nSize, FontStyle.Regular)
             rtbNotes.Rtf = rtbfNotes.SelectedRtf
         Catch
         End Try
