@@ -167,8 +167,10 @@ Partial Public Class FullScreenNew
             ' are ignored.
             lbPlaylist.Enabled = False
             DisplayPLSong()
-            lbPlaylist.Enabled = True
         Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            lbPlaylist.Enabled = True
         End Try
         btnPL.Focus()
 
