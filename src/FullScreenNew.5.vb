@@ -165,6 +165,22 @@ Partial Public Class FullScreenNew
         intscrollposX = 0
     End Sub
 
+    Private Sub DisposeNavControls(ByVal parent As Control)
+        For i As Integer = parent.Controls.Count - 1 To 0 Step -1
+            Dim c As Control = parent.Controls(i)
+            DisposeNavControls(c)
+            Dim f As Font = If(TypeOf c Is Button, c.Font, Nothing)
+            c.Dispose()
+            If f IsNot Nothing Then f.Dispose()
+        Next
+    End Sub
+
+    Private Sub ShowViewers()
+        For Each ctl As Control In Me.Controls
+            If TypeOf ctl Is GdViewer Then ctl.Visible = True
+        Next
+    End Sub
+
     Private Sub JumpToPage(ByVal sender As Object, ByVal e As EventArgs)
         ' Page jumps are acted on only in display mode 1.
         If intCurDisplay = 1 Then
@@ -223,6 +239,8 @@ Partial Public Class FullScreenNew
                 showNavigation(False)
                 Me.Focus()
             Catch ex As Exception
+                ShowViewers()
+                MsgBox(ex.Message)
             End Try
         End If
     End Sub
@@ -501,6 +519,7 @@ Partial Public Class FullScreenNew
                 End If
             Next
         Catch ex As Exception
+            ShowViewers()
         End Try
     End Sub
 
@@ -700,7 +719,9 @@ Partial Public Class FullScreenNew
             End If
         Next
         ' This wipes lines drawn straight onto the form, such as the division from DrawDivision.
-        Me.CreateGraphics.Clear(BackColor)
+        Using g As Graphics = Me.CreateGraphics
+            g.Clear(BackColor)
+        End Using
     End Sub
 
     Private Sub deletetransPanels()
@@ -711,6 +732,7 @@ Partial Public Class FullScreenNew
                 ' Only PictureBoxes named "dimpnl" are removed.
                 If CType(ctl, PictureBox).Name = "dimpnl" Then
                     Controls.Remove(ctl)
+                    ctl.Dispose()
                 End If
             End If
         Next
@@ -742,7 +764,9 @@ Partial Public Class FullScreenNew
     Private Sub DrawDivision(ByVal i As Integer)
         ' Lines drawn through CreateGraphics are not repainted, so the next repaint of the form
         ' erases them.
-        Me.CreateGraphics.DrawLine(Pens.Black, i, 0, i, Me.Height)
+        Using g As Graphics = Me.CreateGraphics
+            g.DrawLine(Pens.Black, i, 0, i, Me.Height)
+        End Using
     End Sub
 
 

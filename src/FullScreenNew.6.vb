@@ -88,6 +88,7 @@ Partial Public Class FullScreenNew
                 curImage = 1 - mySong.ppsBoth
         End Select
 
+        DisposeNavControls(pnlNavBar)
         pnlNavBar.Controls.Clear()
 
         Dim A As Integer = imgToPage - 1
