@@ -298,11 +298,13 @@ Partial Public Class FullScreenNew
         frmB.BackColor = Color.Black
         ' ShowDialog blocks until the blank canvas is closed.
         frmB.ShowDialog()
+        frmB.Dispose()
     End Sub
     Private Sub WhiteScreen()
         Dim frmB As frmCanvas = New frmCanvas()
         frmB.BackColor = Color.White
         frmB.ShowDialog()
+        frmB.Dispose()
     End Sub
     Private Sub mnuWhite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmWhite.Click
         msOnScreen.Visible = False
