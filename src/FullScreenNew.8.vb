@@ -674,7 +674,7 @@ Partial Public Class FullScreenNew
         ' Must follow setAnnotProperties for the same reason: setgbVisible would reshow the panel.
         pnlFillColour.Visible = False
 
-        thispicviewer.AddEllipseAnnotInteractive(False, True, Nothing, pShapeOutlineColour, elLineWidth, 1.0)
+        thispicviewer.AddEllipseAnnotInteractive(False, True, Nothing, curAnnotation.StrokingColour, elLineWidth, 1.0)
     End Sub
     Private Sub tsFilledEllipse_Click(sender As System.Object, e As System.EventArgs) Handles tsbFillEllipse.Click
         uncheckToolStripItems(sender)
