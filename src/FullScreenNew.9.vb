@@ -15,7 +15,7 @@ Partial Public Class FullScreenNew
     Private Sub thispicviewer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles thispicviewer.Click
         If picviewer.AnnoteEditing = True Then
             Dim myLeft As Single = thispicviewer.GetMouseLeftInDocument / thispicviewer.HorizontalResolution
-            Dim myTop As Single = thispicviewer.GetMouseTopInDocument / thispicviewer.HorizontalResolution
+            Dim myTop As Single = thispicviewer.GetMouseTopInDocument / thispicviewer.VerticalResolution
             If mbCopied = True Then
                 If strannotxml <> "" Then
                     If tsbCopy.CheckState = CheckState.Checked Then
@@ -119,16 +119,18 @@ Partial Public Class FullScreenNew
                     ' AddEmbeddedImageAnnot reads them.
                     getHeightWidth()
                     Dim imaging As New GdPictureImaging
+                    Dim imgID As Integer = 0
                     Try
                         Select Case m_drawingMode
                             Case 16
-                                Dim imgID As Integer = imaging.CreateGdPictureImageFromFile(pMusicSymbol)
+                                imgID = imaging.CreateGdPictureImageFromFile(pMusicSymbol)
                                 If GlobalVar.CurrentUser.DropAnnotColor <> Color.Black Then imaging.SwapColor(imgID, Color.Black, GlobalVar.CurrentUser.DropAnnotColor, 70) 'convert colour so annotation.aTag identifies correct annotation
                                 ' The image is centred on the click. For example, with gInchW 0.5
                                 ' and a click at 3.0, Left is 2.75. Left, Top, gInchW and gInchH
                                 ' are in the same units.
                                 myVar = myManager.AddEmbeddedImageAnnot(imgID, CSng(myLeft - GlobalVar.gInchW / 2), CSng(myTop - GlobalVar.gInchH / 2), GlobalVar.gInchW, GlobalVar.gInchH)
                                 imaging.ReleaseGdPictureImage(imgID)
+                                imgID = 0
                                 myVar.CanRotate = False
                                 myVar.CanSelect = True
                                 myVar.ClientTag = ""
@@ -179,6 +181,9 @@ Partial Public Class FullScreenNew
                                 End If
                         End Select
                     Catch ex As Exception
+                    Finally
+                        If imgID <> 0 Then imaging.ReleaseGdPictureImage(imgID)
+                        imaging.Dispose()
                     End Try
                     myManager.SaveAnnotationsToPage()
                     myManager.Close()
