@@ -44,10 +44,12 @@ Module GdViewerEx
         Dim rtb As New RichTextBoxPrintCtrl
         Dim gdv As New GdPicture14.GdViewer
         Dim song As New Song
+        Dim fnt As Font = Nothing
         ' The licence is registered before the viewer draws anything.
         setLicence(gdv)
         Try
-            rtb.SelectionFont = New Font(GlobalVar.ff, 12, GlobalVar.CurrentUser.fstyle)
+            fnt = New Font(GlobalVar.ff, 12, GlobalVar.CurrentUser.fstyle)
+            rtb.SelectionFont = fnt
             rtb.SelectedText = "test"
             song.SongFile = rtb.SelectedRtf
             Call GlobalVar.getChordLines(rtb, song)
@@ -63,6 +65,10 @@ Module GdViewerEx
             gdv.Clear()
             gdv.Dispose()
         Catch
+        Finally
+            gdv.Dispose()
+            rtb.Dispose()
+            If fnt IsNot Nothing Then fnt.Dispose()
         End Try
     End Sub
 
