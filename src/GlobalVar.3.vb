@@ -235,6 +235,7 @@ Partial Module GlobalVar
                 Else
                     DefaultColour = CurrentUser.DefaultColour_2
                 End If
+                rtb.Dispose()
                 If .SongColour <> DefaultColour Then
                     ' Every occurrence of the old colour text in the RTF is replaced, not only the
                     ' colour table.
