@@ -165,7 +165,7 @@ Partial Module GlobalVar
                                                             thistwochars = thistwochars & nextchar      'Show character is as is (lower case)
                                                             pos2 = pos2 + 1
                                                         End If
-                                                    ElseIf (pos2 + 2) < strtext.Length Then
+                                                    ElseIf (pos2 + 2) <= strtext.Length Then
                                                         nextchar = Mid(strtext, pos2 + 1, 2)    'Checks if two char chord (in Spanish)
                                                         If nextchar = "is" Or nextchar = "es" Then
                                                             thistwochars = thistwochars & nextchar
@@ -175,14 +175,14 @@ Partial Module GlobalVar
                                                 Case 2      'Solfa names
                                                     Select Case thistwochars & nextchar
                                                         Case "La", "Si", "Do", "Re", "Ré", "Mi", "Fa"
-                                                            pos2 = pos2 + 2
+                                                            pos2 = pos2 + 1
                                                             thistwochars = thistwochars & nextchar
                                                         Case "So"
                                                             If (pos2 + 2) < strtext.Length Then
                                                                 If Mid(strtext, pos2, 3) = "Sol" Then
                                                                     bolFound = True
                                                                     thistwochars = "Sol"
-                                                                    pos2 = pos2 + 3
+                                                                    pos2 = pos2 + 2
                                                                 End If
                                                             End If
                                                     End Select
@@ -239,6 +239,8 @@ Partial Module GlobalVar
                         ' Step back one so the outer increment lands on the character that ended
                         ' the chord, which may be a separator that still has to be handled.
                         pos2 = pos2 - 1
+                    Else
+                        outStr = outStr & thischar
                     End If
             End Select
             pos2 = pos2 + 1
@@ -331,6 +333,7 @@ Partial Module GlobalVar
                 Else
                     WMediaPlayer.AxWindowsMediaPlayer1.URL = strFullPath
                 End If
+                If Not (CurrentUser.WMPw > 0 And CurrentUser.WMPh > 0) Then WMediaPlayer.StartPosition = FormStartPosition.CenterScreen
                 WMediaPlayer.Show()
 
                 With CurrentUser
@@ -366,7 +369,8 @@ Partial Module GlobalVar
         alignedText_ = ""
         rtChordLines.Clear()
         Dim segoeFamily As New FontFamily("Segoe UI")
-        rtChordLines.Font = New Font(segoeFamily, 9) : rtChordLines.SelectionFont = New Font(segoeFamily, 9, FontStyle.Regular)
+        Dim segoeFont As New Font(segoeFamily, 9), segoeSelFont As New Font(segoeFamily, 9, FontStyle.Regular)
+        rtChordLines.Font = segoeFont : rtChordLines.SelectionFont = segoeSelFont
         rtChordLines.SelectedText = strText : pos = 0
 
         With rtChordLines
@@ -410,7 +414,7 @@ Partial Module GlobalVar
                                                 For breakloop = 1 To nextChordLn.Length         'Cycle through each character in the following text line
                                                     x2 = .GetPositionFromCharIndex(.GetFirstCharIndexFromLine(pos + 1) + breakloop - 1).X
                                                     If x2 >= x1 Then    'Found text character in text line that aligns with chord character
-                                                        If breakloop >= alignedLine.Length Then    'text char is greater than text that's in sheet so add spaces to text character
+                                                        If breakloop > alignedLine.Length Then    'text char is greater than text that's in sheet so add spaces to text character
                                                             ' Pads so the chord starts at lyric index breakloop
                                                             ' - 1. E.g. an empty aligned line and a match at
                                                             ' breakloop 5 give 4 spaces.
@@ -442,6 +446,8 @@ Partial Module GlobalVar
                                     End If
                                 Next
                                 alignedText_ = alignedText_ & alignedLine      'Add the aligned line to the chord sheet
+                            Else
+                                alignedText_ = alignedText_ & thisChordLn
                             End If
                         Else            'Plain text line
                             alignedText_ = alignedText_ & .Lines(pos).ToString
@@ -457,6 +463,7 @@ Partial Module GlobalVar
 
             End Try
         End With
+        rtChordLines.Dispose() : segoeFont.Dispose() : segoeSelFont.Dispose() : segoeFamily.Dispose()
 
         Return alignedText_
     End Function
