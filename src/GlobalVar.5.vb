@@ -101,6 +101,7 @@ Partial Module GlobalVar
             Catch ex As Exception
                 End
             End Try
+            Return False
         End If
 
         ' Asks for a new folder again, so a previously chosen folder is never reused here.
@@ -238,6 +239,7 @@ Partial Module GlobalVar
     ''' </summary>
     Sub changeLangKeys(thisSong As Song)
         Dim thisSongKey As New SongKey, thisCapoKey As New SongKey
+        Dim oldSongKey As SongKey = Nothing, oldCapoKey As SongKey = Nothing
         Try
             With thisSong
                 Dim strCurrentKey As String = .SongKey.CurrentKey
@@ -250,6 +252,8 @@ Partial Module GlobalVar
                 Dim blnIsCMinor As Boolean = .CapoKey.Minor
                 Dim strCCurrentKey As String = .CapoKey.CurrentKey
                 Dim strCTransposeKey As String = .CapoKey.TransposeKey
+                oldSongKey = .SongKey
+                oldCapoKey = .CapoKey
 
                 .SongKey = New SongKey(CurrentUser.EuroInd)
                 .SongKey.CurrentKey = .SongKey.validKey(strCurrentKey)
@@ -271,7 +275,10 @@ Partial Module GlobalVar
                 .CapoKey.TransposeKey = .SongKey.validKey(strCTransposeKey)
                 .CapoKey.chgFlat(.CapoKey.TransposeKey)
             End With
-        Catch : End Try
+        Catch
+            If oldSongKey IsNot Nothing Then thisSong.SongKey = oldSongKey
+            If oldCapoKey IsNot Nothing Then thisSong.CapoKey = oldCapoKey
+        End Try
     End Sub
 
     ''' <summary>
