@@ -239,6 +239,8 @@ checkforseparator:
 
                             End If
                         Loop
+                    Else
+                        strTemp = strTemp & strChar
                     End If
 
 nextline:
@@ -266,9 +268,9 @@ nextline:
                     If rtbctl.SelectionFont Is Nothing Then
                         rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf rtbctl.SelectionFont.Italic Then
-                        ' Italic has the FontStyle value 2, so adding it keeps an italic line
+                        ' Italic has the FontStyle value 2, so setting that bit keeps an italic line
                         ' italic while the size and family change.
-                        rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CType(CInt(CurrentUser.fstyle) + 2, System.Drawing.FontStyle))
+                        rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CType(CInt(CurrentUser.fstyle) Or 2, System.Drawing.FontStyle))
                     Else
                         rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CurrentUser.fstyle)
                     End If
@@ -418,7 +420,7 @@ nextline:
                             ' "D" over "Amazing grace". D sits at column 8, above "grace". The 7
                             ' comes from 11 - 3 - 1: the bracket position, minus the end of the
                             ' last chord, minus the length of "G".
-                            While iPreviousLastPos < line.Length - 1
+                            While iPreviousLastPos < line.Length
                                 iFirstBracket = line.IndexOf("[", iPreviousLastPos)
                                 If iFirstBracket >= 0 Then
                                     iLastBracket = line.IndexOf("]", iFirstBracket)
@@ -442,11 +444,11 @@ nextline:
                                         strRemainingText = strRemainingText & line.Substring(iPreviousLastPos)
                                         ' An unclosed "[" ends parsing, and the rest of the line
                                         ' is kept as lyric text.
-                                        iPreviousLastPos = line.Length - 1
+                                        iPreviousLastPos = line.Length
                                     End If
                                 Else
                                     strRemainingText = strRemainingText & line.Substring(iPreviousLastPos)
-                                    iPreviousLastPos = line.Length - 1
+                                    iPreviousLastPos = line.Length
                                 End If
 skipnextline:
                             End While
@@ -482,7 +484,7 @@ skipnextline:
     End Function
 
     Public Sub checkchordprortf(ByVal rtbctl As RichTextBoxPrintCtrl, ByVal intlang As Integer)
-        Dim strContent(0) As String, iCounter As Integer = 0
+        Dim strContent(-1) As String, iCounter As Integer = 0
 
         With rtbctl
 
@@ -507,7 +509,7 @@ skipnextline:
                             End If
                         End If
 
-                        While iPreviousLastPos < str.Length - 1
+                        While iPreviousLastPos < str.Length
                             iFirstBracket = str.IndexOf("[", iPreviousLastPos)
                             If iFirstBracket >= 0 Then
                                 iLastBracket = str.IndexOf("]", iFirstBracket)
@@ -527,11 +529,11 @@ skipnextline:
                                     iPreviousLastPos = iLastBracket + 1
                                 Else
                                     strRemainingText = strRemainingText & str.Substring(iPreviousLastPos)
-                                    iPreviousLastPos = str.Length - 1
+                                    iPreviousLastPos = str.Length
                                 End If
                             Else
                                 strRemainingText = strRemainingText & str.Substring(iPreviousLastPos)
-                                iPreviousLastPos = str.Length - 1
+                                iPreviousLastPos = str.Length
                             End If
 skipnextline:
                         End While
