@@ -31,8 +31,11 @@ Public Class ImportPack
                 vdbComm.Connection = vdbConn
 
                 For i As Integer = 0 To rtbParts.Lines.Count - 1
-                    vdbComm.Parameters("@PartName").Value = Trim((Mid(rtbParts.Lines(i), 1, 50)))
-                    vdbComm.ExecuteNonQuery()
+                    Dim partName As String = Trim((Mid(rtbParts.Lines(i), 1, 50)))
+                    If partName <> "" Then
+                        vdbComm.Parameters("@PartName").Value = partName
+                        vdbComm.ExecuteNonQuery()
+                    End If
                 Next
 
                 vdbComm = Nothing
@@ -76,7 +79,7 @@ Public Class ImportPack
                 End If
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
 
