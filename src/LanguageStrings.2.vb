@@ -291,7 +291,7 @@ Partial Module LanguageStrings
                     Case "French"
                         Return "Si une mise à jour est disponible s'il vous plaît télécharger et installer."
                     Case "German"
-                        Return "Danke für die Registrierung VeldaRa Essentials."
+                        Return "Wenn ein Update verfügbar ist downloaden und installieren."
                 End Select
             Case "There has been a problem activating your Product Key. Please try again later."
                 Select Case GlobalVar.CurrentUser.UserLanguage
@@ -536,7 +536,7 @@ Partial Module LanguageStrings
             Case " files deleted."
                 Select Case GlobalVar.CurrentUser.UserLanguage
                     Case "French"
-                        Return "Fichiers effacé"
+                        Return " fichiers effacés."
                 End Select
             Case "File not found"
                 Select Case GlobalVar.CurrentUser.UserLanguage
@@ -564,14 +564,14 @@ Partial Module LanguageStrings
                     Case "French"
                         Return "Le champs Nom ne peut pas être vide !"
                     Case "German"
-                        Return "Vorname muss ausgefüllt sein!"
+                        Return "Nachname muss ausgefüllt sein!"
                 End Select
             Case "Surname missing"
                 Select Case GlobalVar.CurrentUser.UserLanguage
                     Case "French"
                         Return "Nom manquant"
                     Case "German"
-                        Return "Vorname fehlt"
+                        Return "Nachname fehlt"
                 End Select
             Case "You must select an image for the icon!"
                 Select Case GlobalVar.CurrentUser.UserLanguage
