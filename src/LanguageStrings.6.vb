@@ -281,7 +281,7 @@ Partial Module LanguageStrings
                     Case "French"
                         Return "Incapable d'enregistrer les annotations"
                     Case "German"
-                        Return "Konnte Anmerkungen nicht löschen"
+                        Return "Konnte Anmerkungen nicht speichern"
                     Case Else
                         Return strText
                 End Select
