@@ -249,7 +249,7 @@ Partial Module LanguageStrings
             Case "Link URL: "
                 Select Case GlobalVar.CurrentUser.UserLanguage
                     Case "French"
-                        result = "Effacer une référence"
+                        result = "URL du lien: "
                     Case Else
                         result = strtext
                 End Select
