@@ -413,7 +413,7 @@ Partial Public Class MDIMain
                     ' Change font
                     changeFont()
                 End If
-                If bOrCol <> GlobalVar.CurrentUser.MusicColour Or BackCol <> GlobalVar.CurrentUser.userRTFColour.Textcol Then
+                If bOrCol <> GlobalVar.CurrentUser.MusicColour Or BackCol <> GlobalVar.CurrentUser.userRTFColour.BackColour Then
                     changeMusiccol()
                 End If
             End If
@@ -525,9 +525,12 @@ Partial Public Class MDIMain
                 waitForm.StartPosition = FormStartPosition.CenterScreen
                 waitForm.Show()
                 Application.DoEvents()
-                checkOtherVersions.checkOtherPMs()
-                Me.Cursor = Cursors.Default
-                waitForm.Close()
+                Try
+                    checkOtherVersions.checkOtherPMs()
+                Finally
+                    Me.Cursor = Cursors.Default
+                    waitForm.Close()
+                End Try
                 If gbOtherExists Then
                     Dim myres As Microsoft.VisualBasic.MsgBoxResult = MsgBox("VeldaRa Professional has detected other VeldaRa databases on this computer" & vbCrLf & "Do you want to import your songs to this version?" & vbCrLf & vbCrLf & "You can choose which songs to import.", MsgBoxStyle.YesNo, "Import from other versions")
                     If myres = MsgBoxResult.Yes Then
