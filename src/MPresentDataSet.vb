@@ -51,7 +51,7 @@ Public Class SharedMethods
 	''' <summary>
 	''' Only a ComboBox gets a popup. Any other control is enabled again and the method returns
 	''' without showing anything. The flag and the Enabled state are restored on every path, because
-	''' both Catch blocks swallow errors.
+	''' both Catch blocks handle errors without rethrowing them.
 	''' </summary>
 	Public Sub showcbPopUplist(ByRef cb As Control, ByVal fsize As Single, ByVal fcol As Color, ByVal bcol As Color, ByVal intMax As Integer)
 		' this shows either a combobox or a textbox with a dropdown selection list. - cb is passed as a control so that both types can be passed
@@ -61,8 +61,8 @@ Public Class SharedMethods
 			Dim CurIndex As Integer = 0
 			cb.Enabled = False
 			Dim ListItems As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
+			Dim pSel As PopupContainer = Nothing
 			Try
-				Dim pSel As PopupContainer
 				If TypeOf cb Is ComboBox Then ' this needs a combobox - 
 					' This is -1 when nothing is selected, and that value is passed on to the
 					' popup unchanged.
@@ -78,7 +78,7 @@ Public Class SharedMethods
 					Exit Sub
 				End If
 				pSel = New PopupContainer(ListItems, fsize, fcol, bcol, CurIndex, intMax)
-				pSel.Location = cb.PointToScreen(cb.Location)
+				pSel.Location = cb.PointToScreen(Point.Empty)
 				If pSel.ShowDialog = Windows.Forms.DialogResult.OK Then
 					' This lets the hidden dialog repaint away before the selection change runs
 					' its handlers.
@@ -94,8 +94,10 @@ Public Class SharedMethods
 					End Try
 				End If
 				pSel.Close()
+				pSel.Dispose()
 			Catch ex As Exception
-
+				If pSel IsNot Nothing Then pSel.Dispose()
+				gMsgResult = ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
 			End Try
 			' This runs after both success and caught errors, so the control is never left
 			' disabled.
