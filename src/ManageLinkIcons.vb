@@ -158,11 +158,12 @@ Public Class ManageLinkIcons
                             .Parameters.Item("@IDENTITY").Direction = ParameterDirection.Output
                         End With
                         Dim dataAdapt As New VistaDBDataAdapter(curComm)
-                        ' A failing query is swallowed, which leaves the table and the list empty.
+                        ' A failing query is reported, which leaves the table and the list empty.
                         dataAdapt.Fill(dtLinkIcons)
 
                     End With
                 Catch ex As Exception
+                    ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
                 End Try
                 curConn.Close()
             End Using
@@ -265,7 +266,7 @@ Public Class ManageLinkIcons
 
                     Dim fs As FileStream = New FileStream(avatarImage, FileMode.Open, FileAccess.Read)
                     Dim BinaryR As BinaryReader = New BinaryReader(fs)
-                    Dim ar() As Byte = New Byte(fs.Length) {}
+                    Dim ar() As Byte = New Byte(fs.Length - 1) {}
                     BinaryR.Read(ar, 0, fs.Length)
                     fs.Close()
                     newLinkIcon.gj = ar
@@ -296,7 +297,8 @@ Public Class ManageLinkIcons
                                 ' replace image in image list
                                 Dim mstream As New MemoryStream(curIcon.gj, True)
                                 mstream.Write(curIcon.gj, 0, curIcon.gj.Length)
-                                imgList.Images.Add(New Bitmap(mstream))
+                                imgList.Images.SetKeyName(curlvItem.ImageIndex, "")
+                                imgList.Images.Add(curIcon.iconID.ToString, New Bitmap(mstream))
                                 curlvItem.ImageIndex = imgList.Images.Count - 1
                                 mstream.Close()
                             End If
@@ -318,7 +320,7 @@ Public Class ManageLinkIcons
                         End If
                     Case mbAdd
                         ' adding new icon
-                        curIcon = New LinkIcon
+                        Dim prevIcon As LinkIcon = curIcon
                         Try
 
                             ' Set the link icon variables
@@ -353,6 +355,8 @@ Public Class ManageLinkIcons
 
                             End With
                         Catch ex As Exception
+                            curIcon = prevIcon
+                            ShowMessageBox(ex.Message, getLangMessage("Error saving image"), "Ok", "")
                         End Try
                 End Select
                 picViewer.Focus()
@@ -406,6 +410,7 @@ Public Class ManageLinkIcons
     ''' </summary>
     Private Sub checkcurIcon()
         tsbDelete.Enabled = True
+        tsbEdit.Enabled = True
         pbIcon.Image = imgList.Images.Item(curIcon.iconID.ToString)
     End Sub
 
@@ -413,7 +418,7 @@ Public Class ManageLinkIcons
         mbEdit = False
         mbAdd = True
         enablectls(False)
-        imgChanged = True
+        imgChanged = False
         clearItems()
         btnURL.Enabled = True
         getImage()
@@ -526,8 +531,10 @@ Public Class ManageLinkIcons
                         End If
 
                     Catch ex As Exception
+                        ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
                     End Try
                 Catch ex As Exception
+                    ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
                 End Try
                 curConn.Close()
             End Using
