@@ -262,7 +262,7 @@ Partial Friend Module LanguageStrings
                     Case "French"
                         Return "Tablature"
                     Case "German"
-                        Return "Alle Seiten: "
+                        Return strtext
                 End Select
             Case "Print Song"
                 Select Case GlobalVar.CurrentUser.UserLanguage
@@ -353,6 +353,7 @@ Public Class linkArray2
     ''' Set once in the constructor. Every button added or removed goes on or off this panel.
     ''' </summary>
     Private ReadOnly HostPanel As FlowLayoutPanel
+    Private ReadOnly ToolTips As New Dictionary(Of PictureBox, ToolTip)
 
     ''' <summary>
     ''' Builds one 32 x 32 clickable icon from a LinkIcon, appends it to the list and to the end of
@@ -365,6 +366,7 @@ Public Class linkArray2
         ' Each button gets its own ToolTip, which shows LinkName on hover.
         Dim newToolTip As New ToolTip
         List.Add(NewButton)
+        ToolTips(NewButton) = newToolTip
         AddHandler NewButton.Paint, AddressOf pictureBox_Paint
 
         With thisIcon
@@ -374,6 +376,7 @@ Public Class linkArray2
             ' the button has already been added to the list.
             Dim ms As New MemoryStream(.ImageBytes, True)
             ms.Write(.ImageBytes, 0, .ImageBytes.Length)
+            ms.Position = 0
             NewButton.Image = New Bitmap(ms)
             ' ClickHandler reads the address back from Tag, so Tag must stay a string URL or path.
             NewButton.Tag = .LinkURL
@@ -423,8 +426,16 @@ Public Class linkArray2
             ' The control is taken off the panel before the list entry is dropped, because
             ' Me(Count - 1) reads it from the list. Only the last added button is removed; an
             ' empty list is left as is.
-            HostPanel.Controls.Remove(Me(Count - 1))
+            Dim btn As PictureBox = Me(Count - 1)
+            HostPanel.Controls.Remove(btn)
             List.RemoveAt(Count - 1)
+            Dim tip As ToolTip = Nothing
+            If ToolTips.TryGetValue(btn, tip) Then
+                ToolTips.Remove(btn)
+                tip.Dispose()
+            End If
+            If btn.Image IsNot Nothing Then btn.Image.Dispose()
+            btn.Dispose()
 
         End If
 
