@@ -91,8 +91,8 @@ Public Class NewAuthor
                         .SelectionLength = tbAuthor.Text.Length - myString.Length
                     End With
                 End If
-                mbChangeSel = False
             End If
+            mbChangeSel = False
         End If
     End Sub
 
