@@ -74,7 +74,7 @@ Public Class NewLibrary
                                 Dim i As Integer
                                 ' Find returns -1 when the name isn't in the list.
                                 i = SongBookBindingSource.Find("BookName", libName)
-                                If i > 0 Then
+                                If i >= 0 Then
                                     SongBookBindingSource.Position = i
                                 End If
 
