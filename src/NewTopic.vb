@@ -71,7 +71,7 @@ Public Class NewTopic
                         ' it is located.
                         Me.TopicsTableAdapter.Fill(Me.VeldaRaDataSet.Topics)
                         Dim pos As Integer = TopicsBindingSource.Find("Topic", newCategory)
-                        If pos > 0 Then
+                        If pos >= 0 Then
                             TopicsBindingSource.Position = pos
                         End If
                         gIndexViewed = False
