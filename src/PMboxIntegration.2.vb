@@ -161,15 +161,15 @@ Partial Public Class PMboxIntegration
                 End Using
 
             Catch ex As Exception
-
+                Throw
             End Try
 
             With dgvLocal
                 .Columns.Clear()
                 Application.DoEvents()
 
-                ' If the query above failed, the dataset has no tables, so Tables(0) throws here
-                ' and the outer Catch shows the message.
+                ' If the query above failed, its error is passed on to the outer Catch, which
+                ' shows the message.
                 .DataSource = dsLocal.Tables(0).DefaultView
 
                 ' The status column is added after binding and then moved to display position 0,
@@ -451,10 +451,10 @@ Partial Public Class PMboxIntegration
                     'Insert Playlist to Box database
                     Dim strPLret As String = PMService.InsertPlaylist(gUserID, dsPL, "APP_KEY_PLACEHOLDER", My.Computer.Name)
                     strRTBmessage = strPLret.ToString
+                    mbUploaded = True
 
                 End If
                 BackgroundWorker1.ReportProgress(intPerc)
-                mbUploaded = True
 
             Catch ex As Exception
                 strRTBmessage = getLangWebMsg("Error encountered - check your internet connection")
@@ -542,16 +542,16 @@ Partial Public Class PMboxIntegration
     Private Sub fillBox()
         Me.Cursor = Cursors.WaitCursor
         Dim dsPMBox As DataSet
-        ' Registered accounts receive a different song list from the service than subscribed
-        ' accounts.
-        If gUserType = "Registered" Then
-            dsPMBox = PMService.PublisherOnlySongs(gUserID, "APP_KEY_PLACEHOLDER")
-        Else
-
-            dsPMBox = PMService.PublisherSongs(gUserID, "APP_KEY_PLACEHOLDER")
-        End If
-
         Try
+            ' Registered accounts receive a different song list from the service than subscribed
+            ' accounts.
+            If gUserType = "Registered" Then
+                dsPMBox = PMService.PublisherOnlySongs(gUserID, "APP_KEY_PLACEHOLDER")
+            Else
+
+                dsPMBox = PMService.PublisherSongs(gUserID, "APP_KEY_PLACEHOLDER")
+            End If
+
             With dgvPMBox
                 .Columns.Clear()
                 .DataSource = dsPMBox.Tables(0)
