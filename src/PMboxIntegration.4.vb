@@ -22,8 +22,8 @@ Partial Public Class PMboxIntegration
         Dim rowsaffected As Integer
         Dim newSongID As Integer = 0
 
-        ' If the connection cannot open, the outer Catch swallows the error and the function
-        ' returns False from this reset.
+        ' If the connection cannot open, the outer Catch records the error in errmessage and the
+        ' function returns False.
         mbSuccess = False
         Using con As New VistaDB.Provider.VistaDBConnection(GlobalVar.dbConnections.curConString)
             Try
@@ -222,7 +222,9 @@ Partial Public Class PMboxIntegration
                         ' Reached when addAllparams or setparams failed. Any message setparams
                         ' stored is replaced here.
                         mbSuccess = False
-                        errmessage = "Cannot set parameters"
+                        If Not BackgroundWorker1.CancellationPending Then
+                            errmessage = "Cannot set parameters"
+                        End If
 
                     End If
                     ' Commit only when every step succeeded. Otherwise the song and all its links
@@ -243,6 +245,8 @@ Partial Public Class PMboxIntegration
 
 
             Catch ex As Exception
+                mbSuccess = False
+                errmessage = "Song Failed - " & ex.Message
             End Try
             con.Close()
         End Using
