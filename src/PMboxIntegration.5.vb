@@ -378,8 +378,8 @@ leaveDownloadSong:
                         ' The name is cut to its first 30 characters. A 45-character name keeps
                         ' only characters 1 to 30.
                         .Parameters("@PLName").Value = Mid(dr("PLName"), 1, 30)
-                        .Parameters("@CreateDate").Value = CDate(dr("MaintDate"))
-                        .Parameters("@MaintDate").Value = CDate(dr("CreateDate"))
+                        .Parameters("@CreateDate").Value = CDate(dr("CreateDate"))
+                        .Parameters("@MaintDate").Value = CDate(dr("MaintDate"))
                         mbSuccess = True
                         ' A cancel noticed before the insert runs leads to a rollback, with
                         ' errmessage set to "Download stopped".
@@ -419,8 +419,9 @@ leaveDownloadSong:
                     errmessage = "Playlist insert failed - " & ex.Message
                     ChildTransaction.Rollback()
                 End Try
-            Catch
-
+            Catch ex As Exception
+                mbSuccess = False
+                errmessage = "Playlist insert failed - " & ex.Message
             End Try
             OvConnection.Close()
         End Using
@@ -675,9 +676,9 @@ leaveDownloadSong:
             .DefaultExt = "*.rtf"
             .Filter = "RTF file|*.rtf"
             If TfileD.ShowDialog = DialogResult.OK And .FileName.Length > 0 Then
-                ' The file is written as plain text despite the .rtf extension, so formatting is
-                ' not kept.
-                rtf.SaveFile(.FileName, RichTextBoxStreamType.PlainText)
+                ' The file is written as rich text, matching the .rtf extension, so formatting is
+                ' kept.
+                rtf.SaveFile(.FileName, RichTextBoxStreamType.RichText)
             End If
         End With
     End Sub
