@@ -273,11 +273,15 @@ Partial Public Class PMboxIntegration
                     End If
             End Select
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, getLangMessage("Error"))
         End Try
         lblOperation.Text = ""
         pbProcess.Value = 0
         GoBackgroundWorker(False)
         Me.Cursor = Cursors.Default
+        If e.Error IsNot Nothing Then
+            showInfoMessage(e.Error.Message, getLangMessage("Error"), "OK", "")
+        End If
         ' The storage-capacity warning takes the place of the cancelled message; only one of the
         ' two is shown.
         If mbStorageWarning Then
@@ -514,14 +518,14 @@ Partial Public Class PMboxIntegration
     End Sub
 
     Private Sub tbPMsearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbPMsearch.KeyPress
-        If e.KeyChar = vbCr Or e.KeyChar = vbLf And Not tbPMsearch.Text = "" Then
+        If (e.KeyChar = vbCr Or e.KeyChar = vbLf) And Not tbPMsearch.Text = "" Then
             searchGrid(dgvLocal, tbPMsearch, "DefaultTitle")
             e.Handled = True
         End If
     End Sub
 
     Private Sub tbPMBoxSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbPMBoxSearch.KeyPress
-        If e.KeyChar = vbCr Or e.KeyChar = vbLf And Not tbPMBoxSearch.Text = "" Then
+        If (e.KeyChar = vbCr Or e.KeyChar = vbLf) And Not tbPMBoxSearch.Text = "" Then
             searchGrid(dgvPMBox, tbPMBoxSearch, "DefaultTitle")
             e.Handled = True
         End If
@@ -534,14 +538,14 @@ Partial Public Class PMboxIntegration
     End Sub
 
     Private Sub tbPMPLSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbPMPLSearch.KeyPress
-        If e.KeyChar = vbCr Or e.KeyChar = vbLf And Not tbPMPLSearch.Text = "" Then
+        If (e.KeyChar = vbCr Or e.KeyChar = vbLf) And Not tbPMPLSearch.Text = "" Then
             searchGrid(dgvLocalPL, tbPMPLSearch, "PLName")
             e.Handled = True
         End If
     End Sub
 
     Private Sub tbBoxPLSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbBoxPLSearch.KeyPress
-        If e.KeyChar = vbCr Or e.KeyChar = vbLf And Not tbBoxPLSearch.Text = "" Then
+        If (e.KeyChar = vbCr Or e.KeyChar = vbLf) And Not tbBoxPLSearch.Text = "" Then
             searchGrid(dgvBoxPL, tbBoxPLSearch, "PLName")
             e.Handled = True
         End If
@@ -668,6 +672,7 @@ Partial Public Class PMboxIntegration
 
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, getLangMessage("Error"))
         End Try
     End Sub
 
