@@ -1,9 +1,9 @@
 Public Class PrintSizeDialog
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
-        ' The combo box is editable, so typed numbers outside the list also pass. Non-numeric text
-        ' keeps the dialog open.
-        If IsNumeric(cbFSize.Text) Then
+        ' The combo box is editable, so typed positive numbers outside the list also pass. Non-numeric
+        ' or non-positive text keeps the dialog open.
+        If IsNumeric(cbFSize.Text) AndAlso CDbl(cbFSize.Text) > 0 Then
             CurrentUser.PrintColour.fSize = cbFSize.Text
             CurrentUser.savePrintFSize()
             Me.DialogResult = DialogResult.OK
