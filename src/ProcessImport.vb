@@ -34,6 +34,7 @@ Public Class ProcessImport
     Dim dtCreateDate As Date
     Dim visibleRows As Integer = 0
     Dim strMessage As String = ""
+    Private ReadOnly msgLock As New Object
     Dim dblPerc As Double = 0.0
     Dim strPLSongs As String
     Dim mbConnectionError As Boolean = False
@@ -455,7 +456,8 @@ Public Class ProcessImport
 
                 End Try
             Catch exa As Exception
-
+                mbSuccess = False
+                errmessage = "Song Failed - " & exa.Message
 
             End Try
             con.Close()
@@ -969,6 +971,7 @@ Public Class ProcessImport
                                         mbImgDownloaded = DownloadFile("Annotations\" & strPath, GlobalVar.importcon.curDataPath)
                                     End If
                                 End If
+                                If Not mbImgDownloaded Then Exit For
 
 
                             End If
@@ -1066,11 +1069,13 @@ Public Class ProcessImport
     ''' and clears it.
     ''' </summary>
     Private Sub AddtoMessage()
-        If strMessage = "" Then
-            strMessage = strRTBmessage
-        Else
-            strMessage = strMessage & vbCrLf & strRTBmessage
-        End If
+        SyncLock msgLock
+            If strMessage = "" Then
+                strMessage = strRTBmessage
+            Else
+                strMessage = strMessage & vbCrLf & strRTBmessage
+            End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Copies one file from strimpPath\Pics into picFolder, keeping its relative path. It returns
@@ -1208,8 +1213,12 @@ Public Class ProcessImport
     ''' Runs on the UI thread. It flushes the collected log lines and shows the latest message.
     ''' </summary>
     Private Sub BackgroundWorker1_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
-        updateRTFbox(rtbPM4, strMessage)
-        strMessage = ""
+        Dim strLog As String
+        SyncLock msgLock
+            strLog = strMessage
+            strMessage = ""
+        End SyncLock
+        updateRTFbox(rtbPM4, strLog)
         pbProcess.Value = e.ProgressPercentage
         If BackgroundWorker1.CancellationPending Then
             lblOperation.Text = strRTBmessage + vbCrLf + vbCrLf + "Cancellation pending .. please wait"
