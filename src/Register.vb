@@ -86,9 +86,9 @@ Public Class Register
             strErrMessage = "Password must be at least 7 characters"
             Return False
         End If
-        ' The boxes are compared after trimming, so "secret1 " matches "secret1". The untrimmed
+        ' The boxes are compared exactly as typed, so "secret1 " does not match "secret1". The
         ' first box is what gets sent.
-        If Trim(tbPassword1.Text) <> Trim(tbPassword2.Text) Then
+        If tbPassword1.Text <> tbPassword2.Text Then
             ctl = tbPassword2
             strErrMessage = "Passwords do not match!"
             Return False
