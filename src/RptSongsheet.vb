@@ -174,6 +174,7 @@ Public Class RptSongsheet
                     End If
                 End Try
             Catch ex As Exception
+                Syncfusion.Windows.Forms.MessageBoxAdv.Show("The songsheet could not be saved: " & ex.Message)
             End Try
 
         End If
