@@ -57,8 +57,7 @@ Partial Public Class SelectSong
             Exit Sub
         End If
         Dim chordsexist As Boolean = False
-        ' If reading any sheet throws, chordsexist stays False and the "no chord sheets" message
-        ' is shown instead of printing.
+        ' If reading any sheet throws, the error is shown and nothing is printed.
         Try
             For i As Integer = 0 To curPlaylist.SongList.Count - 1
                 printSong = curPlaylist.SongList.Item(i)
@@ -71,7 +70,8 @@ Partial Public Class SelectSong
             Next
 
         Catch ex As Exception
-
+            GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
+            Exit Sub
         End Try
 
 
@@ -80,7 +80,7 @@ Partial Public Class SelectSong
             Exit Sub
         End If
         PrintDialog1.Document = PrintDocument1
-        PrintDialog1.ShowDialog()
+        If PrintDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         PrintDocument1.PrintController = New Drawing.Printing.StandardPrintController
         ' The size dialog sets mbPageBreak before the preview, which drives the page-break
         ' handling in PrintPage.
@@ -119,7 +119,7 @@ Partial Public Class SelectSong
                 Exit Sub
             End If
             Dim printpsIndex As String
-            Dim printbox As RichTextBoxPrintCtrl = New RichTextBoxPrintCtrl
+            Using printbox As RichTextBoxPrintCtrl = New RichTextBoxPrintCtrl
             ' A new song is only loaded when mPLNo has moved past the song already loaded.
             ' Continuation pages of the same song skip this block and reuse printrtf.
             If curPrintPLNo <> mPLNo Then
@@ -227,6 +227,7 @@ Partial Public Class SelectSong
             Else
                 e.HasMorePages = False
             End If
+            End Using
         Catch ex As Exception
             gMsgResult = GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
@@ -249,7 +250,7 @@ Partial Public Class SelectSong
                     searchCopyright(True)
             End Select
         Catch ex As Exception
-
+            GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
     End Sub
 
@@ -292,6 +293,7 @@ Partial Public Class SelectSong
                 ' Closing the preview with OK opens the selected saved playlist.
                 If tViewPL.DialogResult = DialogResult.OK Then OpendbPlaylist()
             Catch ex As Exception
+                GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
             End Try
         End If
 
@@ -352,7 +354,7 @@ Partial Public Class SelectSong
                     If lbIndex.SelectedItem IsNot Nothing Then AddToPlaylist()
             End Select
         Catch ex As Exception
-
+            GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
     End Sub
     Private Sub tsExportPLsongs_Click(sender As Object, e As EventArgs) Handles tsExportPLsongs.Click
@@ -588,7 +590,7 @@ Partial Public Class SelectSong
                     End Using
 
                 Catch ex As Exception
-
+                    GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
                 End Try
             End If
         End If
