@@ -68,6 +68,7 @@ Partial Public Class SelectSong
     Public mbWinKeysUsed As Boolean = False
     Dim intResized As Integer = 0
     Dim mbAddToPlaylist As Boolean = False
+    Private mbIconCopied As Boolean = False
 
 #End Region
 
@@ -106,7 +107,10 @@ Partial Public Class SelectSong
     Private Sub SelectSong_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
 
         If mbclosing = False Then
+            Dim oldIcon As System.Drawing.Icon = Me.Icon
             Me.Icon = New System.Drawing.Icon(Me.Icon, Me.Icon.Size)
+            If mbIconCopied Then oldIcon.Dispose()
+            mbIconCopied = True
             MDIMain.enableSaveButton(False)
             If curSong IsNot Nothing Then
                 setSongButtons(curSong)
@@ -222,6 +226,11 @@ Partial Public Class SelectSong
             End If
         Catch ex As Exception
             GlobalVar.gMsgResult = GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
+            If mbChangePlaylist = True And lbPlaylist.Items.Count > 0 Then
+                e.Cancel = True
+                MDIMain.mbCancelClose = True
+                Exit Sub
+            End If
 
         End Try
         ' From here on, Activated no longer touches the MDI buttons, focus or loaded flag.
