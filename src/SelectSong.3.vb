@@ -660,10 +660,9 @@ Partial Public Class SelectSong
                 Exit For
             End If
         Next
-        ' With no such character, i ends at Length + 1 and the whole string is used; the same
-        ' happens when the only one is the last character. Example: "1. Amazing" gives i = 4 and
-        ' returns "Amazing"; an empty string returns "".
-        If i < str.Length Then ' getting a substring causes an error when they're equal
+        ' With no such character, i ends at Length + 1 and the whole string is used. Example:
+        ' "1. Amazing" gives i = 4 and returns "Amazing"; an empty string returns "".
+        If i <= str.Length Then ' i is past the end when no letter was found
             strCharLine = Mid(str, i).Trim
         Else
             strCharLine = str.Trim
@@ -679,7 +678,7 @@ Partial Public Class SelectSong
             Case Keys.Up
                 If lbSearch.SelectedIndex > 0 Then
                     lbSearch.SelectedIndex -= 1
-                    SelectItem()
+                    SelectSearchItem()
                 End If
             Case Keys.Enter
                 e.Handled = True
@@ -701,11 +700,19 @@ Partial Public Class SelectSong
             Case Keys.Down
                 If lbSearch.Items.Count - 1 > lbSearch.SelectedIndex Then
                     lbSearch.SelectedIndex += 1
-                    SelectItem()
+                    SelectSearchItem()
                 End If
             Case Else
                 AutoComplete = Not e.KeyCode = Keys.Delete And Not e.KeyCode = Keys.Back
         End Select
+    End Sub
+
+    Private Sub SelectSearchItem()
+        ' The handler is detached so copying the result text does not start a new search.
+        RemoveHandler tbSearchTitle.TextChanged, AddressOf tbSearchTitle_TextChanged
+        tbSearchTitle.Text = lbSearch.Text
+        AddHandler tbSearchTitle.TextChanged, AddressOf tbSearchTitle_TextChanged
+        tbSearchTitle.Select(0, tbSearchTitle.Text.Length)
     End Sub
 
     Private Sub tbSearchTitle_TextChanged(sender As Object, e As EventArgs) Handles tbSearchTitle.TextChanged
