@@ -507,7 +507,8 @@ Partial Public Class SelectSong
                 dgSavedPL.Columns("PLIDDataGridViewTextBoxColumn").Visible = False
 
 
-            Catch
+            Catch ex As Exception
+                gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
             End Try
             vDb.Close()
         End Using
