@@ -88,16 +88,20 @@ Partial Public Class SelectSong
         Catch ex As Exception
             curSong = New Song()
             Call setThisSong(curSong, CInt(curRow.Item("SongID")))
-            ' Text displays are built only when the default display is not 1. Unlike setCurSong,
-            ' the song is cached even if loading fails.
+            ' Text displays are built only when the default display is not 1. As in setCurSong,
+            ' the song is cached only if loading succeeds.
+            Dim errormessage As String = ""
             If curSong.defaultDisplay <> 1 Then
-                Dim errormessage As String = ""
                 Call setTextDisplays(errormessage)
             End If
-            Try
-                curSongs.Add(curSong, CStr(curSong.SongID))
-            Catch err As Exception
-            End Try
+            If errormessage = "" Then
+                Try
+                    curSongs.Add(curSong, CStr(curSong.SongID))
+                Catch err As Exception
+                End Try
+            Else
+                ShowMessageBox(errormessage, getLangMessage("Error"), "Ok", "")
+            End If
         End Try
     End Sub
 #End Region
@@ -259,11 +263,14 @@ Partial Public Class SelectSong
 
 #Region "Display Current Song"
     Public Sub refreshThisSong()
-        ' Display 2 refreshes only the details tab. Displays 0 and 1 rebuild the text and
+        ' Display 2 also refreshes the details tab. Displays 0, 1 and 2 rebuild the text and
         ' redisplay the whole song.
         Select Case curSong.curDisplay
             Case 2
                 setTags(curSong)
+                Dim songError As String = ""
+                Call setTextDisplays(songError)
+                Call DisplaySong(curSong)
             Case 1, 0
                 Dim songError As String = ""
                 Call setTextDisplays(songError)
@@ -609,17 +616,17 @@ Partial Public Class SelectSong
             strinfo = Replace(strinfo, vbLf, " ")
             ' Only one trailing non-alphanumeric character is removed.
             strinfo = Regex.Replace(strinfo, "(?i)[^a-z0-9]$", "")
-            ' The ampersand is doubled because a ToolStrip item treats a single & as a mnemonic
-            ' marker.
-            strinfo = Replace(strinfo, "&", "&&")
         End If
+        ' The ampersand is doubled because a ToolStrip item treats a single & as a mnemonic
+        ' marker.
+        strinfo = Replace(strinfo, "&", "&&")
         Dim intAvailWidth As Integer
         With MDIMain.StatusStrip
             .Items(0).Text = "Song: "
             ' Example: a 600 px strip with a 50 px label leaves 600 - 50 - 20 = 530 px for the
             ' title text.
             intAvailWidth = (.Size.Width - .Items(0).Size.Width) - 20
-            .Items(1).Text = thisSong.CurrentTitle & strinfo
+            .Items(1).Text = Replace(thisSong.CurrentTitle, "&", "&&") & strinfo
             If .Items(1).Visible = True And intAvailWidth > 20 Then
                 If .Items(1).Size.Width > intAvailWidth Then
                     ' The text is cut two characters at a time until it fits. On a one-character
@@ -717,10 +724,12 @@ Partial Public Class SelectSong
                 Me.cbParts.DataSource = partList
                 If .PMParts.Count > 1 Then
                     Me.cbParts.Text = Trim(CType(.PMParts.Item(.PartID.ToString), PMPart).PMPartName)
+                    Static intPartsHeight As Integer = 0
                     With cbParts.DropDownListView
-                        ' The drop-down height grows by the horizontal scrollbar height and its
-                        ' top margin every time this runs.
-                        .Height = .Height + _
+                        If intPartsHeight = 0 Then intPartsHeight = .Height
+                        ' The drop-down height is its first height plus the horizontal scrollbar
+                        ' height and its top margin.
+                        .Height = intPartsHeight + _
                             (cbParts.DropDownListView.HorizontalScroll.ScrollBar.Height + _
                             cbParts.DropDownListView.HorizontalScroll.ScrollBar.Margin.Top)
                     End With
