@@ -57,6 +57,11 @@ Partial Public Class SelectSong
                     Else
                         fillcbapps(cbapps, 1)
 
+                        If .ppsBoth > 1 Then
+                            .ppsBoth = 1
+                            chgpps()
+                        End If
+
                     End If
                     cbapps.SelectedIndex = .ppsBoth - 1
 
@@ -283,7 +288,8 @@ Partial Public Class SelectSong
                     thisPB.Visible = True
                 End If
             Next
-        Catch
+        Catch ex As Exception
+            showInfoMessage(ex.Message, getLangMessage("Error loading picture"), "OK", "")
         End Try
 
         Me.Cursor = Cursors.Default
@@ -298,6 +304,7 @@ Partial Public Class SelectSong
             If annot_form.DialogResult = Windows.Forms.DialogResult.OK Then
                 DisplayFullScreen(True)
             End If
+            annot_form.Dispose()
 
         End If
 
