@@ -12,7 +12,7 @@ Partial Public Class SelectSong
         Dim myStr As String = getHiddenColour(rtbHidden.Rtf)
 
         If myStr <> curSong.SongColour Then
-            Replace(rtbHidden.Rtf, myStr, curSong.SongColour)
+            rtbHidden.Rtf = Replace(rtbHidden.Rtf, myStr, curSong.SongColour)
         End If
 
         'newids: update rtbtrans with rtfhidden to be transposed
@@ -726,6 +726,7 @@ Partial Public Class SelectSong
 
                 Dim myCmd As VistaDBCommand = myConnection.CreateCommand()
                 Dim myTrans As VistaDBTransaction = myConnection.BeginTransaction()
+                myCmd.Transaction = myTrans
                 Try
                     myCmd.Parameters.Clear()
                     myCmd.Parameters.AddWithValue("@SongID", curSong.SongID)
@@ -851,6 +852,8 @@ Partial Public Class SelectSong
 
                         If iNoRows = 1 Then
                             bDeleted = True
+                        Else
+                            bDeleted = False
                         End If
                     End If
                     ' The local cache and list are updated only after the commit.
@@ -881,8 +884,8 @@ Partial Public Class SelectSong
                     myConnection.Close()
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Delete not successful")
                 End Try
-            Catch
-
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Delete not successful")
             End Try
 
 
