@@ -27,7 +27,7 @@ Partial Public Class SelectSong
                         RemoveSongFromLibrary()
                     End If
                 Catch x As Exception
-
+                    MessageBox.Show(x.Message, LanguageStrings.getLangLibMsg("Error removing song from library"))
                 End Try
 
             End If
@@ -65,7 +65,7 @@ exitSub:
                         MessageBox.Show(ex.Message, LanguageStrings.getLangLibMsg("Error removing song from library"))
                     End Try
                 Catch ex2 As Exception
-
+                    MessageBox.Show(ex2.Message, LanguageStrings.getLangLibMsg("Error removing song from library"))
                 End Try
 
             End Using
@@ -404,7 +404,9 @@ exitSub:
                 taPLDetails = New VeldaRaDataSetTableAdapters.PlaylistDetailsTableAdapter
                 taPLDetails.Connection = dbConPower
                 taPLDetails.Fill(VeldaRaDataSet.PlaylistDetails, plid)
-            Catch
+            Catch ex As Exception
+                gMsgResult = ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK")
+                Exit Sub
             End Try
 
             dbConPower.Close()
@@ -519,7 +521,7 @@ exitSub:
                     End If
                 End If
             Catch ex As Exception
-
+                gMsgResult = ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK")
             End Try
         Next
         ' Printing is enabled only when at least one song was loaded.
