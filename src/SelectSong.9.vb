@@ -42,6 +42,7 @@ Partial Public Class SelectSong
                     gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
                 End Try
             End With
+            frm.Dispose()
             frm = Nothing
         End If
 
@@ -67,7 +68,7 @@ Partial Public Class SelectSong
                 End If
             End With
         Catch ex As Exception
-
+            gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
         End Try
     End Sub
 
@@ -495,7 +496,7 @@ Partial Public Class SelectSong
                     End Select
                 End If
                 If Not tkey.isFlat(tkey.TransposeKey) = pflat And tkey.isWhite(tkey.TransposeKey) Then
-                    Select Case curSong.SongKey.CurrentKey
+                    Select Case tkey.TransposeKey
                         Case "C", "F", "G", "Do", "Fa", "Sol"
                             tkey.chgFlat(tkey.TransposeKey)
                     End Select
