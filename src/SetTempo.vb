@@ -89,14 +89,15 @@ Public Class SetTempo
                 .lblTempo.Text = intTempo.ToString
                 .Text = "Tempo"
                 .ShowDialog()
+                .Dispose()
             End With
         End If
     End Sub
     Private Sub SetTempo_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview sends every key here first; any key but Escape counts as a tap while
-        ' recording.
+        ' recording, except Space or Enter on the focused Tap button, which its click records.
         If e.KeyCode <> Keys.Escape Then
-            If btnTap.Enabled = True Then
+            If btnTap.Enabled = True AndAlso Not (btnTap.Focused AndAlso (e.KeyCode = Keys.Space OrElse e.KeyCode = Keys.Enter)) Then
                 RecordTap()
             End If
         End If
