@@ -104,6 +104,10 @@ Public Class SongEditor
                                     Case MsgBoxResult.Yes
 
                                         SaveSong()
+                                        If mbsuccess = False Then
+                                            e.Cancel = True
+                                            Exit Sub
+                                        End If
                                     Case MsgBoxResult.No
 
                                 End Select
@@ -564,7 +568,7 @@ Public Class SongEditor
     ''' still opens.
     ''' </summary>
     Public Sub DisplayFullScreen()
-        If maintSong Is Nothing Then
+        If maintSong Is Nothing OrElse pnlChords Is Nothing OrElse pnlMusic Is Nothing Then
             Exit Sub
         End If
         If rbChords.Checked = True Then
@@ -1020,6 +1024,7 @@ Public Class SongEditor
                 End If
             ElseIf mbEdit = False Then
                 If rbChords.Checked Then
+                    mbchorderror = True
                     Return False
                 End If
             End If
@@ -1299,6 +1304,8 @@ Public Class SongEditor
                     ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
                 End Try
             Catch ex As Exception
+                mbsuccess = False
+                ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
             End Try
 
         End Using
