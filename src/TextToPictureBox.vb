@@ -62,8 +62,8 @@ Public Class TextToPictureBox
     Private Sub calcfsize()
         Dim LargestFontMaxSize As Single = MaxSize
         Try
-            Dim bmp As New Bitmap(pbwidth, pbheight, PixelFormat)
-            Dim grafx As Graphics = Graphics.FromImage(bmp)
+            Using bmp As New Bitmap(pbwidth, pbheight, PixelFormat)
+            Using grafx As Graphics = Graphics.FromImage(bmp)
             Dim page_start As Integer
             Dim page_end As Integer
             Dim pos As Integer = 1
@@ -103,8 +103,10 @@ Public Class TextToPictureBox
                 End If
                 page_start = page_end + 1
             Loop
-            grafx.Dispose()
+            End Using
+            End Using
         Catch
+            MaxSize = LargestFontMaxSize
         End Try
     End Sub
     ''' <summary>
@@ -172,18 +174,22 @@ Public Class TextToPictureBox
                 rtfbox.SelectionStart = rtfbox.GetFirstCharIndexFromLine(pctls)
                 rtfbox.SelectionLength = rtfbox.Lines(pctls).Length
                 ' Determine of first char in line is bold /italic
+                fontStr.Dispose()
                 If Not (rtfbox.SelectionFont Is Nothing) Then
                     If rtfbox.SelectionFont.Italic Then
-                        fontStr = New Font(ffam, MaxSize, fstyle + 2, GraphicsUnit.World)
+                        fontStr = New Font(ffam, MaxSize, fstyle Or FontStyle.Italic, GraphicsUnit.World)
                     Else
                         fontStr = New Font(ffam, MaxSize, fstyle, GraphicsUnit.World)
                     End If
                 Else
                     fontStr = New Font(ffam, MaxSize, fstyle, GraphicsUnit.World)
                 End If
-                grafx.DrawString(rtfbox.Lines(pctls), fontStr, New SolidBrush(foreColor), X, Y)
+                Using textBrush As New SolidBrush(foreColor)
+                    grafx.DrawString(rtfbox.Lines(pctls), fontStr, textBrush, X, Y)
+                End Using
                 Y += line_height
             Next
+            fontStr.Dispose()
             PictureBox.DisplayFromBitmap(bmp)
             grafx.Dispose()
         Catch
