@@ -140,25 +140,29 @@ Public Class TextToPictureBox2
         End Select
     End Sub
     Private Sub calcshortest()
+        Dim bmp As Bitmap = Nothing
+        Dim grafx As Graphics = Nothing
+        Dim fontStr As Font = Nothing
         Try
             ' Reset first so that a previous result does not change when the loop stops.
             pshortestline = 3
             Dim intln As Integer = intorigln
-            Dim bmp As New Bitmap(pbwidth, pbheight, PixelFormat)
-            Dim grafx As Graphics = Graphics.FromImage(bmp)
+            bmp = New Bitmap(pbwidth, pbheight, PixelFormat)
+            grafx = Graphics.FromImage(bmp)
             ' "Wy" plus longestline minus 2 W's makes a string longestline characters long, so 30
             ' gives 30 characters. The y adds a descender to the measured height.
             Dim txtstring As String = "Wy"
             For intcharcount As Integer = 1 To plongestline - 2
                 txtstring = txtstring & "W"
             Next
-            Dim fontStr As New Font(ffam, UserMaxSize, fstyle, GraphicsUnit.World)
+            fontStr = New Font(ffam, UserMaxSize, fstyle, GraphicsUnit.World)
             Dim rectF1 As SizeF = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
             ' Characters are dropped one at a time until the text fits at the user's maximum size.
             ' The count left becomes ShortestLine.
-            Do While rectF1.Width > pbwidth Or intln <= pshortestline
+            Do While rectF1.Width > pbwidth And intln > pshortestline
                 intln -= 1
                 txtstring = Mid(txtstring, 1, intln)
+                fontStr.Dispose()
                 fontStr = New Font(ffam, UserMaxSize, fstyle, GraphicsUnit.World)
                 rectF1 = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
             Loop
@@ -167,6 +171,10 @@ Public Class TextToPictureBox2
             bmp.Dispose()
         Catch ex As Exception
             Dim ErrTrap = ex
+        Finally
+            fontStr?.Dispose()
+            grafx?.Dispose()
+            bmp?.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -185,6 +193,7 @@ Public Class TextToPictureBox2
             Dim rectF1 As SizeF = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
             While rectF1.Width > pbwidth
                 pmaxsize -= 1
+                fontStr.Dispose()
                 fontStr = New Font(ffam, pmaxsize, fstyle, GraphicsUnit.World)
                 rectF1 = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
             End While
@@ -192,9 +201,11 @@ Public Class TextToPictureBox2
             ' 12 lines allows 32. A longestpg of 0 makes CInt overflow, which ends in the Catch.
             While rectF1.Height > CInt(pbheight / plongestpg)
                 pmaxsize -= 1
+                fontStr.Dispose()
                 fontStr = New Font(ffam, pmaxsize, fstyle, GraphicsUnit.World)
                 rectF1 = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
             End While
+            fontStr.Dispose()
             grafx.Dispose()
             bmp.Dispose()
         Catch ex As Exception
@@ -239,18 +250,21 @@ Public Class TextToPictureBox2
                         If bLoop Then
                             Dim fontStr As New Font(ffam, pmaxsize, fstyle, GraphicsUnit.World)
                             Dim rectF1 As SizeF = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
-                            Do While rectF1.Width > pbwidth Or intln = pshortestline
+                            Do While rectF1.Width > pbwidth And intln > pshortestline
                                 intln -= 1
                                 txtstring = Mid(txtstring, 1, intln)
+                                fontStr.Dispose()
                                 fontStr = New Font(ffam, pmaxsize, fstyle, GraphicsUnit.World)
                                 rectF1 = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
                             Loop
                             '  Check page length
-                            Do While rectF1.Height > CInt(pbheight / pln) Or pln = pshortestpage
+                            Do While rectF1.Height > CInt(pbheight / pln) And pln > pshortestpage
                                 pln -= 1
+                                fontStr.Dispose()
                                 fontStr = New Font(ffam, pmaxsize, fstyle, GraphicsUnit.World)
                                 rectF1 = grafx.MeasureString(txtstring, fontStr, LayoutSizeF, StringFormat)
                             Loop
+                            fontStr.Dispose()
                             If plongestline <> intln Or plongestpg <> pln Then
                                 bLoop = False
                             End If
