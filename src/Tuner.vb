@@ -5,7 +5,7 @@ Public Class Tuner
     Private SF_1E As UnmanagedMemoryStream = My.Resources._1_E
     Private SF_2B As UnmanagedMemoryStream = My.Resources._2_B
     Private SF_3G As UnmanagedMemoryStream = My.Resources._3_G
-    Private SF_4D As UnmanagedMemoryStream = My.Resources._4_G
+    Private SF_4D As UnmanagedMemoryStream = My.Resources._4_D
     Private SF_5A As UnmanagedMemoryStream = My.Resources._5_A
     Private SF_6E As UnmanagedMemoryStream = My.Resources._6_E
 

@@ -112,9 +112,9 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized resource of type System.IO.UnmanagedMemoryStream similar to System.IO.MemoryStream.
         '''</summary>
-        Friend ReadOnly Property _4_G() As System.IO.UnmanagedMemoryStream
+        Friend ReadOnly Property _4_D() As System.IO.UnmanagedMemoryStream
             Get
-                Return ResourceManager.GetStream("_4_G", resourceCulture)
+                Return ResourceManager.GetStream("_4_D", resourceCulture)
             End Get
         End Property
         
