@@ -28,16 +28,23 @@ Public Class UpdateApp
         Dim dblDownloadTotal As Double = Double.Parse(e.TotalBytesToReceive.ToString())
         Dim percentage As Double = dblDownloadRecvd / dblDownloadTotal * 100
         lblstatus.Text = Format(dblDownloadRecvd / (1024 * 1024), "0.000") & "Mb of " & Format(dblDownloadTotal / (1024 * 1024), "0.000") & "Mb"
-        ProgressBar1.Value = Int32.Parse(Math.Truncate(percentage).ToString())
+        If dblDownloadTotal > 0 Then
+            ProgressBar1.Value = Int32.Parse(Math.Truncate(percentage).ToString())
+        End If
 
     End Sub
 
     Private Sub client_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
-        If e.Cancelled Then
+        If e.Cancelled OrElse e.Error IsNot Nothing Then
             If My.Computer.FileSystem.FileExists(strDownloadFile) = True Then
                 My.Computer.FileSystem.DeleteFile(strDownloadFile)
             End If
-            updateStatus(LanguageStrings.getLangString("Download cancelled"))
+            If e.Cancelled Then
+                updateStatus(LanguageStrings.getLangString("Download cancelled"))
+            Else
+                updateStatus(e.Error.Message)
+            End If
+            Cancel_Button.Text = LanguageStrings.getLangString("Close")
             btnStartDownload.Text = LanguageStrings.getLangString("Download")
             btnStartDownload.Enabled = True
             ProgressBar1.Visible = False
@@ -128,6 +135,8 @@ Public Class UpdateApp
 
                 Catch ex As Exception
                     client.CancelAsync()
+                    ProgressBar1.Visible = False
+                    updateStatus(ex.Message)
                 End Try
             End If
         End If
