@@ -859,7 +859,7 @@ Public Class UserDetails
                 pAnnotTextcolour = ColorTranslator.FromHtml(My.Computer.Registry.GetValue(userAppSetting, "AnnotTextColor", ""))
             End If
             If My.Computer.Registry.GetValue(userAppSetting, "MarkFont", "Arial") Is Nothing Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("MarkFont")
+                My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VeldaRa 5")
                 My.Computer.Registry.SetValue(userAppSetting, "MarkFont", "Arial")
             End If
             pMarkFont = New FontFamily(My.Computer.Registry.GetValue(userAppSetting, "MarkFont", "Arial").ToString)
@@ -1129,7 +1129,7 @@ Public Class UserDetails
                 My.Computer.Registry.CurrentUser.CreateSubKey("Maxfsize")
                 My.Computer.Registry.SetValue(userAppSetting, "Maxfsize", "36")
             End If
-            pMaxFsize = CInt(My.Computer.Registry.GetValue(userAppSetting, "Maxfsize", "36"))
+            pMaxFsize = CSng(My.Computer.Registry.GetValue(userAppSetting, "Maxfsize", "36"))
             If My.Computer.Registry.GetValue(userAppSetting, "Maxlines", "40") Is Nothing Then
                 My.Computer.Registry.CurrentUser.CreateSubKey("Maxlines")
                 My.Computer.Registry.SetValue(userAppSetting, "Maxlines", "40")
