@@ -1301,14 +1301,14 @@ Module VistaDBConn
                             .songGUID = dsSongRow("songGUID").ToString
 
                         End If
-                        If IsDBNull(dsSongRow("publisherID").ToString) Then
+                        If IsDBNull(dsSongRow("publisherID")) Then
                             .PublisherID = 0
 
                         Else
                             .PublisherID = CInt(dsSongRow("publisherID"))
 
                         End If
-                        If IsDBNull(dsSongRow("PMboxID").ToString) Then
+                        If IsDBNull(dsSongRow("PMboxID")) Then
 
                             .PMBoxID = 0
 
@@ -1316,7 +1316,7 @@ Module VistaDBConn
                             .PMBoxID = CInt(dsSongRow("PMboxID"))
 
                         End If
-                        If IsDBNull(dsSongRow("musicKey").ToString) Then
+                        If IsDBNull(dsSongRow("musicKey")) Then
 
                             .EnglishMusicKey = .SongKey.CurrentKey
 
