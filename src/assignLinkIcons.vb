@@ -161,7 +161,7 @@ Public Class assignLinkIcons
                     End With
 
                 Catch ex As Exception
-
+                    GlobalVar.gMsgResult = GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
                 End Try
 
                 cn.Close()
@@ -193,7 +193,7 @@ Public Class assignLinkIcons
 
 
         Catch ex As Exception
-
+            GlobalVar.gMsgResult = GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
         If lvIcons.Items.Count > 0 Then
 
@@ -302,6 +302,9 @@ Public Class assignLinkIcons
 
         Else
             tsbAssign.Enabled = False
+            tbName.ReadOnly = True
+            tbURL.ReadOnly = True
+            btnURL.Enabled = False
 
         End If
     End Sub
