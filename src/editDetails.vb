@@ -165,10 +165,10 @@ Public Class editDetails
             Try
                 cmd.CommandType = Data.CommandType.Text
                 ' Single quotes are doubled for the SQL literals, e.g. Don't becomes Don''t. Notes
-                ' are trimmed and cut to their first 500 characters after the quotes are doubled.
+                ' are trimmed and cut to their first 500 characters before the quotes are doubled.
                 sql1 = "Update songs set maintdate = GETDATE(), Tempo = " & nTempo.Value _
                 & ", melody = '" & Replace(Me.tbMelody.Text, "'", "''") _
-                & "', Notes = '" & Mid(Replace(Trim(Me.rtbNotes.Text), "'", "''"), 1, 500) _
+                & "', Notes = '" & Replace(Mid(Trim(Me.rtbNotes.Text), 1, 500), "'", "''") _
                 & "', audiopath = '" & Replace(.pAudioPath, "'", "''") _
                 & "' where songID = " & mySong.SongID
                 cmd.CommandText = sql1
@@ -215,8 +215,8 @@ Public Class editDetails
             If Not .Created Then
                 .Owner = Me.FindForm
                 .lblTempo.Text = nTempo.Value.ToString
-                .Show()
                 .StartPosition = FormStartPosition.CenterScreen
+                .Show()
                 Me.Focus()
             Else
                 If .Visible Then
@@ -285,7 +285,7 @@ Public Class editDetails
             End If
             ofile = Nothing
             ' Runs even when the dialog was cancelled.
-            If lblAudio.Text <> mySong.AudioPath Then
+            If pAudioPath <> mySong.AudioPath Then
                 mbChanged = True
                 Tag = "changed"
             End If
