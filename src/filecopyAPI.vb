@@ -71,7 +71,9 @@ Module filecopyAPI
 
         For Each file As FileInfo In folder.GetFiles()
             Try
-                CopyFileEx(file.FullName, destinationFolder & "\" & file.Name, _copyProgressRoutine, Nothing, Nothing, Nothing)
+                If CopyFileEx(file.FullName, destinationFolder & "\" & file.Name, _copyProgressRoutine, Nothing, Nothing, Nothing) = 0 Then
+                    Throw New IOException("Could not copy " & file.FullName, New System.ComponentModel.Win32Exception())
+                End If
             Catch ex As TypeLoadException
                 ' No kernel32 (Mono on Linux): a plain copy, without progress.
                 file.CopyTo(destinationFolder & "\" & file.Name, True)
@@ -81,14 +83,16 @@ Module filecopyAPI
             _totalBytesCopied += file.Length
         Next
         For Each folderInFolder As DirectoryInfo In folder.GetDirectories()
-            CopyFiles(folderInFolder, folderInFolder.FullName.Replace(ROOTFOLDER, destinationFolder))
+            CopyFiles(folderInFolder, destinationFolder & "\" & folderInFolder.Name)
         Next
     End Sub
 
     Private Function CopyProgress(ByVal totalFileSize As Long, ByVal totalBytesTransferred As Long, ByVal streamSize As Long, ByVal streamBytesTransferred As Long, ByVal dwStreamNumber As Integer, ByVal dwCallbackReason As Integer, ByVal hSourceFile As Integer, ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
         ' For example, 200 bytes from earlier files plus 50 bytes of the current file, out of 500
         ' in total, gives 50.
-        pbar.Value = Convert.ToInt32(((_totalBytesCopied + totalBytesTransferred) / _totalFileSize) * 100)
+        If _totalFileSize > 0 Then
+            pbar.Value = Convert.ToInt32(((_totalBytesCopied + totalBytesTransferred) / _totalFileSize) * 100)
+        End If
         ' The copy runs on the UI thread, so this lets the form repaint the bar between callbacks.
         Application.DoEvents()
     End Function
