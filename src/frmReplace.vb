@@ -159,9 +159,9 @@ Public Class frmReplace
                             End If
 
                             'search for next occurance
-                            intPosition = oParent.pnlLyrics.rtbLyrics.SelectionStart + 2
-                            ' The search resumes from the caret after the inserted text, using the
-                            ' same +2 offset as Find Next.
+                            intPosition = oParent.pnlLyrics.rtbLyrics.SelectionStart + 1
+                            ' The search resumes from the caret after the inserted text; the caret
+                            ' offset is 0-based, so adding 1 starts right at it.
                             intPosition = InStr(intPosition, oParent.pnlLyrics.rtbLyrics.Text, txtSearchTerm.Text, strMatchCase)
                             If intPosition = 0 Then
                                 MessageBox.Show("String: '" & txtSearchTerm.Text.ToString & "' not found", "No Matches", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -177,7 +177,7 @@ Public Class frmReplace
                             End If
 
                             'search for next occurance
-                            intPosition = oParent.pnlChords.rtbSong.SelectionStart + 2
+                            intPosition = oParent.pnlChords.rtbSong.SelectionStart + 1
                             intPosition = InStr(intPosition, oParent.pnlChords.rtbSong.Text, txtSearchTerm.Text, strMatchCase)
                             If intPosition = 0 Then
                                 MessageBox.Show("String: '" & txtSearchTerm.Text.ToString & "' not found", "No Matches", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -200,7 +200,7 @@ Public Class frmReplace
     End Sub
 
     ''' <summary>
-    ''' Rewrites every occurrence in one pass over the box's RTF, then puts the selection back.
+    ''' Replaces every occurrence in the box's text, then puts the selection back.
     ''' </summary>
     Private Sub btnReplaceAll_Click(sender As Object, e As EventArgs) Handles btnReplaceAll.Click
         Try
@@ -215,14 +215,14 @@ Public Class frmReplace
                             Dim lngSelStart As Integer
                             Dim lngSelLength As Integer
 
-                            ' Assigning Rtf resets the selection, so it is saved here and restored
+                            ' Replacing moves the selection, so it is saved here and restored
                             ' after the rewrite.
                             lngSelStart = oParent.pnlLyrics.rtbLyrics.SelectionStart
                             lngSelLength = oParent.pnlLyrics.rtbLyrics.SelectionLength
                             ' Both terms are trimmed here, unlike Find and Replace, so leading or
                             ' trailing spaces are never matched or inserted. An empty or all-blank
                             ' search term leaves the text as it was.
-                            oParent.pnlLyrics.rtbLyrics.Rtf = Replace(oParent.pnlLyrics.rtbLyrics.Rtf, Trim(txtSearchTerm.Text), Trim(txtReplacementText.Text))
+                            ReplaceAllIn(oParent.pnlLyrics.rtbLyrics, Trim(txtSearchTerm.Text), Trim(txtReplacementText.Text), If(chkMatchCase.Checked, RichTextBoxFinds.MatchCase, RichTextBoxFinds.None))
                             oParent.pnlLyrics.rtbLyrics.SelectionStart = lngSelStart
                             oParent.pnlLyrics.rtbLyrics.SelectionLength = lngSelLength
                             oParent.pnlLyrics.rtbLyrics.Focus()
@@ -232,7 +232,7 @@ Public Class frmReplace
 
                             lngSelStart = oParent.pnlChords.rtbSong.SelectionStart
                             lngSelLength = oParent.pnlChords.rtbSong.SelectionLength
-                            oParent.pnlChords.rtbSong.Rtf = Replace(oParent.pnlChords.rtbSong.Rtf, Trim(txtSearchTerm.Text), Trim(txtReplacementText.Text))
+                            ReplaceAllIn(oParent.pnlChords.rtbSong, Trim(txtSearchTerm.Text), Trim(txtReplacementText.Text), If(chkMatchCase.Checked, RichTextBoxFinds.MatchCase, RichTextBoxFinds.None))
                             oParent.pnlChords.rtbSong.SelectionStart = lngSelStart
                             oParent.pnlChords.rtbSong.SelectionLength = lngSelLength
                             oParent.pnlChords.rtbSong.Focus()
@@ -243,5 +243,15 @@ Public Class frmReplace
             End If
         Catch
         End Try
+    End Sub
+
+    Private Sub ReplaceAllIn(rtbTarget As RichTextBox, strSearch As String, strReplacement As String, optFinds As RichTextBoxFinds)
+        If strSearch.Length = 0 Then Exit Sub
+        Dim intFound As Integer = rtbTarget.Find(strSearch, 0, optFinds)
+        Do While intFound >= 0
+            rtbTarget.Select(intFound, strSearch.Length)
+            rtbTarget.SelectedText = strReplacement
+            intFound = rtbTarget.Find(strSearch, intFound + strReplacement.Length, optFinds)
+        Loop
     End Sub
 End Class
