@@ -41,7 +41,7 @@ Public Class myPreferences
         If Not newPane Is Nothing Then
             If Not mActivePanel Is Nothing Then
                 mActivePanel.Hide()
-                Me.Controls.Remove(mActivePanel)
+                Me.SplitContainer1.Panel2.Controls.Remove(mActivePanel)
             End If
             ' Each page is a single instance kept for the dialog's life, so edits survive
             ' switching between pages.
@@ -162,10 +162,10 @@ Public Class myPreferences
             EditAnnotColours.Save()
             EditFSmode.Save()
 
-        End If
+            DialogResult = System.Windows.Forms.DialogResult.OK
+            Me.Close()
 
-        DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.Close()
+        End If
 
     End Sub
 
