@@ -40,8 +40,8 @@ Public Class pnlPageTurning
             If IsNumeric(txtDelay.Text) Then
                 ' Seconds become milliseconds, e.g. 1.25 gives 1250; a delay of 5000 or more is
                 ' ignored and the previous one kept.
-                Dim d As Integer = (CDbl(txtDelay.Text) * 1000)
-                If d < 5000 Then .minDelay = d
+                Dim d As Double = (CDbl(txtDelay.Text) * 1000)
+                If d < 5000 Then .minDelay = CInt(d)
             End If
             .setPageturnSettings()
         End With
