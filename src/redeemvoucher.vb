@@ -331,6 +331,7 @@ Public Class RedeemVoucher
             showInfoMessage(getLangMessage("Operation was cancelled"), getLangMessage("Stopped"), "OK", "")
         End If
         ' The report shows the full log, including songs that failed or were skipped by a cancel.
+        If e.Error IsNot Nothing Then strMessage &= vbNewLine & e.Error.Message
         Report.rtbReport.Text = strMessage
         Report.ShowDialog()
         mbCancelled = False
@@ -349,7 +350,7 @@ Public Class RedeemVoucher
         If BackgroundWorker1.CancellationPending Then
             strRTBmessage = getLangString("Download cancelled")
             AddtoMessage()
-            GoBackgroundWorker(False)
+            BackgroundWorker1.ReportProgress(intPerc)
             Exit Sub
         End If
         thisSongID = drv.Item("SongID")
@@ -419,6 +420,7 @@ Public Class RedeemVoucher
                             strImgpath = drv1.Item("ImgAnnotation")
                             If strImgpath <> String.Empty Then
                                 mbImgDownloaded = DownloadFile("Annotations\" & strImgpath)
+                                If mbImgDownloaded = False Then Exit For
                             End If
                         End If
                     Next
@@ -696,7 +698,8 @@ Public Class RedeemVoucher
                     trn.Rollback()
                 End Try
             Catch ex As Exception
-
+                mbSuccess = False
+                errmessage = "Song Failed - " & ex.Message
             End Try
             dbcon.Close()
         End Using
@@ -775,12 +778,13 @@ Public Class RedeemVoucher
             ' An existing local file is never overwritten. This still returns True, so the song
             ' goes on to be inserted.
             If My.Computer.FileSystem.FileExists(picFolder & "\" & strPath) = False Then
-                Dim fs As New System.IO.FileStream(picFolder & "\" & strPath, IO.FileMode.Create)
-                Dim sr As New System.IO.MemoryStream(bytes)
-                sr.WriteTo(fs)
-                sr.Close()
-                fs.Close()
-                fs.Dispose()
+                Using fs As New System.IO.FileStream(picFolder & "\" & strPath, IO.FileMode.Create)
+                    Dim sr As New System.IO.MemoryStream(bytes)
+                    sr.WriteTo(fs)
+                    sr.Close()
+                    fs.Close()
+                    fs.Dispose()
+                End Using
                 Return True
             Else
                 strRTBmessage = strPath & getLangMessage(" - duplicate image not replaced")
@@ -1014,6 +1018,7 @@ Public Class RedeemVoucher
                 .Parameters("@ppsBoth").Value = ppsBoth
                 .Parameters("@ppsChords").Value = ppsChords
                 .Parameters("@ppsMusic").Value = ppsMusic
+                If CurrentUser.DisplayMode = 1 And ppsMusic > 0 Then .Parameters("@DefaultDisplay").Value = 1
                 '#26:end
                 If dr.IsNull("musicKey") Then
                     ' A null musicKey falls back to SongKey. The chosen value is also kept for
