@@ -224,8 +224,8 @@ Public Class xmlIO
                 If reader > 0 Then
                     intervals = reserve / reader
                     updVal = 0
-                    ' Errors anywhere in this block are swallowed, so SaveValid still ends True
-                    ' even if the package could not be opened.
+                    ' An error in this block that is not caught per row, such as a package that
+                    ' cannot be opened, reaches the outer Catch and sets SaveValid to False.
                     Try
                         'export all the pics
                         vdbCmd.CommandText = "Select distinct ImgPath, imgAnnotation from SongImages where SongID in(" & strSongIDs & ")"
@@ -287,6 +287,7 @@ Public Class xmlIO
                         End Using
                         vdbDataReader.Close()
                     Catch ex As Exception
+                        Throw
                     End Try
                 End If
             End Using
@@ -362,6 +363,7 @@ Public Class xmlIO
                         End Using
                         vdbDataReader.Close()
                     Catch ex As Exception
+                        Throw
                     End Try
                 End If
             End Using
@@ -421,6 +423,7 @@ Public Class xmlIO
                     End Using
                     vdbDataReader.Close()
                 Catch ex As Exception
+                    Throw
                 End Try
             End Using
             pSaveValid = True
@@ -468,6 +471,7 @@ Public Class xmlIO
                     End Using
                     vdbDataReader.Close()
                 Catch ex As Exception
+                    Throw
                 End Try
             End Using
             pSaveValid = True
@@ -722,8 +726,8 @@ Public Class xmlIO
 
     ''' <summary>
     ''' Loads a playlist XML file into the ImportPlaylist staging table, which is emptied first. The
-    ''' rest runs only if that delete succeeded. A file that cannot be read, or that has no tables,
-    ''' returns with SaveValid still True from the delete.
+    ''' rest runs only if that delete succeeded. A file that cannot be read sets SaveValid to False.
+    ''' A file that has no tables returns with SaveValid still True from the delete.
     ''' </summary>
     Public Sub ImportXMLPlaylist(ByVal strPath As String)
         Dim dsPlaylist As New DataSet
@@ -759,7 +763,9 @@ Public Class xmlIO
                 createPLSongCols(dtPlaylist)
                 Try
                     dsPlaylist.ReadXml(strPath, XmlReadMode.InferSchema)
-                Catch
+                Catch ex As Exception
+                    pSaveValid = False
+                    pcurError = ex.Message
                     Exit Sub
                 End Try
                 If dsPlaylist.Tables.Count = 0 Then Exit Sub
@@ -818,9 +824,8 @@ Public Class xmlIO
                                 .Parameters.Add("@TopicList", VistaDBType.VarChar, 500, "TopicList")
                                 .Parameters.Add("@Bibleref", VistaDBType.VarChar).SourceColumn = "Bibleref"
                                 .Parameters.Add("@SBSong", VistaDBType.Bit, 1, "SBSong")
-                                ' @MaintDate has no source column, so the row's MaintDate is not
-                                ' bound to it.
-                                .Parameters.Add("@MaintDate", VistaDBType.DateTime)
+                                ' @MaintDate is bound to the row's MaintDate column.
+                                .Parameters.Add("@MaintDate", VistaDBType.DateTime).SourceColumn = "MaintDate"
                                 .Parameters.Add("@songGUID", VistaDBType.VarChar, 50, "songGUID")
                                 .Parameters.Add("@publisherID", VistaDBType.Int, 4, "publisherID")
                                 .Parameters.Add("@PMboxID", VistaDBType.Int, 4, "PMboxID")
@@ -919,10 +924,12 @@ Public Class xmlIO
                         End If
                     End If
                 Catch ex As Exception
+                    pSaveValid = False
+                    pcurError = ex.Message
                 End Try
             Catch ex As Exception
                 ' Only a failure to open the connection reaches the user. Errors from the
-                ' statements are swallowed by the inner Catch.
+                ' statements set SaveValid and curError in the inner Catch.
                 GlobalVar.gMsgResult = GlobalVar.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
             End Try
         End Using
@@ -1022,8 +1029,8 @@ Public Class xmlIO
 
     ''' <summary>
     ''' Writes one playlist, with its name taken from Playlists, to XML as table Playlist. Query
-    ''' errors are swallowed without touching SaveValid, and a playlist with no rows still writes a
-    ''' file.
+    ''' and write errors set SaveValid to False and fill curError, and a playlist with no rows still
+    ''' writes a file.
     ''' </summary>
     Public Sub exportPL(ByVal intPL As Integer, ByVal strxmlPath As String)
         Dim strSelect As String
@@ -1042,6 +1049,8 @@ Public Class xmlIO
                 vdbDataAdapter.Fill(thisDataSet, "Playlist")
                 WriteXmlToFile(thisDataSet, strxmlPath)
             Catch ex As Exception
+                pSaveValid = False
+                pcurError = ex.Message
             End Try
             vdbCon.Close()
         End Using
