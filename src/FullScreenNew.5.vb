@@ -278,9 +278,9 @@ Partial Public Class FullScreenNew
                     pb.Height = Me.Height - TitleHeight - intTransPanelheight
                     pImageCtl.intExtraWidth = intTransPanelWidth
                     n += 1
-                    ' In mode 2 only the first ppsMusic viewers are sized by their image and the
+                    ' In mode 2 only the first ppsBoth viewers are sized by their image and the
                     ' rest by the chord layout. Mode 1 sizes every viewer by its image.
-                    If (intCurDisplay = 2 And n <= mySong.ppsMusic) Or intCurDisplay = 1 Then ' nb for 2
+                    If (intCurDisplay = 2 And n <= mySong.ppsBoth) Or intCurDisplay = 1 Then ' nb for 2
                         pImageCtl.intExtraWidth = intTransPanelWidth
                         pb.Location = New Point(xpos, ypos)
                         ' In mode 2 the viewer at position imgToPage is stretched to fill the
