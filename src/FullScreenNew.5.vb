@@ -550,6 +550,7 @@ Partial Public Class FullScreenNew
                 End If
             Next
         Catch ex As Exception
+            ShowViewers()
         End Try
     End Sub
 
