@@ -370,7 +370,9 @@ Public Class EditorFullScreen
                 End If
             Next
         Catch ex As Exception
-
+            For Each ctl In Me.Controls
+                If TypeOf ctl Is GdPicture14.GdViewer Then ctl.Visible = True
+            Next
         End Try
 
     End Sub
@@ -408,7 +410,9 @@ Public Class EditorFullScreen
             Next
 
         Catch ex As Exception
-
+            For Each ctl In Me.Controls
+                If TypeOf ctl Is GdPicture14.GdViewer Then ctl.Visible = True
+            Next
         End Try
 
     End Sub
