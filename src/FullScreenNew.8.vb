@@ -128,10 +128,10 @@ Partial Public Class FullScreenNew
                             VBAcmd.CommandText = "Delete from SongChordAnnots where SongID = " & mySong.SongID & " and pageno = " & picviewer.songPageNo & ""
                         Else
                             ' The timestamp makes each save a new file,
-                            ' chord_<page>_<yyMMdd_hh_mm_ss>.xmp, instead of overwriting the old
+                            ' chord_<page>_<yyMMdd_HH_mm_ss>.xmp, instead of overwriting the old
                             ' one. The old file is removed only after the database points at the
                             ' new one.
-                            annotFile = "chord" & "_" & picviewer.songPageNo & "_" & Format(Now(), "yyMMdd_hh_mm_ss") & ".xmp"
+                            annotFile = "chord" & "_" & picviewer.songPageNo & "_" & Format(Now(), "yyMMdd_HH_mm_ss") & ".xmp"
                             If picviewer.AnnotPath = "" Then
                                 ' With no stored path, any leftover row for this page is removed
                                 ' first, so the insert gives a single row. A failing delete is
@@ -159,7 +159,7 @@ Partial Public Class FullScreenNew
                         If thispicviewer.GetAnnotationCount = 0 Then
                             annotFile = ""
                         Else
-                            annotFile = "music" & "_" & picviewer.songPageNo & "_" & Format(Now(), "yyMMdd_hh_mm_ss") & ".xmp"
+                            annotFile = "music" & "_" & picviewer.songPageNo & "_" & Format(Now(), "yyMMdd_HH_mm_ss") & ".xmp"
                         End If
                         'update annotations field to keep it on the songimages
                         VBAcmd.CommandText = "Update SongImages set imgAnnotation = @annotFile, JumpMark = @jumpMark, JumpMarkType = " & intMarkType & " " & _
