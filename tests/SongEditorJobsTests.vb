@@ -433,6 +433,26 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub ChangingAPartShowsTheNewPartsName()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeMusic")
+        Dim music As EditMusic2 = ed.pnlMusic
+        Dim pick = Function(name As String) Sub(fo As Form)
+                                                 Dim dlg = CType(fo, NewPart)
+                                                 dlg.lbParts.SelectedIndex = dlg.lbParts.FindStringExact(name)
+                                                 dlg.btnOK.PerformClick()
+                                             End Sub
+        GlobalVar.dbConnections.getPartIDfromName("Flute Test")
+        GlobalVar.dbConnections.getPartIDfromName("Oboe Test")
+        Dialogs(Sub() music.tsAddPart.PerformClick(), answer:=pick("Flute Test"))
+        Dialogs(Sub() music.tsChangePart.PerformClick(), answer:=pick("Oboe Test"))
+        Assert.AreEqual("Oboe Test", music.lblPart.Text)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
     Public Sub BibleReferencePickedInTheEditorIsSavedWithTheSong()
         Dim song As Song = AddSong("Bible Reference Test", "A        E" & vbLf & "Beside still waters", Sub(ed)
             ShowPanel(ed, "nodeBiblerefs")
