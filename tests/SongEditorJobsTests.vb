@@ -453,6 +453,34 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub APageMovedAfterOrBeforeAnotherLandsBesideIt()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeMusic")
+        Dim music As EditMusic2 = ed.pnlMusic
+        music.tcaMenu.SelectedTab = music.tpImage
+        For Each name In {"one", "two", "three"}
+            Dim png As String = Path.Combine(Path.GetTempPath(), "move page " & name & ".png")
+            Using bmp As New Drawing.Bitmap(30, 40)
+                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            Dialogs(Sub() music.btnImportImage.PerformClick(), png)
+        Next
+        Dim order = Function() Enumerable.Range(0, music.pImages.Count).Select(Function(i) music.pImages(i).thisImagePath.Replace("move page ", "").Replace(".png", "")).ToArray
+        Assert.AreEqual({"one", "two", "three"}, order())
+        music.ThumbnailEx1.SelectItem(0)
+        music.tsbMovePage.PerformClick()
+        music.cbAfter.SelectedIndex = 1
+        Assert.AreEqual({"two", "one", "three"}, order())
+        music.ThumbnailEx1.SelectItem(2)
+        music.cbBefore.SelectedIndex = -1
+        music.cbBefore.SelectedIndex = 0
+        Assert.AreEqual({"two", "three", "one"}, order())
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
     Public Sub BibleReferencePickedInTheEditorIsSavedWithTheSong()
         Dim song As Song = AddSong("Bible Reference Test", "A        E" & vbLf & "Beside still waters", Sub(ed)
             ShowPanel(ed, "nodeBiblerefs")
