@@ -577,6 +577,7 @@ Partial Public Class PMboxIntegration
                 .Parameters("@ppsBoth").Value = ppsBoth
                 .Parameters("@ppsChords").Value = ppsChords
                 .Parameters("@ppsMusic").Value = ppsMusic
+                If CBool(dr("SBsong")) And GlobalVar.CurrentUser.DisplayMode = 1 And ppsMusic > 0 Then .Parameters("@DefaultDisplay").Value = 1
 
                 ' The music key falls back to the song key. It is kept in curMusicKey for
                 ' UpdateImages.
