@@ -202,6 +202,7 @@ leaveDownloadSong:
                         If Not Row.IsNull("ImgAnnotation") Then
                             strImg = Row("ImgAnnotation")
                             If Not strImg = String.Empty Then mbImgDownloaded = DownloadFile("Annotations\" & strImg)
+                            If mbImgDownloaded = False Then Exit For
                         End If
                     Next
                 End If
