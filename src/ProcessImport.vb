@@ -1138,7 +1138,7 @@ Public Class ProcessImport
             .Filter = "RTF file|*.rtf"
 
             If saveFileDialog1.ShowDialog() = DialogResult.OK And .FileName.Length > 0 Then
-                rtf.SaveFile(.FileName, RichTextBoxStreamType.PlainText)
+                rtf.SaveFile(.FileName, RichTextBoxStreamType.RichText)
             End If
         End With
     End Sub
