@@ -65,6 +65,7 @@ Partial Public Class SelectSong
                 If .ShowDialog() = DialogResult.OK Then
                     Dim oxml As New xmlIO
                     oxml.exportPL(curPlaylist.PLID, f.FileName)
+                    If Not oxml.SaveValid Then gMsgResult = ShowMessageBox(oxml.curError, getLangMessage("Error"), "OK", "")
                 End If
             End With
         Catch ex As Exception
