@@ -340,4 +340,23 @@ Public Class PlaylistJobsTests
         End Using
         Assert.AreEqual(playlists + 1, CInt(sql("SELECT count(*) FROM Playlists")))
     End Sub
+
+    <Test>
+    Public Sub AnImportedPlaylistKeepsTheFilesSongDates()
+        Dim ss As SelectSong = OpenList()
+        AddTitle("PLJ Beta")
+        Using Replies("Name of Playlist", "PLJ Dated")
+            ss.tsSave.PerformClick()
+        End Using
+        sql("UPDATE PlaylistDetails SET MaintDate = @p1 WHERE PLID = @p0", GlobalVar.curPlaylist.PLID, New Date(2021, 3, 4, 5, 6, 7))
+        Dim plFile As String = Path.Combine(Path.GetTempPath, "plj_" & Guid.NewGuid.ToString("N") & ".xml")
+        Call New xmlIO().exportPL(GlobalVar.curPlaylist.PLID, plFile)
+        Dim exported As Integer = GlobalVar.curPlaylist.PLID
+        Using New DialogAnswerer
+            ss.ImportPlaylist(plFile)
+        End Using
+        Assert.AreNotEqual(exported, GlobalVar.curPlaylist.PLID)
+        Assert.AreEqual({"2021-03-04"}, Stored(GlobalVar.curPlaylist.PLID, "MaintDate").Select(Function(d) If(d = "", d, CDate(d).ToString("yyyy-MM-dd"))).ToArray)
+    End Sub
+
 End Class
