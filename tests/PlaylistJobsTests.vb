@@ -359,4 +359,16 @@ Public Class PlaylistJobsTests
         Assert.AreEqual({"2021-03-04"}, Stored(GlobalVar.curPlaylist.PLID, "MaintDate").Select(Function(d) If(d = "", d, CDate(d).ToString("yyyy-MM-dd"))).ToArray)
     End Sub
 
+    <Test>
+    Public Sub APlaylistFileThatIsNotXmlIsReportedAndNotImported()
+        Dim ss As SelectSong = OpenList()
+        Dim plFile As String = Path.Combine(Path.GetTempPath, "plj_" & Guid.NewGuid.ToString("N") & ".xml")
+        File.WriteAllText(plFile, "not a playlist")
+        Dim playlists As Integer = CInt(sql("SELECT count(*) FROM Playlists"))
+        Using answers As New DialogAnswerer
+            ss.ImportPlaylist(plFile)
+            Assert.IsTrue(answers.Seen.Any(Function(s) s.StartsWith("Cannot import")), String.Join("|", answers.Seen))
+        End Using
+        Assert.AreEqual(playlists, CInt(sql("SELECT count(*) FROM Playlists")))
+    End Sub
 End Class
