@@ -62,6 +62,30 @@ Public Class OnlineJobsTests
     End Sub
 
     <Test>
+    Public Sub AFailedUpdateDownloadIsNotOfferedForInstall()
+        Dim url As Object = JalriLin.My.MySettings.Default.Item("UpdateDownloadUrl")
+        Dim version As String = gNewVersion
+        Dim closed As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        closed.Start()
+        Dim port As Integer = CType(closed.LocalEndpoint, Net.IPEndPoint).Port
+        closed.Stop()
+        Try
+            JalriLin.My.MySettings.Default.Item("UpdateDownloadUrl") = "http://127.0.0.1:" & port & "/downloads/"
+            gNewVersion = "9.9.9.9"
+            Using u As New UpdateApp
+                u.Show()
+                Assert.IsTrue(u.btnStartDownload.Enabled)
+                u.btnStartDownload.PerformClick()
+                Assert.IsTrue(DialogAnswerer.WaitFor(Function() u.btnStartDownload.Enabled))
+                Assert.AreEqual("Download", u.btnStartDownload.Text)
+            End Using
+        Finally
+            JalriLin.My.MySettings.Default.Item("UpdateDownloadUrl") = url
+            gNewVersion = version
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ReviewPageRemembersDontAskAgain()
         Try
             Using r As New submitreview
