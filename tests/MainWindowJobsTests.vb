@@ -281,6 +281,15 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
+    Public Sub ASongStoredWithNoMusicKeyLoadsItsSongKeyAsMusicKey()
+        Dim id = AddSong("No Music Key Song", "C" & vbCrLf & "x")
+        ManageAuthors.runSQL("UPDATE Songs SET musicKey = NULL WHERE SongID = @p0", id)
+        Dim loaded As New Song
+        VistaDBConn.setThisSong(loaded, id)
+        Assert.AreEqual("C", loaded.EnglishMusicKey)
+    End Sub
+
+    <Test>
     Public Sub NotesButtonShowsTheSongsNotesAndSavesAnEdit()
         Dim id = AddSong("Notes Song", "G" & vbCrLf & "x", notes:="Capo two for the band")
         OpenSong("Notes Song")
