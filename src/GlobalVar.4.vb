@@ -178,7 +178,7 @@ Partial Module GlobalVar
                                                             pos2 = pos2 + 1
                                                             thistwochars = thistwochars & nextchar
                                                         Case "So"
-                                                            If (pos2 + 2) < strtext.Length Then
+                                                            If (pos2 + 2) <= strtext.Length Then
                                                                 If Mid(strtext, pos2, 3) = "Sol" Then
                                                                     bolFound = True
                                                                     thistwochars = "Sol"
