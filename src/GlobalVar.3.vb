@@ -174,6 +174,8 @@ Partial Module GlobalVar
                                         tmpChordLine = tmpChordLine & chord
                                 End Select
                             Loop
+                        Else
+                            tmpChordLine = tmpChordLine & chord
                         End If
                 End Select
             End If
