@@ -546,4 +546,19 @@ Public Class SongEditorJobsTests
         ed.Close()
         gCancel = False
     End Sub
+
+    <Test>
+    Public Sub ChordProFileKeepsTheLyricAfterTheLastChordOfALine()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "jobsC alleluia.pro")
+        IO.File.WriteAllText(file, "{title: Alleluia}" & vbLf & "[C]Al-le-lu-[G]i-[C]a" & vbLf & "[F]Sing it a-[C]gain")
+        Assert.AreEqual({"C        G C", "Al-le-lu-i-a", "F         C", "Sing it a-gain"}, GlobalVar.ConvertFromChordPro(file).Split({Environment.NewLine}, StringSplitOptions.None))
+    End Sub
+
+    <Test>
+    Public Sub ChordProTextTakenIntoTheChordSheetBecomesChordsOverLyrics()
+        Using rtb As New RichTextBoxPrintCtrl With {.Text = "[G]Amazing [D]grace" & vbLf & "how sweet the sound"}
+            GlobalVar.checkchordprortf(rtb, 0)
+            Assert.AreEqual({"G       D", "Amazing grace", "how sweet the sound"}, rtb.Lines)
+        End Using
+    End Sub
 End Class
