@@ -88,4 +88,18 @@ Public Class SongKeyTests
         Assert.AreEqual("Bb", k.enharmonicEquivalent("A#"))
         Assert.AreEqual("C", k.enharmonicEquivalent("C"))
     End Sub
+
+    <Test>
+    Public Sub CapoChordsKeepTheWholeBassNoteOfASlashChord()
+        Dim capo As New SongKey(1) With {.CurrentKey = "C", .TransposeKey = "Cis"}
+        Using rtb As New RichTextBoxPrintCtrl With {.Text = "C   G/Fis"}
+            GlobalVar.CreateCapoChords(rtb, New Song With {.sLanguage = 1, .fSize = 12}, capo)
+            Assert.AreEqual("C(Cis) G/Fis(Gis/G)", rtb.Text)
+        End Using
+        Dim solfa As New SongKey(2) With {.CurrentKey = "Do", .TransposeKey = "Re"}
+        Using rtb As New RichTextBoxPrintCtrl With {.Text = "Do    Fa/Solm    Re/Fa#m    Fa/Sol"}
+            GlobalVar.CreateCapoChords(rtb, New Song With {.sLanguage = 2, .fSize = 12}, solfa)
+            Assert.AreEqual("Do(Ré) Fa/Solm(Sol/Lam) Re/Fa#m(Mi/Sol#m) Fa/Sol(Sol/La)", rtb.Text)
+        End Using
+    End Sub
 End Class
