@@ -396,4 +396,24 @@ Public Class MainWindowJobsTests
         Main.ToolBarToolStripMenuItem.PerformClick()
         Assert.IsTrue(Main.ToolStripMain.Visible)
     End Sub
+
+    <Test>
+    Public Sub FindSongDetailsShowAnAuthorWithoutCategoryAndItsCcliNumber()
+        Dim id As Integer = AddSong("Find Details Target", "D  A" & vbCrLf & "Marmalade skies")
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim cmd As VistaDBCommand = con.CreateCommand()
+            cmd.CommandText = "update Songs set Author = 'Ada Songwright', CCLINumber = '4242' where SongID = @id"
+            cmd.Parameters.AddWithValue("@id", id)
+            cmd.ExecuteNonQuery()
+        End Using
+        OpenSong("Find Details Target")
+        Dim details As String = ""
+        Dialogs(Sub() Main.tsbSearch.PerformClick(),
+                Sub(fo)
+                    CType(fo, FindSong).tball.Text = "marmalade"
+                    details = CType(fo, FindSong).lblDetails.Text
+                End Sub)
+        Assert.AreEqual("Ada Songwright; CCLI#: 4242", details)
+    End Sub
 End Class
