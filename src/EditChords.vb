@@ -1708,10 +1708,10 @@ Public Class EditChords
                     rtbCopy.LoadFile(strFile, RichTextBoxStreamType.RichText)
                     getCopyText()
                 Case ".txt"
-                    Dim objReader As System.IO.StreamReader
-                    objReader = System.IO.File.OpenText(strFile)
-                    Dim str As String = objReader.ReadToEnd
-                    objReader.Close()
+                    Dim str As String
+                    Using objReader As System.IO.StreamReader = System.IO.File.OpenText(strFile)
+                        str = objReader.ReadToEnd
+                    End Using
                     ' An empty .txt file inserts nothing.
                     If str <> "" Then
                         rtbCopy.Text = str
