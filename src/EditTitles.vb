@@ -252,7 +252,6 @@ Public Class EditTitles
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         If ctlMain.lbItems.SelectedItem IsNot Nothing Then
             ctlMain.lbItems.Items.Remove(ctlMain.lbItems.SelectedItem)
-            ctlMain.lbItems.Items.Remove(ctlMain.lbItems.SelectedItem)
             If ctlMain.lbItems.Items.Count = 0 Then ctlMain.btnRemove.Enabled = False
             mbChanged = True
             Tag = "changed"
