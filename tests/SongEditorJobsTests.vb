@@ -561,4 +561,16 @@ Public Class SongEditorJobsTests
             Assert.AreEqual({"G       D", "Amazing grace", "how sweet the sound"}, rtb.Lines)
         End Using
     End Sub
+
+    <Test>
+    Public Sub EditorStaysOpenWhenTheSaveAskedForOnClosingFails()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        ed.pnlChords.rtbSong.Text = "C        G" & vbLf & "A song with no title yet"
+        Dialogs(Sub() ed.Close())
+        Assert.IsFalse(ed.IsDisposed)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
 End Class
