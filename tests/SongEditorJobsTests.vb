@@ -573,4 +573,28 @@ Public Class SongEditorJobsTests
         ed.Close()
         gCancel = False
     End Sub
+
+    <Test>
+    Public Sub BibleReferenceRemovedInTheEditorIsClearedFromTheSong()
+        Dim song As Song = AddSong("Bible Removed Test", "D        G" & vbLf & "Green pastures", Sub(ed)
+            ShowPanel(ed, "nodeBiblerefs")
+            JalriLin.My.MyProject.Forms.AddBible.Tag = Nothing
+            Dialogs(Sub() ed.pnlBible.AddToList(), answer:=
+                Sub(fo)
+                    Dim dlg = CType(fo, AddBible)
+                    dlg.cbBook.SelectedIndex = dlg.cbBook.FindStringExact("Psalms")
+                    dlg.nudChapter.Value = 23
+                    dlg.OK_Button.PerformClick()
+                End Sub)
+            JalriLin.My.MyProject.Forms.AddBible.Tag = Nothing
+        End Sub)
+        SelectInList("Bible Removed Test").EditSong()
+        Dim edit As SongEditor = Editor()
+        ShowPanel(edit, "nodeBiblerefs")
+        CType(edit.pnlBible.Controls.Find("lbItems", True)(0), ListBox).SelectedIndex = 0
+        edit.pnlBible.RemoveFromList()
+        Assert.IsEmpty(Dialogs(Sub() edit.btnSave.PerformClick()))
+        Assert.AreEqual(1, Count("select count(*) from Songs where SongID = @SongID and coalesce(Bibleref, '') = ''", song.SongID))
+    End Sub
+
 End Class
