@@ -597,4 +597,33 @@ Public Class SongEditorJobsTests
         Assert.AreEqual(1, Count("select count(*) from Songs where SongID = @SongID and coalesce(Bibleref, '') = ''", song.SongID))
     End Sub
 
+    <Test>
+    Public Sub WebLinkAddedAfterTheOnlyOneWasRemovedIsRemovedOnlyWhenSelected()
+        Dim icon As New LinkIcon With {.DefaultName = "Second Link Test", .DefaultURL = "https://example.org/second", .iconGUID = Guid.NewGuid.ToString, .gj = Png(), .canAssignIcon = True}
+        Assert.IsTrue(icon.spLinkIconUpdated("insert"))
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeLinks")
+        Dim assign As Action(Of Form) = Sub(fo)
+                                            Dim dlg = CType(fo, assignLinkIcons)
+                                            Dim item As ListViewItem = dlg.lvIcons.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Second Link Test")
+                                            item.Selected = True : item.Selected = False : item.Selected = True
+                                            dlg.tsbAssign.PerformClick()
+                                        End Sub
+        Dim add As Action = Sub()
+                                JalriLin.My.MyProject.Forms.assignLinkIcons.Tag = Nothing
+                                Dialogs(Sub() ed.pnlLinks.AddToList(), answer:=assign)
+                                JalriLin.My.MyProject.Forms.assignLinkIcons.Tag = Nothing
+                            End Sub
+        Dim links As ListView = CType(ed.pnlLinks.Controls.Find("lvIcons", True)(0), ListView)
+        add()
+        links.Items(0).Selected = True
+        Assert.IsEmpty(Dialogs(Sub() ed.pnlLinks.RemoveFromList()))
+        add()
+        Assert.AreEqual(1, Dialogs(Sub() ed.pnlLinks.RemoveFromList()).Count)
+        Assert.AreEqual(1, links.Items.Count)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
 End Class
