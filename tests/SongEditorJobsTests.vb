@@ -626,4 +626,15 @@ Public Class SongEditorJobsTests
         gCancel = False
     End Sub
 
+    <Test>
+    Public Sub NotesWithAQuoteAtTheirLimitAreSavedWithTheSong()
+        Dim song As Song = AddSong("Long Notes Test", "E        A" & vbLf & "Morning has come")
+        SelectInList("Long Notes Test").EditSong()
+        Dim ed As SongEditor = Editor()
+        ShowPanel(ed, "nodeDetails")
+        ed.pnlDetails.rtbNotes.Text = New String("n"c, 499) & "'s"
+        Assert.IsEmpty(Dialogs(Sub() ed.btnSave.PerformClick()))
+        Assert.AreEqual(1, Count("select count(*) from Songs where SongID = @SongID and Notes = '" & New String("n"c, 499) & "'''", song.SongID))
+    End Sub
+
 End Class
