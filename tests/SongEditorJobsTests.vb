@@ -637,4 +637,17 @@ Public Class SongEditorJobsTests
         Assert.AreEqual(1, Count("select count(*) from Songs where SongID = @SongID and Notes = '" & New String("n"c, 499) & "'''", song.SongID))
     End Sub
 
+    <Test>
+    Public Sub ChordInsertedBeforeASpaceGetsNoExtraSpace()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "C        G" & vbLf & "Over the hill"
+        sheet.SelectionStart = 4
+        ed.pnlChords.InsertChord("Am")
+        Assert.AreEqual("C   Am     G", sheet.Lines(0))
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
 End Class
