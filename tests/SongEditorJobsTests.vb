@@ -650,4 +650,49 @@ Public Class SongEditorJobsTests
         ed.Close()
         gCancel = False
     End Sub
+
+    <Test>
+    Public Sub IconAddedInManageLinkIconsIsStoredWholeAndItsPictureCanBeChanged()
+        Dim pngs As New Queue(Of String)
+        For Each c In {Drawing.Color.SeaGreen, Drawing.Color.Red}
+            Dim png As String = Path.Combine(Path.GetTempPath(), "jobsC icon " & c.Name & ".png")
+            Using bmp As New Drawing.Bitmap(64, 64), g = Drawing.Graphics.FromImage(bmp)
+                g.Clear(c)
+                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            pngs.Enqueue(png)
+        Next
+        Dim shown As Drawing.Color, editable As Boolean
+        Dim answer As Action(Of Form) =
+            Sub(fo)
+                If TypeOf fo Is ManageLinkIcons Then
+                    Dim dlg = CType(fo, ManageLinkIcons)
+                    dlg.tsbNew.PerformClick()
+                    dlg.tbName.Text = "Changed Icon Test"
+                    dlg.tbURL.Text = "https://example.org/changed"
+                    dlg.tsbSave.PerformClick()
+                    Dim item As ListViewItem = dlg.lvIcons.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Changed Icon Test")
+                    item.Selected = False : item.Selected = True
+                    editable = dlg.tsbEdit.Enabled
+                    dlg.tsbEdit.PerformClick()
+                    dlg.btnBrowse.PerformClick()
+                    dlg.tsbSave.PerformClick()
+                    shown = CType(dlg.pbIcon.Image, Drawing.Bitmap).GetPixel(16, 16)
+                    dlg.Close()
+                ElseIf fo.Text = "Open" Then
+                    AllControls(fo).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = pngs.Dequeue()
+                    AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                Else
+                    fo.Close()
+                End If
+            End Sub
+        Assert.AreEqual({"ManageLinkIcons", "Open", "Open"}, Dialogs(Sub() Main.tsmManageLinkIcons.PerformClick(), answer:=answer).ToArray)
+        Assert.IsTrue(editable)
+        Assert.AreEqual(Drawing.Color.Red.ToArgb, shown.ToArgb)
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim stored = CType(New VistaDBCommand("select LinkIcon from LinkIcons where DefaultName = 'Changed Icon Test'", con).ExecuteScalar(), Byte())
+            Assert.AreEqual({&H49, &H45, &H4E, &H44, &HAE, &H42, &H60, &H82}, stored.Skip(stored.Length - 8).ToArray)
+        End Using
+    End Sub
 End Class
