@@ -695,4 +695,26 @@ Public Class SongEditorJobsTests
             Assert.AreEqual({&H49, &H45, &H4E, &H44, &HAE, &H42, &H60, &H82}, stored.Skip(stored.Length - 8).ToArray)
         End Using
     End Sub
+
+    <Test>
+    Public Sub AuthorPickedFromTheListAfterTheBoxIsClearedIsShownInTheBox()
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            For Each name As String In {"Listpick", "Pickwell"}
+                Dim cmd As New VistaDBCommand("AddAuthor", con) With {.CommandType = CommandType.StoredProcedure}
+                cmd.Parameters.AddWithValue("@Surname", name)
+                cmd.Parameters.AddWithValue("@Forename", "Test")
+                cmd.Parameters.Add("@Identity", VistaDB.VistaDBType.Int).Direction = ParameterDirection.Output
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+        Using dlg As New NewAuthor
+            dlg.Show()
+            Application.DoEvents()
+            dlg.tbAuthor.Text = "L"
+            dlg.tbAuthor.Text = ""
+            dlg.lbAuthors.SelectedIndex = dlg.lbAuthors.Items.Count - 1
+            Assert.AreEqual(dlg.lbAuthors.Text, dlg.tbAuthor.Text)
+        End Using
+    End Sub
 End Class
