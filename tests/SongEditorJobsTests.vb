@@ -717,4 +717,18 @@ Public Class SongEditorJobsTests
             Assert.AreEqual(dlg.lbAuthors.Text, dlg.tbAuthor.Text)
         End Using
     End Sub
+
+    <Test>
+    Public Sub PartsImportedFromTextWithBlankLinesAddNoNamelessPart()
+        Using dlg As New ImportPack
+            dlg.Show()
+            dlg.rtbParts.Text = "Oboe Test" & vbLf & vbLf & "Harp Test" & vbLf
+            dlg.btnOK.PerformClick()
+        End Using
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Assert.AreEqual(2, CInt(New VistaDBCommand("select count(*) from PartsTable where PartName in ('Oboe Test', 'Harp Test')", con).ExecuteScalar()))
+            Assert.AreEqual(0, CInt(New VistaDBCommand("select count(*) from PartsTable where PartName = ''", con).ExecuteScalar()))
+        End Using
+    End Sub
 End Class
