@@ -126,4 +126,13 @@ Public Class BoxJobsTests
             box.Close()
         End Using
     End Sub
+
+    <Test>
+    Public Sub PasswordConfirmedWithoutItsTrailingSpaceIsRefused()
+        Using r As Register = NewUser("boxspace" & Environment.TickCount), answers As New DialogAnswerer
+            r.tbPassword1.Text = "secret12 "
+            Assert.IsFalse(r.isValid())
+            Assert.AreEqual("Passwords do not match!", r.ErrorMessage())
+        End Using
+    End Sub
 End Class
