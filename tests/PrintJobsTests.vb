@@ -270,4 +270,15 @@ Public Class PrintJobsTests
         Assert.AreEqual({none(0) + 1, 0, 0}, {breaks(0), breaks(1), none(1)})
         Assert.GreaterOrEqual(none(0), 3)
     End Sub
+
+    <Test>
+    Public Sub PrintFontSizeOfZeroIsNotKept()
+        Dim before As Single = GlobalVar.CurrentUser.PrintColour.fSize
+        Using answers As New DialogAnswerer, dlg As New PrintSizeDialog
+            dlg.Show()
+            dlg.cbFSize.Text = "0"
+            dlg.OK_Button.PerformClick()
+            Assert.AreEqual(before, GlobalVar.CurrentUser.PrintColour.fSize)
+        End Using
+    End Sub
 End Class
