@@ -317,7 +317,7 @@ Partial Public Class SelectSong
                     mbFirst = False
                     PlaylistsTableAdapter.Fill(VeldaRaDataSet.Playlists)
                     Dim pos As Integer = PlaylistsBindingSource.Find("PLID", PLid)
-                    If pos > 0 Then PlaylistsBindingSource.Position = pos
+                    If pos >= 0 Then PlaylistsBindingSource.Position = pos
                     mbFirst = True
                     ' If the renamed playlist is the one currently open, its name and label are
                     ' updated too.
