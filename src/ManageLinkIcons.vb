@@ -189,6 +189,7 @@ Public Class ManageLinkIcons
                 addImageToList(arBuffer)
             Next
         Catch ex As Exception
+            ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
         End Try
         If lvIcons.Items.Count > 0 Then
             secondpass = True
