@@ -497,6 +497,11 @@ Partial Public Class SelectSong
     'New Link code
     Private Sub displaySongLinks()
         If curSong IsNot Nothing Then
+            If pLinkArray IsNot Nothing Then
+                Do While pLinkArray.Count > 0
+                    pLinkArray.Remove()
+                Loop
+            End If
             flLinks.Controls.Clear()
             ' The panel is cleared and a new linkArray2 is built on each call, so buttons from the
             ' previous song never remain.
