@@ -1216,7 +1216,7 @@ Public Class UserDetails
             End If
             pDisplayMode = CInt(My.Computer.Registry.GetValue(userAppSetting, "displaymode", "3"))
             If My.Computer.Registry.GetValue(userAppSetting, "fonttype", "") Is Nothing Or My.Computer.Registry.GetValue(userAppSetting, "fonttype", "") = "" Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("fonttype")
+                My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VeldaRa 5")
                 My.Computer.Registry.SetValue(userAppSetting, "fonttype", "regular")
                 gFirstUse = Not gFirstUse
             Else
@@ -1239,7 +1239,7 @@ Public Class UserDetails
             End If
             pMusicColour = CBool(My.Computer.Registry.GetValue(userAppSetting, "MusicColour", "False"))
             If My.Computer.Registry.GetValue(userAppSetting, "ColThreshold", "90") Is Nothing Or My.Computer.Registry.GetValue(userAppSetting, "ColThreshold", "") = "" Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("ColThreshold")
+                My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VeldaRa 5")
                 My.Computer.Registry.SetValue(userAppSetting, "ColThreshold", "90")
             End If
             pColThreshold = CInt(My.Computer.Registry.GetValue(userAppSetting, "ColThreshold", "90"))
