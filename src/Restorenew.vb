@@ -117,10 +117,11 @@ Public Class Restorenew
             btnBackup.Enabled = False
             Application.DoEvents()
             Try
-                ' Failures while copying sheet music are ignored, so the restore still reports
-                ' finished.
-                CopyButtonClicked(sender, e, pstr & "\Pics", picFolder, tspbar)
-            Catch
+                ' A failure while copying sheet music is reported; the restore still reports
+                ' finished. A backup without pictures has no Pics folder.
+                If My.Computer.FileSystem.DirectoryExists(pstr & "\Pics") Then CopyButtonClicked(sender, e, pstr & "\Pics", picFolder, tspbar)
+            Catch ex As Exception
+                gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
             End Try
             Me.Cursor = Cursors.Default
             lblwait.Visible = False
