@@ -646,6 +646,23 @@ Public Class SongEditorJobsTests
         sheet.SelectionStart = 4
         ed.pnlChords.InsertChord("Am")
         Assert.AreEqual("C   Am     G", sheet.Lines(0))
+    End Sub
+
+    <Test>
+    Public Sub ReplaceSelectsAMatchRightAfterTheReplacedText()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "lala land"
+        ed.pnlChords.tsbFind.PerformClick()
+        Dim find As frmReplace = Application.OpenForms.OfType(Of frmReplace).Last()
+        find.txtSearchTerm.Text = "la"
+        find.txtReplacementText.Text = "do"
+        find.btnFind.PerformClick()
+        find.btnReplace.PerformClick()
+        Assert.AreEqual("dola land", sheet.Text)
+        Assert.AreEqual({2, 2}, {sheet.SelectionStart, sheet.SelectionLength})
+        find.Close()
         gCancel = True
         ed.Close()
         gCancel = False
@@ -730,5 +747,28 @@ Public Class SongEditorJobsTests
             Assert.AreEqual(2, CInt(New VistaDBCommand("select count(*) from PartsTable where PartName in ('Oboe Test', 'Harp Test')", con).ExecuteScalar()))
             Assert.AreEqual(0, CInt(New VistaDBCommand("select count(*) from PartsTable where PartName = ''", con).ExecuteScalar()))
         End Using
+    End Sub
+
+    <Test>
+    Public Sub ReplaceAllChangesOnlyTheTextAndHeedsMatchCase()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "River deep" & vbLf & "F        C" & vbLf & "river wide"
+        ed.pnlChords.tsbFind.PerformClick()
+        Dim find As frmReplace = Application.OpenForms.OfType(Of frmReplace).Last()
+        find.chkMatchCase.Checked = False
+        find.txtSearchTerm.Text = "river"
+        find.txtReplacementText.Text = "stream"
+        find.btnReplaceAll.PerformClick()
+        Assert.AreEqual("stream deep" & vbLf & "F        C" & vbLf & "stream wide", sheet.Text)
+        find.txtSearchTerm.Text = "f"
+        find.txtReplacementText.Text = "ph"
+        find.btnReplaceAll.PerformClick()
+        Assert.AreEqual("stream deep" & vbLf & "ph        C" & vbLf & "stream wide", sheet.Text)
+        find.Close()
+        gCancel = True
+        ed.Close()
+        gCancel = False
     End Sub
 End Class
