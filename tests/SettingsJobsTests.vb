@@ -85,4 +85,29 @@ Public Class SettingsJobsTests
             Assert.AreEqual(f.ToolBarToolStripMenuItem.Checked, f.ToolStripMain.Visible)
         End Using
     End Sub
+
+    <Test>
+    Public Sub AVeryLongPageTurnDelayIsIgnoredOnSave()
+        Dim before As Integer = CurrentUser.minDelay
+        Using p As New myPreferences
+            p.Show()
+            p.tvPref.SelectedNode = p.tvPref.Nodes.Cast(Of TreeNode).First(Function(n) n.Name = "NodePaging")
+            p.SplitContainer1.Panel2.Controls.OfType(Of pnlPageTurning).Single().txtDelay.Text = "12345678901234"
+            p.btnSave.PerformClick()
+        End Using
+        Assert.AreEqual(before, CurrentUser.minDelay)
+        Assert.AreEqual(before, New UserDetails().minDelay)
+    End Sub
+
+    <Test>
+    Public Sub SaveWithABadPrintSizeKeepsPreferencesOpen()
+        Using answers As New DialogAnswerer, p As New myPreferences
+            p.Show()
+            p.tvPref.SelectedNode = p.tvPref.Nodes.Cast(Of TreeNode).First(Function(n) n.Name = "NodeColours")
+            p.SplitContainer1.Panel2.Controls.OfType(Of pnlColorSettings).Single().cbPrintSize.Text = "4"
+            p.btnSave.PerformClick()
+            Assert.IsTrue(p.Visible)
+            Assert.AreEqual(DialogResult.None, p.DialogResult)
+        End Using
+    End Sub
 End Class
