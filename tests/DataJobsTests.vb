@@ -422,4 +422,17 @@ Public Class DataJobsTests
             Assert.AreEqual(If(always, "", "changed since"), songs(0)(0).ToString)
         Next
     End Sub
+
+    <Test>
+    Public Sub RestorePutsPicturesOfNestedFoldersBackInTheirOwnFolder()
+        Dim backup = NewFolder()
+        File.Copy(GlobalVar.dbConnections.curDBase, Path.Combine(backup, "PM5jubaldb.vdb5"))
+        Dim deep = Path.Combine(backup, "Pics", "Hymns", "Advent")
+        Directory.CreateDirectory(deep)
+        File.WriteAllText(Path.Combine(deep, "page1.png"), "page")
+        NextSecond()
+        Answer(Sub() JalriLin.My.MyProject.Forms.Restorenew.ShowDialog(), OnForm("Restorenew", Sub(fo) CType(fo, Restorenew).btnBackup.PerformClick()),
+               Press("MessageBoxForm", "Yes"), Pick(backup), Press("MessageBoxForm", "Yes"), Press("MessageBoxForm", "OK"))
+        Assert.IsTrue(File.Exists(Path.Combine(GlobalVar.picFolder, "Hymns", "Advent", "page1.png")))
+    End Sub
 End Class
