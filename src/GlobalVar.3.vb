@@ -174,6 +174,8 @@ Partial Module GlobalVar
                                         tmpChordLine = tmpChordLine & chord
                                 End Select
                             Loop
+                        Else
+                            tmpChordLine = tmpChordLine & chord
                         End If
                 End Select
             End If
@@ -235,6 +237,7 @@ Partial Module GlobalVar
                 Else
                     DefaultColour = CurrentUser.DefaultColour_2
                 End If
+                rtb.Dispose()
                 If .SongColour <> DefaultColour Then
                     ' Every occurrence of the old colour text in the RTF is replaced, not only the
                     ' colour table.

@@ -859,7 +859,7 @@ Public Class UserDetails
                 pAnnotTextcolour = ColorTranslator.FromHtml(My.Computer.Registry.GetValue(userAppSetting, "AnnotTextColor", ""))
             End If
             If My.Computer.Registry.GetValue(userAppSetting, "MarkFont", "Arial") Is Nothing Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("MarkFont")
+                My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VeldaRa 5")
                 My.Computer.Registry.SetValue(userAppSetting, "MarkFont", "Arial")
             End If
             pMarkFont = New FontFamily(My.Computer.Registry.GetValue(userAppSetting, "MarkFont", "Arial").ToString)
@@ -1129,7 +1129,7 @@ Public Class UserDetails
                 My.Computer.Registry.CurrentUser.CreateSubKey("Maxfsize")
                 My.Computer.Registry.SetValue(userAppSetting, "Maxfsize", "36")
             End If
-            pMaxFsize = CInt(My.Computer.Registry.GetValue(userAppSetting, "Maxfsize", "36"))
+            pMaxFsize = CSng(My.Computer.Registry.GetValue(userAppSetting, "Maxfsize", "36"))
             If My.Computer.Registry.GetValue(userAppSetting, "Maxlines", "40") Is Nothing Then
                 My.Computer.Registry.CurrentUser.CreateSubKey("Maxlines")
                 My.Computer.Registry.SetValue(userAppSetting, "Maxlines", "40")
@@ -1216,7 +1216,7 @@ Public Class UserDetails
             End If
             pDisplayMode = CInt(My.Computer.Registry.GetValue(userAppSetting, "displaymode", "3"))
             If My.Computer.Registry.GetValue(userAppSetting, "fonttype", "") Is Nothing Or My.Computer.Registry.GetValue(userAppSetting, "fonttype", "") = "" Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("fonttype")
+                My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VeldaRa 5")
                 My.Computer.Registry.SetValue(userAppSetting, "fonttype", "regular")
                 gFirstUse = Not gFirstUse
             Else
@@ -1239,7 +1239,7 @@ Public Class UserDetails
             End If
             pMusicColour = CBool(My.Computer.Registry.GetValue(userAppSetting, "MusicColour", "False"))
             If My.Computer.Registry.GetValue(userAppSetting, "ColThreshold", "90") Is Nothing Or My.Computer.Registry.GetValue(userAppSetting, "ColThreshold", "") = "" Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("ColThreshold")
+                My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VeldaRa 5")
                 My.Computer.Registry.SetValue(userAppSetting, "ColThreshold", "90")
             End If
             pColThreshold = CInt(My.Computer.Registry.GetValue(userAppSetting, "ColThreshold", "90"))

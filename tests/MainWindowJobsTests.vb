@@ -281,6 +281,15 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Test>
+    Public Sub ASongStoredWithNoMusicKeyLoadsItsSongKeyAsMusicKey()
+        Dim id = AddSong("No Music Key Song", "C" & vbCrLf & "x")
+        ManageAuthors.runSQL("UPDATE Songs SET musicKey = NULL WHERE SongID = @p0", id)
+        Dim loaded As New Song
+        VistaDBConn.setThisSong(loaded, id)
+        Assert.AreEqual("C", loaded.EnglishMusicKey)
+    End Sub
+
+    <Test>
     Public Sub NotesButtonShowsTheSongsNotesAndSavesAnEdit()
         Dim id = AddSong("Notes Song", "G" & vbCrLf & "x", notes:="Capo two for the band")
         OpenSong("Notes Song")
@@ -386,5 +395,25 @@ Public Class MainWindowJobsTests
         Assert.IsFalse(Main.ToolStripMain.Visible)
         Main.ToolBarToolStripMenuItem.PerformClick()
         Assert.IsTrue(Main.ToolStripMain.Visible)
+    End Sub
+
+    <Test>
+    Public Sub FindSongDetailsShowAnAuthorWithoutCategoryAndItsCcliNumber()
+        Dim id As Integer = AddSong("Find Details Target", "D  A" & vbCrLf & "Marmalade skies")
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim cmd As VistaDBCommand = con.CreateCommand()
+            cmd.CommandText = "update Songs set Author = 'Ada Songwright', CCLINumber = '4242' where SongID = @id"
+            cmd.Parameters.AddWithValue("@id", id)
+            cmd.ExecuteNonQuery()
+        End Using
+        OpenSong("Find Details Target")
+        Dim details As String = ""
+        Dialogs(Sub() Main.tsbSearch.PerformClick(),
+                Sub(fo)
+                    CType(fo, FindSong).tball.Text = "marmalade"
+                    details = CType(fo, FindSong).lblDetails.Text
+                End Sub)
+        Assert.AreEqual("Ada Songwright; CCLI#: 4242", details)
     End Sub
 End Class

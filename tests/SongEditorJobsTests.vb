@@ -433,6 +433,54 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub ChangingAPartShowsTheNewPartsName()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeMusic")
+        Dim music As EditMusic2 = ed.pnlMusic
+        Dim pick = Function(name As String) Sub(fo As Form)
+                                                 Dim dlg = CType(fo, NewPart)
+                                                 dlg.lbParts.SelectedIndex = dlg.lbParts.FindStringExact(name)
+                                                 dlg.btnOK.PerformClick()
+                                             End Sub
+        GlobalVar.dbConnections.getPartIDfromName("Flute Test")
+        GlobalVar.dbConnections.getPartIDfromName("Oboe Test")
+        Dialogs(Sub() music.tsAddPart.PerformClick(), answer:=pick("Flute Test"))
+        Dialogs(Sub() music.tsChangePart.PerformClick(), answer:=pick("Oboe Test"))
+        Assert.AreEqual("Oboe Test", music.lblPart.Text)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
+    Public Sub APageMovedAfterOrBeforeAnotherLandsBesideIt()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeMusic")
+        Dim music As EditMusic2 = ed.pnlMusic
+        music.tcaMenu.SelectedTab = music.tpImage
+        For Each name In {"one", "two", "three"}
+            Dim png As String = Path.Combine(Path.GetTempPath(), "move page " & name & ".png")
+            Using bmp As New Drawing.Bitmap(30, 40)
+                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            Dialogs(Sub() music.btnImportImage.PerformClick(), png)
+        Next
+        Dim order = Function() Enumerable.Range(0, music.pImages.Count).Select(Function(i) music.pImages(i).thisImagePath.Replace("move page ", "").Replace(".png", "")).ToArray
+        Assert.AreEqual({"one", "two", "three"}, order())
+        music.ThumbnailEx1.SelectItem(0)
+        music.tsbMovePage.PerformClick()
+        music.cbAfter.SelectedIndex = 1
+        Assert.AreEqual({"two", "one", "three"}, order())
+        music.ThumbnailEx1.SelectItem(2)
+        music.cbBefore.SelectedIndex = -1
+        music.cbBefore.SelectedIndex = 0
+        Assert.AreEqual({"two", "three", "one"}, order())
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
     Public Sub BibleReferencePickedInTheEditorIsSavedWithTheSong()
         Dim song As Song = AddSong("Bible Reference Test", "A        E" & vbLf & "Beside still waters", Sub(ed)
             ShowPanel(ed, "nodeBiblerefs")
@@ -493,6 +541,231 @@ Public Class SongEditorJobsTests
         Assert.AreEqual({11, 5}, {sheet.SelectionStart, sheet.SelectionLength})
         find.btnFindNext.PerformClick()
         Assert.AreEqual({sheet.Text.IndexOf("river wide"), 5}, {sheet.SelectionStart, sheet.SelectionLength})
+        find.Close()
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
+    Public Sub ChordProFileKeepsTheLyricAfterTheLastChordOfALine()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "jobsC alleluia.pro")
+        IO.File.WriteAllText(file, "{title: Alleluia}" & vbLf & "[C]Al-le-lu-[G]i-[C]a" & vbLf & "[F]Sing it a-[C]gain")
+        Assert.AreEqual({"C        G C", "Al-le-lu-i-a", "F         C", "Sing it a-gain"}, GlobalVar.ConvertFromChordPro(file).Split({Environment.NewLine}, StringSplitOptions.None))
+    End Sub
+
+    <Test>
+    Public Sub ChordProTextTakenIntoTheChordSheetBecomesChordsOverLyrics()
+        Using rtb As New RichTextBoxPrintCtrl With {.Text = "[G]Amazing [D]grace" & vbLf & "how sweet the sound"}
+            GlobalVar.checkchordprortf(rtb, 0)
+            Assert.AreEqual({"G       D", "Amazing grace", "how sweet the sound"}, rtb.Lines)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub EditorStaysOpenWhenTheSaveAskedForOnClosingFails()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        ed.pnlChords.rtbSong.Text = "C        G" & vbLf & "A song with no title yet"
+        Dialogs(Sub() ed.Close())
+        Assert.IsFalse(ed.IsDisposed)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
+    Public Sub BibleReferenceRemovedInTheEditorIsClearedFromTheSong()
+        Dim song As Song = AddSong("Bible Removed Test", "D        G" & vbLf & "Green pastures", Sub(ed)
+            ShowPanel(ed, "nodeBiblerefs")
+            JalriLin.My.MyProject.Forms.AddBible.Tag = Nothing
+            Dialogs(Sub() ed.pnlBible.AddToList(), answer:=
+                Sub(fo)
+                    Dim dlg = CType(fo, AddBible)
+                    dlg.cbBook.SelectedIndex = dlg.cbBook.FindStringExact("Psalms")
+                    dlg.nudChapter.Value = 23
+                    dlg.OK_Button.PerformClick()
+                End Sub)
+            JalriLin.My.MyProject.Forms.AddBible.Tag = Nothing
+        End Sub)
+        SelectInList("Bible Removed Test").EditSong()
+        Dim edit As SongEditor = Editor()
+        ShowPanel(edit, "nodeBiblerefs")
+        CType(edit.pnlBible.Controls.Find("lbItems", True)(0), ListBox).SelectedIndex = 0
+        edit.pnlBible.RemoveFromList()
+        Assert.IsEmpty(Dialogs(Sub() edit.btnSave.PerformClick()))
+        Assert.AreEqual(1, Count("select count(*) from Songs where SongID = @SongID and coalesce(Bibleref, '') = ''", song.SongID))
+    End Sub
+
+    <Test>
+    Public Sub WebLinkAddedAfterTheOnlyOneWasRemovedIsRemovedOnlyWhenSelected()
+        Dim icon As New LinkIcon With {.DefaultName = "Second Link Test", .DefaultURL = "https://example.org/second", .iconGUID = Guid.NewGuid.ToString, .gj = Png(), .canAssignIcon = True}
+        Assert.IsTrue(icon.spLinkIconUpdated("insert"))
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeLinks")
+        Dim assign As Action(Of Form) = Sub(fo)
+                                            Dim dlg = CType(fo, assignLinkIcons)
+                                            Dim item As ListViewItem = dlg.lvIcons.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Second Link Test")
+                                            item.Selected = True : item.Selected = False : item.Selected = True
+                                            dlg.tsbAssign.PerformClick()
+                                        End Sub
+        Dim add As Action = Sub()
+                                JalriLin.My.MyProject.Forms.assignLinkIcons.Tag = Nothing
+                                Dialogs(Sub() ed.pnlLinks.AddToList(), answer:=assign)
+                                JalriLin.My.MyProject.Forms.assignLinkIcons.Tag = Nothing
+                            End Sub
+        Dim links As ListView = CType(ed.pnlLinks.Controls.Find("lvIcons", True)(0), ListView)
+        add()
+        links.Items(0).Selected = True
+        Assert.IsEmpty(Dialogs(Sub() ed.pnlLinks.RemoveFromList()))
+        add()
+        Assert.AreEqual(1, Dialogs(Sub() ed.pnlLinks.RemoveFromList()).Count)
+        Assert.AreEqual(1, links.Items.Count)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
+    Public Sub NotesWithAQuoteAtTheirLimitAreSavedWithTheSong()
+        Dim song As Song = AddSong("Long Notes Test", "E        A" & vbLf & "Morning has come")
+        SelectInList("Long Notes Test").EditSong()
+        Dim ed As SongEditor = Editor()
+        ShowPanel(ed, "nodeDetails")
+        ed.pnlDetails.rtbNotes.Text = New String("n"c, 499) & "'s"
+        Assert.IsEmpty(Dialogs(Sub() ed.btnSave.PerformClick()))
+        Assert.AreEqual(1, Count("select count(*) from Songs where SongID = @SongID and Notes = '" & New String("n"c, 499) & "'''", song.SongID))
+    End Sub
+
+    <Test>
+    Public Sub ChordInsertedBeforeASpaceGetsNoExtraSpace()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "C        G" & vbLf & "Over the hill"
+        sheet.SelectionStart = 4
+        ed.pnlChords.InsertChord("Am")
+        Assert.AreEqual("C   Am     G", sheet.Lines(0))
+    End Sub
+
+    <Test>
+    Public Sub ReplaceSelectsAMatchRightAfterTheReplacedText()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "lala land"
+        ed.pnlChords.tsbFind.PerformClick()
+        Dim find As frmReplace = Application.OpenForms.OfType(Of frmReplace).Last()
+        find.txtSearchTerm.Text = "la"
+        find.txtReplacementText.Text = "do"
+        find.btnFind.PerformClick()
+        find.btnReplace.PerformClick()
+        Assert.AreEqual("dola land", sheet.Text)
+        Assert.AreEqual({2, 2}, {sheet.SelectionStart, sheet.SelectionLength})
+        find.Close()
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
+    Public Sub IconAddedInManageLinkIconsIsStoredWholeAndItsPictureCanBeChanged()
+        Dim pngs As New Queue(Of String)
+        For Each c In {Drawing.Color.SeaGreen, Drawing.Color.Red}
+            Dim png As String = Path.Combine(Path.GetTempPath(), "jobsC icon " & c.Name & ".png")
+            Using bmp As New Drawing.Bitmap(64, 64), g = Drawing.Graphics.FromImage(bmp)
+                g.Clear(c)
+                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            pngs.Enqueue(png)
+        Next
+        Dim shown As Drawing.Color, editable As Boolean
+        Dim answer As Action(Of Form) =
+            Sub(fo)
+                If TypeOf fo Is ManageLinkIcons Then
+                    Dim dlg = CType(fo, ManageLinkIcons)
+                    dlg.tsbNew.PerformClick()
+                    dlg.tbName.Text = "Changed Icon Test"
+                    dlg.tbURL.Text = "https://example.org/changed"
+                    dlg.tsbSave.PerformClick()
+                    Dim item As ListViewItem = dlg.lvIcons.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Changed Icon Test")
+                    item.Selected = False : item.Selected = True
+                    editable = dlg.tsbEdit.Enabled
+                    dlg.tsbEdit.PerformClick()
+                    dlg.btnBrowse.PerformClick()
+                    dlg.tsbSave.PerformClick()
+                    shown = CType(dlg.pbIcon.Image, Drawing.Bitmap).GetPixel(16, 16)
+                    dlg.Close()
+                ElseIf fo.Text = "Open" Then
+                    AllControls(fo).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = pngs.Dequeue()
+                    AllControls(fo).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                Else
+                    fo.Close()
+                End If
+            End Sub
+        Assert.AreEqual({"ManageLinkIcons", "Open", "Open"}, Dialogs(Sub() Main.tsmManageLinkIcons.PerformClick(), answer:=answer).ToArray)
+        Assert.IsTrue(editable)
+        Assert.AreEqual(Drawing.Color.Red.ToArgb, shown.ToArgb)
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Dim stored = CType(New VistaDBCommand("select LinkIcon from LinkIcons where DefaultName = 'Changed Icon Test'", con).ExecuteScalar(), Byte())
+            Assert.AreEqual({&H49, &H45, &H4E, &H44, &HAE, &H42, &H60, &H82}, stored.Skip(stored.Length - 8).ToArray)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub AuthorPickedFromTheListAfterTheBoxIsClearedIsShownInTheBox()
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            For Each name As String In {"Listpick", "Pickwell"}
+                Dim cmd As New VistaDBCommand("AddAuthor", con) With {.CommandType = CommandType.StoredProcedure}
+                cmd.Parameters.AddWithValue("@Surname", name)
+                cmd.Parameters.AddWithValue("@Forename", "Test")
+                cmd.Parameters.Add("@Identity", VistaDB.VistaDBType.Int).Direction = ParameterDirection.Output
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+        Using dlg As New NewAuthor
+            dlg.Show()
+            Application.DoEvents()
+            dlg.tbAuthor.Text = "L"
+            dlg.tbAuthor.Text = ""
+            dlg.lbAuthors.SelectedIndex = dlg.lbAuthors.Items.Count - 1
+            Assert.AreEqual(dlg.lbAuthors.Text, dlg.tbAuthor.Text)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub PartsImportedFromTextWithBlankLinesAddNoNamelessPart()
+        Using dlg As New ImportPack
+            dlg.Show()
+            dlg.rtbParts.Text = "Oboe Test" & vbLf & vbLf & "Harp Test" & vbLf
+            dlg.btnOK.PerformClick()
+        End Using
+        Using con As New VistaDBConnection(GlobalVar.dbConnections.curConString)
+            con.Open()
+            Assert.AreEqual(2, CInt(New VistaDBCommand("select count(*) from PartsTable where PartName in ('Oboe Test', 'Harp Test')", con).ExecuteScalar()))
+            Assert.AreEqual(0, CInt(New VistaDBCommand("select count(*) from PartsTable where PartName = ''", con).ExecuteScalar()))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub ReplaceAllChangesOnlyTheTextAndHeedsMatchCase()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "River deep" & vbLf & "F        C" & vbLf & "river wide"
+        ed.pnlChords.tsbFind.PerformClick()
+        Dim find As frmReplace = Application.OpenForms.OfType(Of frmReplace).Last()
+        find.chkMatchCase.Checked = False
+        find.txtSearchTerm.Text = "river"
+        find.txtReplacementText.Text = "stream"
+        find.btnReplaceAll.PerformClick()
+        Assert.AreEqual("stream deep" & vbLf & "F        C" & vbLf & "stream wide", sheet.Text)
+        find.txtSearchTerm.Text = "f"
+        find.txtReplacementText.Text = "ph"
+        find.btnReplaceAll.PerformClick()
+        Assert.AreEqual("stream deep" & vbLf & "ph        C" & vbLf & "stream wide", sheet.Text)
         find.Close()
         gCancel = True
         ed.Close()
