@@ -123,11 +123,11 @@ Public Class AddLinkIcon
 
                 br.Read(imgbin, 0, fs.Length)
                 fs.Close()
-                newIcon.gj = imgbin
+                newIcon.ImageBytes = imgbin
                 My.Computer.FileSystem.DeleteFile(filename)
             Else
                 'no image change - just save name and URL update
-                newIcon.gj = curIcon.gj
+                newIcon.ImageBytes = curIcon.ImageBytes
             End If
 
             curIcon = New LinkIcon

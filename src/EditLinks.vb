@@ -54,7 +54,7 @@ Public Class EditLinks
          ' curIcon must be set first, because addImageToList reads curIcon for the name, key and
          ' pLinks entry.
          curIcon = GlobalVar.getIcon
-         addImageToList(GlobalVar.getIcon.gj)
+         addImageToList(GlobalVar.getIcon.ImageBytes)
          mbChanged = True
          Me.Tag = "changed"
       End If
@@ -139,13 +139,13 @@ Public Class EditLinks
                ' updateMySong.
                curIcon = New LinkIcon
                curIcon.iconID = .SLinks.Item(i).iconID
-               curIcon.gj = .SLinks.Item(i).gj
+               curIcon.ImageBytes = .SLinks.Item(i).ImageBytes
                curIcon.LinkID = .SLinks.Item(i).LinkID
                curIcon.iconGUID = .SLinks.Item(i).iconGUID
                curIcon.LinkName = .SLinks.Item(i).LinkName
                curIcon.LinkURL = .SLinks.Item(i).LinkURL
                curIcon.canEditSongLink = .SLinks.Item(i).canEditSongLink
-               addImageToList(curIcon.gj)
+               addImageToList(curIcon.ImageBytes)
             Next i
             ' When not editing an existing song, the loaded links count as changes so that Save
             ' writes them.

@@ -2,7 +2,7 @@ Imports VistaDB.Provider
 
 ''' <summary>
 ''' A link icon of the icon library (LinkIcons), or one attached to a song as a link (SongLinks).
-''' The icon picture (PNG bytes) is reached as gj, ImageBytes or Image.
+''' The icon picture is ImageBytes (PNG bytes).
 ''' </summary>
 Public Class LinkIcon
     Public Property iconID As Integer
@@ -15,25 +15,7 @@ Public Class LinkIcon
     Public Property canAssignIcon As Boolean
     Public Property canEditSongLink As Boolean
     Public Property isSongLink As Boolean
-    Public Property gj As Byte()
-
     Public Property ImageBytes As Byte()
-        Get
-            Return gj
-        End Get
-        Set(ByVal value As Byte())
-            gj = value
-        End Set
-    End Property
-
-    Public Property Image As Byte()
-        Get
-            Return gj
-        End Get
-        Set(ByVal value As Byte())
-            gj = value
-        End Set
-    End Property
 
     ''' <summary>
     ''' Runs sp_LinkIcons for action "insert" (iconID becomes the new row's), "update" (name and
@@ -49,7 +31,7 @@ Public Class LinkIcon
                     .CommandText = "sp_LinkIcons"
                     .Parameters.AddWithValue("@pvchAction", action)
                     .Parameters.Add("@iconID", VistaDB.VistaDBType.Int).Value = iconID
-                    .Parameters.Add("@LinkIcon", VistaDB.VistaDBType.Image).Value = If(gj Is Nothing, CObj(DBNull.Value), gj)
+                    .Parameters.Add("@LinkIcon", VistaDB.VistaDBType.Image).Value = If(ImageBytes Is Nothing, CObj(DBNull.Value), ImageBytes)
                     .Parameters.Add("@iconGUID", VistaDB.VistaDBType.NVarChar).Value = iconGUID
                     .Parameters.Add("@name", VistaDB.VistaDBType.NVarChar).Value = DefaultName
                     .Parameters.Add("@url", VistaDB.VistaDBType.NVarChar).Value = DefaultURL

@@ -1130,7 +1130,7 @@ Public Class Song
 						' The LinkIcon column must hold bytes. A DBNull there cannot be cast, so
 						' the outer Catch stops the load at that row.
 						Dim mybytes() As Byte = CType(dr("LinkIcon"), Byte())
-						pli.gj = mybytes
+						pli.ImageBytes = mybytes
 						' This column is read by position, so it depends on the column order that
 						' getSongLinks returns. The other columns are read by name.
 						pli.iconID = dr(2)  ' iconID column

@@ -174,7 +174,7 @@ Public Class ManageLinkIcons
                 curIcon = New LinkIcon
                 Dim arBuffer() As Byte = row("LinkIcon")
                 With curIcon
-                    .gj = arBuffer
+                    .ImageBytes = arBuffer
                     .iconID = row("iconID")
                     .iconGUID = row("iconGUID").ToString
                     .DefaultName = row("DefaultName").ToString
@@ -270,11 +270,11 @@ Public Class ManageLinkIcons
                     Dim ar() As Byte = New Byte(fs.Length - 1) {}
                     BinaryR.Read(ar, 0, fs.Length)
                     fs.Close()
-                    newLinkIcon.gj = ar
+                    newLinkIcon.ImageBytes = ar
 
                     My.Computer.FileSystem.DeleteFile(avatarImage)
                 Else
-                    newLinkIcon.gj = curIcon.gj
+                    newLinkIcon.ImageBytes = curIcon.ImageBytes
                 End If
 
                 ' Select Case True runs the first flag that is True, so mbEdit is checked before
@@ -296,8 +296,8 @@ Public Class ManageLinkIcons
                             ' pointed at it. The old picture stays in the list.
                             If imgChanged Then
                                 ' replace image in image list
-                                Dim mstream As New MemoryStream(curIcon.gj, True)
-                                mstream.Write(curIcon.gj, 0, curIcon.gj.Length)
+                                Dim mstream As New MemoryStream(curIcon.ImageBytes, True)
+                                mstream.Write(curIcon.ImageBytes, 0, curIcon.ImageBytes.Length)
                                 imgList.Images.SetKeyName(curlvItem.ImageIndex, "")
                                 imgList.Images.Add(curIcon.iconID.ToString, New Bitmap(mstream))
                                 curlvItem.ImageIndex = imgList.Images.Count - 1
@@ -309,7 +309,7 @@ Public Class ManageLinkIcons
                             ' one. Its fields are copied across so later selections show the saved
                             ' values.
                             Dim slickIcon As LinkIcon = CType(curIcons.Item(curIcon.iconID.ToString), LinkIcon)
-                            slickIcon.gj = curIcon.gj
+                            slickIcon.ImageBytes = curIcon.ImageBytes
                             slickIcon.DefaultName = curIcon.DefaultName
                             slickIcon.DefaultURL = curIcon.DefaultURL
 
@@ -340,7 +340,7 @@ Public Class ManageLinkIcons
                                     ' The key is read after the insert call, so it relies on
                                     ' iconID as the call leaves it on the object.
                                     curIcons.Add(curIcon, curIcon.iconID.ToString)
-                                    addImageToList(.gj)
+                                    addImageToList(.ImageBytes)
 
 
                                     enablectls(True)
@@ -390,7 +390,7 @@ Public Class ManageLinkIcons
                 ' The Tag value is the curIcons key set in addImageToList.
                 curIcon = CType(curIcons.Item(linkIconID), LinkIcon)
 
-                displayInViewer(curIcon.gj)
+                displayInViewer(curIcon.ImageBytes)
                 tbName.Text = e.Item.Text
                 tbURL.Text = curIcon.DefaultURL
                 checkcurIcon()
@@ -439,7 +439,7 @@ Public Class ManageLinkIcons
         Dim oldimgChanged As Boolean = imgChanged
         enablectls(True)
         If Not curIcon Is Nothing Then
-            If oldimgChanged Then displayInViewer(curIcon.gj)
+            If oldimgChanged Then displayInViewer(curIcon.ImageBytes)
             tbName.Text = curIcon.DefaultName
             tbURL.Text = curIcon.DefaultURL
             checkcurIcon()

@@ -417,9 +417,9 @@ endtest:
                         If ds1.Tables("LinkIcons").Rows.Count > 0 Then
                             For Each dr1 As DataRow In ds1.Tables("LinkIcons").Rows
                                 Try
-                                    ' Server columns map as 0 to gj, 1 GUID, 2 name, 3 URL and 4
+                                    ' Server columns map as 0 to ImageBytes, 1 GUID, 2 name, 3 URL and 4
                                     ' canAssignIcon. iconID 0 marks a new row for the insert.
-                                    Dim lis As New LinkIcon With {.iconID = 0, .gj = CType(dr1(0), Byte()), .iconGUID = CStr(dr1(1)), .canAssignIcon = CBool(dr1(4)), .DefaultName = CStr(dr1(2)), .DefaultURL = CStr(dr1(3))}
+                                    Dim lis As New LinkIcon With {.iconID = 0, .ImageBytes = CType(dr1(0), Byte()), .iconGUID = CStr(dr1(1)), .canAssignIcon = CBool(dr1(4)), .DefaultName = CStr(dr1(2)), .DefaultURL = CStr(dr1(3))}
                                     ' A failed insert, whether reported or thrown, adds the GUID
                                     ' to the returned list.
                                     If Not lis.spLinkIconUpdated("insert") Then

@@ -196,7 +196,7 @@ Public Class ProcessImport
                                             ' getImportIconDS: LinkIcon, iconGUID, defaultName,
                                             ' defaultURL, canAssign. Reordering that list breaks
                                             ' these reads.
-                                            .gj = CType(dr(0), Byte())
+                                            .ImageBytes = CType(dr(0), Byte())
                                             .iconGUID = dr(1)
                                             .canAssignIcon = dr(4)
                                             .DefaultName = dr(2)

@@ -247,7 +247,7 @@ Partial Public Class SelectSong
                 iL = New LinkIcon
                 iL.iconID = curSong.SLinks(t).iconID
                 iL.iconGUID = curSong.SLinks(t).iconGUID
-                iL.gj = curSong.SLinks(t).gj
+                iL.ImageBytes = curSong.SLinks(t).ImageBytes
                 iL.LinkName = curSong.SLinks(t).LinkName
                 iL.LinkURL = curSong.SLinks(t).LinkURL
                 iL.canEditSongLink = curSong.SLinks(t).canEditSongLink

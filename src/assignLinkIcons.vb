@@ -175,7 +175,7 @@ Public Class assignLinkIcons
                 ' after it are not listed.
                 Dim bytes As Byte() = CType(r1("LinkIcon"), Byte())
                 With curIcon
-                    .gj = bytes
+                    .ImageBytes = bytes
                     .iconID = r1("iconID")
                     .iconGUID = r1("iconGUID").ToString
                     .DefaultName = r1("DefaultName").ToString
@@ -271,7 +271,7 @@ Public Class assignLinkIcons
                 ' added to GlobalVar.curIcons.
                 curIcon = CType(GlobalVar.curIcons(node), LinkIcon)
                 curIcon.LinkID = 0
-                displayInViewer(curIcon.gj)
+                displayInViewer(curIcon.ImageBytes)
                 tbName.Text = e.Item.Text
                 tbURL.Text = curIcon.DefaultURL
                 checkcurIcon()

@@ -852,7 +852,7 @@ Public Class RedeemVoucher
                                         ' Positional columns from the service: 0 image, 1 GUID, 2
                                         ' name, 3 URL, 4 canAssign. iconID 0 is passed with
                                         ' "insert".
-                                        li.Image = drIcon(0)
+                                        li.ImageBytes = drIcon(0)
                                         li.iconGUID = drIcon(1)
                                         li.canAssignIcon = drIcon(4)
                                         li.DefaultName = drIcon(2)

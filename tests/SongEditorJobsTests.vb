@@ -141,7 +141,7 @@ Public Class SongEditorJobsTests
         Assert.IsFalse(GlobalVar.gDBnotfound)
         Assert.IsTrue(GlobalVar.dbConnections.CreateColumns(GlobalVar.CurrentUser.userGUID))
         Assert.Greater(GlobalVar.CurrentUser.userID, 0)
-        Dim icon As New LinkIcon With {.DefaultName = "Template check", .DefaultURL = "https://example.org/", .iconGUID = Guid.NewGuid.ToString, .gj = Png()}
+        Dim icon As New LinkIcon With {.DefaultName = "Template check", .DefaultURL = "https://example.org/", .iconGUID = Guid.NewGuid.ToString, .ImageBytes = Png()}
         Assert.IsTrue(icon.spLinkIconUpdated("insert"))
         Assert.Greater(icon.iconID, 0)
     End Sub
@@ -206,7 +206,7 @@ Public Class SongEditorJobsTests
     <Test>
     Public Sub DuplicateIsSavedAsANewSongUnderItsOwnTitleWithItsWebLinks()
         Dim original As Song = AddSong("Duplicate Source Test", "D        A" & vbLf & "Rivers run to the sea")
-        Dim icon As New LinkIcon With {.DefaultName = "Duplicate Link Test", .LinkName = "Duplicate Link Test", .iconGUID = Guid.NewGuid.ToString, .gj = Png()}
+        Dim icon As New LinkIcon With {.DefaultName = "Duplicate Link Test", .LinkName = "Duplicate Link Test", .iconGUID = Guid.NewGuid.ToString, .ImageBytes = Png()}
         Assert.IsTrue(icon.spLinkIconUpdated("insert") AndAlso icon.spSongLinkUpdated("insert", original.SongID))
         SelectInList("Duplicate Source Test").CreateDuplicate()
         Dim ed As SongEditor = Editor()
@@ -286,7 +286,7 @@ Public Class SongEditorJobsTests
     Public Sub RemoveWebLinkDeletesTheLinkPicked()
         Dim song As Song = AddSong("Two Links Test", "A        D" & vbLf & "Two roads to town")
         For Each name As String In {"Chart Link Test", "Video Link Test"}
-            Dim icon As New LinkIcon With {.DefaultName = name, .LinkName = name, .iconGUID = Guid.NewGuid.ToString, .gj = Png()}
+            Dim icon As New LinkIcon With {.DefaultName = name, .LinkName = name, .iconGUID = Guid.NewGuid.ToString, .ImageBytes = Png()}
             Assert.IsTrue(icon.spLinkIconUpdated("insert") AndAlso icon.spSongLinkUpdated("insert", song.SongID))
         Next
         Dim pick As Action(Of Form) = Sub(fo)
@@ -315,7 +315,7 @@ Public Class SongEditorJobsTests
 
     <Test>
     Public Sub WebLinkAndPartAssignedInTheEditorAreSavedWithTheSong()
-        Dim icon As New LinkIcon With {.DefaultName = "Editor Link Test", .DefaultURL = "https://example.org/editor", .iconGUID = Guid.NewGuid.ToString, .gj = Png(), .canAssignIcon = True}
+        Dim icon As New LinkIcon With {.DefaultName = "Editor Link Test", .DefaultURL = "https://example.org/editor", .iconGUID = Guid.NewGuid.ToString, .ImageBytes = Png(), .canAssignIcon = True}
         Assert.IsTrue(icon.spLinkIconUpdated("insert"))
         Dim flute As Integer = GlobalVar.dbConnections.getPartIDfromName("Flute Test")
         Dim page As String = Path.Combine(Path.GetTempPath(), "jobsC flute page.png")
@@ -599,7 +599,7 @@ Public Class SongEditorJobsTests
 
     <Test>
     Public Sub WebLinkAddedAfterTheOnlyOneWasRemovedIsRemovedOnlyWhenSelected()
-        Dim icon As New LinkIcon With {.DefaultName = "Second Link Test", .DefaultURL = "https://example.org/second", .iconGUID = Guid.NewGuid.ToString, .gj = Png(), .canAssignIcon = True}
+        Dim icon As New LinkIcon With {.DefaultName = "Second Link Test", .DefaultURL = "https://example.org/second", .iconGUID = Guid.NewGuid.ToString, .ImageBytes = Png(), .canAssignIcon = True}
         Assert.IsTrue(icon.spLinkIconUpdated("insert"))
         Dim ed As SongEditor = NewSongEditor()
         ShowPanel(ed, "nodeLinks")
