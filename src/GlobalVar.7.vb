@@ -177,14 +177,14 @@ Partial Module GlobalVar
                                     End If
                             End Select
                         End If
-                        Dim buddy As String = translatedKey(strChord, intcurLang, intPrevLang)
-                        strTemp = strTemp & buddy
+                        Dim strTranslated As String = translatedKey(strChord, intcurLang, intPrevLang)
+                        strTemp = strTemp & strTranslated
                         ' intCount tracks the column shift from translation: original chord length
                         ' minus translated length. If a 3-character chord becomes 1 character,
                         ' intCount rises by 2 and two spaces are written before the next
                         ' separator. A negative value means the translation is longer and later
                         ' spaces must be dropped to keep chords over their lyrics.
-                        intCount = intCount + strChord.Length - buddy.Length
+                        intCount = intCount + strChord.Length - strTranslated.Length
 
                         ' Copies the rest of the chord, such as "m7", up to a separator. For a
                         ' space or other separator temppos steps back, so the outer loop reads it

@@ -308,10 +308,10 @@ Public Class ManageLinkIcons
                             ' curIcon is now a new object, but curIcons still holds the earlier
                             ' one. Its fields are copied across so later selections show the saved
                             ' values.
-                            Dim slickIcon As LinkIcon = CType(curIcons.Item(curIcon.iconID.ToString), LinkIcon)
-                            slickIcon.ImageBytes = curIcon.ImageBytes
-                            slickIcon.DefaultName = curIcon.DefaultName
-                            slickIcon.DefaultURL = curIcon.DefaultURL
+                            Dim listedIcon As LinkIcon = CType(curIcons.Item(curIcon.iconID.ToString), LinkIcon)
+                            listedIcon.ImageBytes = curIcon.ImageBytes
+                            listedIcon.DefaultName = curIcon.DefaultName
+                            listedIcon.DefaultURL = curIcon.DefaultURL
 
                             enablectls(True)
                             imgChanged = False

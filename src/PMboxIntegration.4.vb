@@ -547,32 +547,32 @@ Partial Public Class PMboxIntegration
                 ' All three counts are zero only in downloads that use the older packed format.
                 If (ppsChords = 0 And ppsMusic = 0 And ppsBoth = 0) Then
                     'backwards compatibility
-                    Dim displaydictate As Integer
+                    Dim intimgtopage As Integer
                     ' Older downloads pack the slide counts into ImgToPage. For example, 120305
                     ' gives ppsBoth 12\10000-10 = 2, leaving 305, which gives ppsChords 3 and
                     ' ppsMusic 5. The value 20305 gives the same counts without the 100000 flag. A
                     ' value of 4 gives ppsChords 1 and ppsMusic 4. Exactly 10000 or 100 does not
                     ' count as packed, because both tests are strictly greater than.
-                    displaydictate = dr("ImgToPage")
-                    If displaydictate > 10000 Then
-                        If displaydictate >= 100000 Then
-                            ppsBoth = displaydictate \ 10000 - 10
-                            displaydictate = displaydictate - 100000 - ppsBoth * 10000
+                    intimgtopage = dr("ImgToPage")
+                    If intimgtopage > 10000 Then
+                        If intimgtopage >= 100000 Then
+                            ppsBoth = intimgtopage \ 10000 - 10
+                            intimgtopage = intimgtopage - 100000 - ppsBoth * 10000
                         Else
-                            ppsBoth = displaydictate \ 10000
-                            displaydictate = displaydictate - ppsBoth * 10000
+                            ppsBoth = intimgtopage \ 10000
+                            intimgtopage = intimgtopage - ppsBoth * 10000
                         End If
                     Else
                         ppsBoth = 0
                     End If
 
-                    If displaydictate > 100 Then
-                        ppsChords = displaydictate \ 100
-                        displaydictate = displaydictate - ppsChords * 100
+                    If intimgtopage > 100 Then
+                        ppsChords = intimgtopage \ 100
+                        intimgtopage = intimgtopage - ppsChords * 100
                     Else
                         ppsChords = 1
                     End If
-                    ppsMusic = displaydictate
+                    ppsMusic = intimgtopage
                 End If
                 .Parameters("@ppsBoth").Value = ppsBoth
                 .Parameters("@ppsChords").Value = ppsChords

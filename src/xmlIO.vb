@@ -204,7 +204,7 @@ Public Class xmlIO
 
                 vdbCmd.CommandText = "select count(SongID) from SongImages where SongID in(" & strSongIDs & ")"
                 Dim thisFile As String
-                Dim reader As Integer = 0
+                Dim rowCount As Integer = 0
                 ' The bar is treated as 0 to 100, and this pass moves it up to 80. Example: a bar
                 ' at 20 with 120 image rows gives 60 / 120 = 0.5 per row, which is one step every
                 ' second row. The count covers all rows but the loop reads distinct pairs, so the
@@ -217,12 +217,12 @@ Public Class xmlIO
 
                 Dim vdbDataReader As VistaDBDataReader = vdbCmd.ExecuteReader
                 While vdbDataReader.Read
-                    reader = vdbDataReader.GetInt32(0)
+                    rowCount = vdbDataReader.GetInt32(0)
                 End While
                 vdbDataReader.Close()
                 ' With no image rows the package is never opened, and SaveValid still ends True.
-                If reader > 0 Then
-                    intervals = reserve / reader
+                If rowCount > 0 Then
+                    intervals = reserve / rowCount
                     updVal = 0
                     ' An error in this block that is not caught per row, such as a package that
                     ' cannot be opened, reaches the outer Catch and sets SaveValid to False.
@@ -316,7 +316,7 @@ Public Class xmlIO
 
                 vdbCmd.CommandText = "select count(SongID) from SongChordAnnots where SongID in(" & strSongIDs & ")"
                 Dim thisFile As String
-                Dim reader As Integer = 0
+                Dim rowCount As Integer = 0
                 progBar.Value = 80
                 Dim reserve As Integer = 100 - progBar.Value
                 Dim intervals As Double
@@ -324,11 +324,11 @@ Public Class xmlIO
 
                 Dim vdbDataReader As VistaDBDataReader = vdbCmd.ExecuteReader
                 While vdbDataReader.Read
-                    reader = vdbDataReader.GetInt32(0)
+                    rowCount = vdbDataReader.GetInt32(0)
                 End While
                 vdbDataReader.Close()
-                If reader > 0 Then
-                    intervals = reserve / reader
+                If rowCount > 0 Then
+                    intervals = reserve / rowCount
                     updVal = 0
                     Try
                         'export all the annots
@@ -498,7 +498,7 @@ Public Class xmlIO
                 curCmd.CommandText = "select count(SongID) from ImportSongImages where SongID in(select distinct SongID from ImportSongs)"
                 Dim thisPic, direc As String
                 Dim pos As Integer
-                Dim reader As Integer = 0
+                Dim rowCount As Integer = 0
                 Dim reserve As Integer = 80 - progBar.Value
                 Dim intervals As Double
                 Dim updVal As Double
@@ -506,11 +506,11 @@ Public Class xmlIO
 
                 Dim thisReader As VistaDBDataReader = curCmd.ExecuteReader
                 While thisReader.Read
-                    reader = thisReader.GetInt32(0)
+                    rowCount = thisReader.GetInt32(0)
                 End While
                 thisReader.Close()
-                If reader > 0 Then
-                    intervals = reserve / reader
+                If rowCount > 0 Then
+                    intervals = reserve / rowCount
                     updVal = 0
 
                     curCmd.CommandText = "Select distinct ImgPath, imgAnnotation from ImportSongImages where SongID in(select distinct SongID from ImportSongs)"
@@ -585,7 +585,7 @@ Public Class xmlIO
 
                 curCmd.CommandText = "select count(SongID) from ImportSongChordAnnots where SongID in(select distinct SongID from ImportSongs)"
                 Dim thisPic As String
-                Dim reader As Integer = 0
+                Dim rowCount As Integer = 0
                 progBar.Value = 80
                 Dim reserve As Integer = 100 - progBar.Value
                 Dim intervals As Double
@@ -594,11 +594,11 @@ Public Class xmlIO
 
                 Dim thisReader As VistaDBDataReader = curCmd.ExecuteReader
                 While thisReader.Read
-                    reader = thisReader.GetInt32(0)
+                    rowCount = thisReader.GetInt32(0)
                 End While
                 thisReader.Close()
-                If reader > 0 Then
-                    intervals = reserve / reader
+                If rowCount > 0 Then
+                    intervals = reserve / rowCount
                     updVal = 0
 
                     curCmd.CommandText = "Select distinct pageAnnotation from ImportSongChordAnnots where SongID in(select distinct SongID from ImportSongs)"
