@@ -322,7 +322,7 @@ Partial Public Class EditMusic2
             Try
                 intcurrentPage = pdfImagectl.oGdPicturePDF.GetCurrentPage
                 ' With any non-zero status the page is left unticked.
-                If pdfImagectl.oGdPicturePDF.GetStat <> 0 Then
+                If pdfImagectl.oGdPicturePDF.GetStat <> GdPictureStatus.OK Then
                     pChanged = False
                     Exit Sub
                 End If

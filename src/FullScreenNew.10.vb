@@ -76,7 +76,7 @@ Partial Public Class FullScreenNew
                         curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(nIdx)
                         Try
                             Select Case curAnnotation.curAnnot.GetAnnotationType()
-                                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationLineArrow
+                                Case GdPictureAnnotationType.AnnotationTypeLineArrow
                                     m_arrowWidth = CSng(nArrowW.Value)
                                     CType(curAnnotation.curAnnot, AnnotationLineArrow).ArrowWidth = CSng(nArrowW.Value)
                             End Select
@@ -109,7 +109,7 @@ Partial Public Class FullScreenNew
                         curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(nIdx)
                         Try
                             Select Case curAnnotation.curAnnot.GetAnnotationType()
-                                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationText
+                                Case GdPictureAnnotationType.AnnotationTypeText
                                     ' The dialog opens with the last font chosen for this
                                     ' annotation kind. Text and sticky notes keep separate fonts.
                                     pFontdlg.Font = annFont
@@ -130,7 +130,7 @@ Partial Public Class FullScreenNew
                                         GlobalVar.CurrentUser.saveAnnotTextSize()
                                         mbAdded = True
                                     End If
-                                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationStickyNote
+                                Case GdPictureAnnotationType.AnnotationTypeStickyNote
                                     pFontdlg.Font = annSFont
                                     If pFontdlg.ShowDialog() = DialogResult.OK Then
                                         annSFont = pFontdlg.Font
@@ -169,7 +169,7 @@ Partial Public Class FullScreenNew
                         curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(nIdx)
                         Try
                             Select Case curAnnotation.curAnnot.GetAnnotationType()
-                                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationLineArrow
+                                Case GdPictureAnnotationType.AnnotationTypeLineArrow
                                     m_arrowheight = CSng(nArrowH.Value)
                                     CType(curAnnotation.curAnnot, AnnotationLineArrow).ArrowHeight = CSng(nArrowH.Value)
                             End Select
@@ -211,7 +211,7 @@ Partial Public Class FullScreenNew
                         curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(nIdx)
                         Try
                             Select Case curAnnotation.curAnnot.GetAnnotationType()
-                                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationLineArrow
+                                Case GdPictureAnnotationType.AnnotationTypeLineArrow
                                     mb_arrowFilled = rbArrow2.Checked
                                     CType(curAnnotation.curAnnot, AnnotationLineArrow).ArrowFilled = rbArrow2.Checked
                             End Select
@@ -247,7 +247,7 @@ Partial Public Class FullScreenNew
                     curAnnotation.curAnnot = thispicviewer.GetAnnotationFromIdx(nIdx)
                     Try
                         Select Case curAnnotation.curAnnot.GetAnnotationType()
-                            Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationText
+                            Case GdPictureAnnotationType.AnnotationTypeText
                                 ' Only text annotations get the transparent fill, but the page is
                                 ' marked changed for any type.
                                 m_FillingColor = Color.Transparent
@@ -454,7 +454,7 @@ Partial Public Class FullScreenNew
     End Sub
 
     Private Sub SelectAnnot(ByVal AnnotationIdx As Integer)
-        thispicviewer.MouseMode = 2
+        thispicviewer.MouseMode = ViewerMouseMode.MouseModePan
 
         If thispicviewer.GetAnnotationFromIdx(AnnotationIdx).Selected Then
 
@@ -472,9 +472,9 @@ Partial Public Class FullScreenNew
             lblPen.Text = "Pen colour:"
 
             Select Case curAnnotation.curAnnot.GetAnnotationType()
-                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationRectangleHighlighter
+                Case GdPictureAnnotationType.AnnotationTypeRectangleHighlighter
                     pnlProps.Visible = False
-                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationFreeHandHighlighter
+                Case GdPictureAnnotationType.AnnotationTypeFreeHandHighlighter
                     ' Both the eraser (18) and the fine pen (20) are freehand highlighters. They
                     ' are told apart from a user highlighter only by their Tag, and they show no
                     ' properties panel.
@@ -483,7 +483,7 @@ Partial Public Class FullScreenNew
                     Else
                         pnlProps.Visible = True
                     End If
-                Case GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationText, GdPictureAnnotationType.GdPictureAnnotationTypeAnnotationStickyNote
+                Case GdPictureAnnotationType.AnnotationTypeText, GdPictureAnnotationType.AnnotationTypeStickyNote
                     lblPen.Text = "Text colour:"
                     pnlProps.Visible = True
                 Case Else

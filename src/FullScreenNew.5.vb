@@ -231,7 +231,7 @@ Partial Public Class FullScreenNew
                 For Each ctl2 In Me.Controls
                     If TypeOf ctl2 Is GdViewer Then
                         pb = ctl2
-                        pb.ZoomMode = CType(2, ViewerZoomMode)
+                        pb.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
                         pb.Visible = True
                     End If
                 Next
@@ -294,7 +294,7 @@ Partial Public Class FullScreenNew
                         pImageCtl.setWidthbyChords()
                         pb.Location = New Point(xpos, ypos)
                     End If
-                    pb.ZoomMode = CType(2, ViewerZoomMode)
+                    pb.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
                     ' Viewers are laid out left to right, each starting where the previous one
                     ' ended.
                     xpos += pb.Width
@@ -514,7 +514,7 @@ Partial Public Class FullScreenNew
             For Each ctl2 In Me.Controls
                 If TypeOf ctl2 Is GdViewer Then
                     pb = ctl2
-                    pb.ZoomMode = CType(2, ViewerZoomMode)
+                    pb.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
                     pb.Visible = True
                 End If
             Next
@@ -545,7 +545,7 @@ Partial Public Class FullScreenNew
             For Each ctl2 In Me.Controls
                 If TypeOf ctl2 Is GdViewer Then
                     pb = ctl2
-                    pb.ZoomMode = CType(2, ViewerZoomMode)
+                    pb.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
                     pb.Visible = True
                 End If
             Next

@@ -57,7 +57,7 @@ Partial Public Class FullScreenNew
                         Dim picannot As GdPicture14.GdViewer = sender
                         Dim Mainannotation As GdPicture14.Annotations.Annotation = picannot.GetAnnotationFromIdx(intcurannotIdx)
                         If picannot.GetStat = GdPicture14.GdPictureStatus.OK Then
-                            If Mainannotation.GetAnnotationType = GdPicture14.Annotations.Annotation.GdPictureAnnotationType.AnnotationType_Link Then
+                            If Mainannotation.GetAnnotationType = GdPicture14.Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeEmbeddedImage Then
                                 If IsNumeric(Mainannotation.ClientTag) Then
                                     Dim pgnumber As Integer
                                     ' The link's ClientTag is a page number. A value above the

@@ -703,7 +703,7 @@ Partial Public Class FullScreenNew
         mbInsertingSymbol = True
         pMusicSymbol = fl
         beginAnnot()
-        m_drawingMode = 16
+        m_drawingMode = DrawingMode.AnnotationsGallery
         curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeEmbeddedImage)
         setAnnotProperties()
         thispicviewer.Cursor = Cursors.Cross
@@ -715,7 +715,7 @@ Partial Public Class FullScreenNew
         mbInsertingMarks = True
         pjumpmark = fl
         beginAnnot()
-        m_drawingMode = 17
+        m_drawingMode = DrawingMode.Marks
         curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeEmbeddedImage)
         setAnnotProperties()
         thispicviewer.Cursor = Cursors.Cross

@@ -87,7 +87,7 @@ Partial Public Class FullScreenNew
             ' Other drawing modes are not handled here. Only symbol, mark and page-jump placement
             ' react to a plain click.
             Select Case m_drawingMode
-                Case 16, 17, 23 'music symbol, marks, pagejump
+                Case DrawingMode.AnnotationsGallery, DrawingMode.Marks, 23 'music symbol, marks, pagejump
 
                     ' Placement needs mbKeepDrawing set. Without it, a click in these modes adds
                     ' nothing.
@@ -97,7 +97,7 @@ Partial Public Class FullScreenNew
                     ' If the marks form exists but has no image selected, the click is ignored. If
                     ' the form was never created, the code falls through: nothing is added, but
                     ' the save and the return to select mode still run.
-                    If m_drawingMode = 17 Then
+                    If m_drawingMode = DrawingMode.Marks Then
                         'If no current mark then exit sub
                         If m_marks.Created = True Then
                             If m_marks.curBitMap Is Nothing Then
@@ -122,7 +122,7 @@ Partial Public Class FullScreenNew
                     Dim imgID As Integer = 0
                     Try
                         Select Case m_drawingMode
-                            Case 16
+                            Case DrawingMode.AnnotationsGallery
                                 imgID = imaging.CreateGdPictureImageFromFile(pMusicSymbol)
                                 If GlobalVar.CurrentUser.DropAnnotColor <> Color.Black Then imaging.SwapColor(imgID, Color.Black, GlobalVar.CurrentUser.DropAnnotColor, 70) 'convert colour so annotation.aTag identifies correct annotation
                                 ' The image is centred on the click. For example, with gInchW 0.5
@@ -142,7 +142,7 @@ Partial Public Class FullScreenNew
                                 Catch ex As Exception
 
                                 End Try
-                            Case 17
+                            Case DrawingMode.Marks
                                 If m_marks.Created Then
                                     If m_marks.curBitMap Is Nothing = False Then
                                         myVar = myManager.AddEmbeddedImageAnnot(m_marks.curBitMap, CSng(myLeft - GlobalVar.gInchW / 2), CSng(myTop - GlobalVar.gInchH / 2), GlobalVar.gInchW, GlobalVar.gInchH)
@@ -157,7 +157,7 @@ Partial Public Class FullScreenNew
                                             'remove all other jump mark tag entries if it is primary
                                             For intC As Integer = 0 To thispicviewer.GetAnnotationCount - 1
                                                 Dim myAnnot As Annotations.Annotation = thispicviewer.GetAnnotationFromIdx(intC)
-                                                If myAnnot.GetAnnotationType = 7 Then
+                                                If myAnnot.GetAnnotationType = Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeEmbeddedImage Then
                                                     If myAnnot.Tag <> myVar.Tag Then 'different mark id
                                                         myAnnot.Tag = ""
                                                     End If
@@ -250,7 +250,7 @@ Partial Public Class FullScreenNew
         End If
         curAnnotation.PenWidth = lnLineWidth
         curAnnotation.Opacity = pLineOpacity
-        curAnnotation.setInitAttr(3)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeLine)
         setAnnotProperties()
 
         thispicviewer.AddLineAnnotInteractive(m_StrokingColor, lnLineWidth, System.Drawing.Drawing2D.LineCap.Flat, System.Drawing.Drawing2D.LineCap.Flat, pLineOpacity)
@@ -268,7 +268,7 @@ Partial Public Class FullScreenNew
         curAnnotation.StrokingColour = plineColour
         curAnnotation.PenWidth = lnLineWidth
         curAnnotation.Opacity = pLineOpacity
-        curAnnotation.setInitAttr(5)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeConnectedLines)
         setAnnotProperties()
         thispicviewer.AddConnectedLinesAnnotInteractive(m_StrokingColor, lnLineWidth, pLineOpacity)
     End Sub
@@ -296,7 +296,7 @@ Partial Public Class FullScreenNew
         curAnnotation.ArrowHeight = m_arrowheight
         curAnnotation.ArrowFilled = mb_arrowFilled
         curAnnotation.Opacity = pLineOpacity
-        curAnnotation.setInitAttr(4)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeLineArrow)
         setAnnotProperties()
         thispicviewer.AddLineArrowAnnotInteractive(m_StrokingColor, lnLineWidth, m_arrowWidth, m_arrowheight, mb_arrowFilled, pLineOpacity)
     End Sub
@@ -312,7 +312,7 @@ Partial Public Class FullScreenNew
         curAnnotation.myFont = annFont
         curAnnotation.StrokingColour = pTextForeColour
         curAnnotation.FillColour = ptbFillColour
-        curAnnotation.setInitAttr(8)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeText)
         curAnnotation.Opacity = pTextOpacity
         setAnnotProperties()
         thispicviewer.AddTextAnnotationInteractive(pDefaultText, m_StrokingColor, annFont.Name, annFont.Style, annFont.SizeInPoints, True, Color.Black, m_FillingColor, pTextOpacity, 0)
@@ -326,7 +326,7 @@ Partial Public Class FullScreenNew
         beginAnnot()
         m_drawingMode = 4
         curAnnotation.myFont = annSFont
-        curAnnotation.setInitAttr(9)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeStickyNote)
         setAnnotProperties()
         thispicviewer.AddStickyNoteAnnotationInteractive(pDefaultText, Color.Black, annSFont.Name, annSFont.Style, CType(annSFont.SizeInPoints, Integer), 1, 0)
 
@@ -358,7 +358,7 @@ Partial Public Class FullScreenNew
         ' hasRotate flags below are turned off to match.
         curAnnotation.PenWidth = 0.01
         curAnnotation.Opacity = 1
-        curAnnotation.setInitAttr(10)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeFreeHand)
         curAnnotation.hasOpacity = False
         curAnnotation.hasWidth = False
         curAnnotation.hasRotate = False
@@ -386,7 +386,7 @@ Partial Public Class FullScreenNew
 
         curAnnotation.PenWidth = fhLineWidth
         curAnnotation.Opacity = pfhOpacity
-        curAnnotation.setInitAttr(10)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeFreeHand)
         setAnnotProperties()
         thispicviewer.AddFreeHandAnnotInteractive(m_StrokingColor, nupLineWidth.Value, System.Drawing.Drawing2D.LineCap.Flat, System.Drawing.Drawing2D.LineCap.Flat, pfhOpacity)
 
@@ -401,7 +401,7 @@ Partial Public Class FullScreenNew
         beginAnnot()
         m_drawingMode = 19
         curAnnotation.aTag = "19" 'emtails that annotation is not to be deleted if it is a link
-        curAnnotation.setInitAttr(13)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeLink)
         setAnnotProperties()
         thispicviewer.AddLinkAnnotationInteractive(tbLinkText.Text, tbLink.Text, Color.Blue, Color.Red, "Arial", FontStyle.Underline, FontStyle.Underline + FontStyle.Bold, 1.0F, 0)
 
@@ -411,7 +411,7 @@ Partial Public Class FullScreenNew
         beginAnnot()
         m_drawingMode = 22
         curAnnotation.aTag = "22" 'Tggles that annotation is not to be deleted if it is a pagejump
-        curAnnotation.setInitAttr(13)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeLink)
         setAnnotProperties()
         thispicviewer.AddLinkAnnotationInteractive(curAnnotation.LinkDesc, curAnnotation.LinkText, Color.Blue, Color.Red, "Arial", FontStyle.Underline, FontStyle.Underline + FontStyle.Bold, 1.0F, 0)
     End Sub
@@ -446,7 +446,7 @@ Partial Public Class FullScreenNew
 
         curAnnotation.StrokingColour = Color.White
         curAnnotation.PenWidth = eraserLinew
-        curAnnotation.setInitAttr(10)
+        curAnnotation.setInitAttr(Annotations.Annotation.GdPictureAnnotationType.AnnotationTypeFreeHand)
         curAnnotation.hasOpacity = False
         curAnnotation.hasWidth = False
         curAnnotation.hasRotate = False

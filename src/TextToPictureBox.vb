@@ -141,7 +141,7 @@ Public Class TextToPictureBox
             rtfbox.SelectionLength = last_char - rtfbox.SelectionStart
             Text = rtfbox.SelectedText
             Dim bmp As New Bitmap(PictureBox.Width - 2, PictureBox.Height - 2, PixelFormat)
-            PictureBox.ZoomMode = CType(1, ViewerZoomMode)
+            PictureBox.ZoomMode = ViewerZoomMode.ZoomMode100
             PictureBox.IgnoreDocumentResolution = True
             Dim grafx As Graphics = Graphics.FromImage(bmp)
             grafx.Clear(bgColor)

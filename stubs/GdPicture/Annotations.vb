@@ -22,12 +22,6 @@ Namespace GdPicture14.Annotations
             AnnotationTypeFreeHand = 10
             AnnotationTypeFreeHandHighlighter = 11
             AnnotationTypeLink = 13
-            AnnotationType_Link = 7
-            GdPictureAnnotationTypeAnnotationRectangleHighlighter = 2
-            GdPictureAnnotationTypeAnnotationLineArrow = 4
-            GdPictureAnnotationTypeAnnotationText = 8
-            GdPictureAnnotationTypeAnnotationStickyNote = 9
-            GdPictureAnnotationTypeAnnotationFreeHandHighlighter = 11
         End Enum
 
         Friend Kind As GdPictureAnnotationType
