@@ -525,7 +525,7 @@ Partial Public Class EditMusic2
 
         intcurrentPage = Me.pdfImagectl.oGdPicturePDF.GetCurrentPage()
         If Me.pdfImagectl.oGdPicturePDF.GetStat = GdPicture14.GdPictureStatus.OK Then
-            ImageID = Me.pdfImagectl.ImagefromPDFPage(pdpi, bGrey, Hsoften.Value * UNDO_LEVEL, intcurrentPage)
+            ImageID = Me.pdfImagectl.ImagefromPDFPage(pdpi, bGrey, Hsoften.Value * 10, intcurrentPage)
 
             Me.mImageCtl.displayfromExternalImage(ImageID)
 
@@ -583,7 +583,7 @@ Partial Public Class EditMusic2
                     .pViewer.mypb.BackColor = Color.White
                     .PnlDisplay.Panel2Collapsed = True
                     Dim bGrey As Boolean = Me.rbPDFgrey.Checked
-                    oimage = Me.pdfImagectl.returnImageFromPDF(pdpi, bGrey, Me.Hsoften.Value * UNDO_LEVEL, intcurrentPage, GlobalVar.CurrentUser.ColThreshold, GlobalVar.CurrentUser.userRTFColour.BackColour, GlobalVar.CurrentUser.userRTFColour.Textcol, GlobalVar.CurrentUser.MusicColour)
+                    oimage = Me.pdfImagectl.returnImageFromPDF(pdpi, bGrey, Me.Hsoften.Value * 10, intcurrentPage, GlobalVar.CurrentUser.ColThreshold, GlobalVar.CurrentUser.userRTFColour.BackColour, GlobalVar.CurrentUser.userRTFColour.Textcol, GlobalVar.CurrentUser.MusicColour)
                     ' Crop only when there is an area and the render succeeded. A 0 handle means
                     ' no image.
                     If mbSel And oimage <> 0 Then

@@ -131,7 +131,7 @@ Partial Public Class EditMusic2
                 fnameTime = fnameTime & ".png"
                 mSelIndex = drv.selPageIndex
                 ' CheckedIndices are zero-based and PDF pages are 1-based, hence the +1.
-                handleFile = pdfImagectl.returnImageFromPDF(pdpi, mbPDFgrey, Hsoften.Value * UNDO_LEVEL, mSelIndex + 1, CurrentUser.ColThreshold, Color.White, Color.Black, False)
+                handleFile = pdfImagectl.returnImageFromPDF(pdpi, mbPDFgrey, Hsoften.Value * 10, mSelIndex + 1, CurrentUser.ColThreshold, Color.White, Color.Black, False)
                 If mbSel And handleFile <> 0 Then
                     ' Scales the selection rl/rt/rw/rh from viewer page units to rendered pixels.
                     ' For example, a page shown 850 wide and rendered 1700 wide gives a ratio of

@@ -191,7 +191,7 @@ Partial Public Class EditMusic2
           ImageID = oGdPictureImaging.CreateGdPictureImageFromBitmap(_currentFrame)
           If ImageID <> 0 Then
 
-            oGdPictureImaging.SetBrightness(ImageID, UNDO_LEVEL)
+            oGdPictureImaging.SetBrightness(ImageID, 10)
             If rbCamgrey.Checked Then
               oGdPictureImaging.ConvertTo8BppGrayScaleAdv(ImageID)
             End If
@@ -765,7 +765,7 @@ Partial Public Class EditMusic2
         picViewer.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
       End If
       Dim prgb As Boolean = rbPDFgrey.Checked
-      ImageID = pdfImagectl.ImagefromPDF(pdpi, prgb, Hsoften.Value * UNDO_LEVEL)
+      ImageID = pdfImagectl.ImagefromPDF(pdpi, prgb, Hsoften.Value * 10)
       If ImageID <> 0 Then
         mImageCtl.displayfromExternalImage(ImageID)
         If mbSel Then

@@ -79,7 +79,7 @@ Partial Public Class EditMusic2
             If ((popupMove.Width < Me.Width) And (popupMove.Height < Me.Height)) Then
                 popupMove.ShowPopup(New Drawing.Point(CInt((Me.Width - popupMove.Width) / 2), CInt((Me.Height - popupMove.Height) / 2)))
             Else
-                popupMove.ShowPopup(New Drawing.Point(UNDO_LEVEL, UNDO_LEVEL))
+                popupMove.ShowPopup(New Drawing.Point(10, 10))
             End If
         End If
     End Sub

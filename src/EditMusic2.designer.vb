@@ -62,7 +62,7 @@ Partial Class EditMusic2
         Me.gbGrey = New System.Windows.Forms.GroupBox()
         Me.AutoLabel2 = New Syncfusion.Windows.Forms.Tools.AutoLabel()
         Me.lblSoften = New System.Windows.Forms.Label()
-        Me.Hsoften = New Syncfusion.Windows.Forms.Tools.TrackBarEx(0, UNDO_LEVEL)
+        Me.Hsoften = New Syncfusion.Windows.Forms.Tools.TrackBarEx(0, 10)
         Me.tpScan = New Syncfusion.Windows.Forms.Tools.TabPageAdv()
         Me.tlpscan = New System.Windows.Forms.TableLayoutPanel()
         Me.cbaDPI = New System.Windows.Forms.ComboBox()
@@ -283,7 +283,7 @@ Partial Class EditMusic2
         'tsCrop
         '
         resources.ApplyResources(Me.tsCrop, "tsCrop")
-        Me.tsCrop.Margin = New System.Windows.Forms.Padding(0, 1, UNDO_LEVEL, 2)
+        Me.tsCrop.Margin = New System.Windows.Forms.Padding(0, 1, 10, 2)
         Me.tsCrop.Name = "tsCrop"
         '
         'tsAutoDeskew
@@ -301,7 +301,7 @@ Partial Class EditMusic2
         '
         Me.tsZoom.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsFitScreen, Me.tsActual, Me.tsZoomIn, Me.tsZoomOut})
         resources.ApplyResources(Me.tsZoom, "tsZoom")
-        Me.tsZoom.Margin = New System.Windows.Forms.Padding(0, 1, 0, UNDO_LEVEL)
+        Me.tsZoom.Margin = New System.Windows.Forms.Padding(0, 1, 0, 10)
         Me.tsZoom.Name = "tsZoom"
         '
         'tsFitScreen
@@ -337,13 +337,13 @@ Partial Class EditMusic2
         'tsUndo
         '
         resources.ApplyResources(Me.tsUndo, "tsUndo")
-        Me.tsUndo.Margin = New System.Windows.Forms.Padding(0, 1, UNDO_LEVEL, 2)
+        Me.tsUndo.Margin = New System.Windows.Forms.Padding(0, 1, 10, 2)
         Me.tsUndo.Name = "tsUndo"
         '
         'tsRedo
         '
         resources.ApplyResources(Me.tsRedo, "tsRedo")
-        Me.tsRedo.Margin = New System.Windows.Forms.Padding(0, 1, UNDO_LEVEL, 2)
+        Me.tsRedo.Margin = New System.Windows.Forms.Padding(0, 1, 10, 2)
         Me.tsRedo.Name = "tsRedo"
         '
         'toolstripSave
@@ -485,7 +485,7 @@ Partial Class EditMusic2
         resources.ApplyResources(Me.tsbFirst, "tsbFirst")
         Me.tsbFirst.AutoToolTip = false
         Me.tsbFirst.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsbFirst.Margin = New System.Windows.Forms.Padding(UNDO_LEVEL, 1, 0, 2)
+        Me.tsbFirst.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
         Me.tsbFirst.Name = "tsbFirst"
         '
         'tsbPrev
@@ -1097,7 +1097,7 @@ Partial Class EditMusic2
         'btnApply
         '
         resources.ApplyResources(Me.btnApply, "btnApply")
-        Me.btnApply.Margin = New System.Windows.Forms.Padding(0, 1, UNDO_LEVEL, 2)
+        Me.btnApply.Margin = New System.Windows.Forms.Padding(0, 1, 10, 2)
         Me.btnApply.Name = "btnApply"
         '
         'tsbCancel
@@ -1176,14 +1176,14 @@ Partial Class EditMusic2
         '
         resources.ApplyResources(Me.tsAddCamPage, "tsAddCamPage")
         Me.tsAddCamPage.Image = My.Resources.Resources.save2_32
-        Me.tsAddCamPage.Margin = New System.Windows.Forms.Padding(0, UNDO_LEVEL, 0, 2)
+        Me.tsAddCamPage.Margin = New System.Windows.Forms.Padding(0, 10, 0, 2)
         Me.tsAddCamPage.Name = "tsAddCamPage"
         '
         'tsCaptureSave
         '
         resources.ApplyResources(Me.tsCaptureSave, "tsCaptureSave")
         Me.tsCaptureSave.Image = My.Resources.Resources.save2_32
-        Me.tsCaptureSave.Margin = New System.Windows.Forms.Padding(0, UNDO_LEVEL, 0, 2)
+        Me.tsCaptureSave.Margin = New System.Windows.Forms.Padding(0, 10, 0, 2)
         Me.tsCaptureSave.Name = "tsCaptureSave"
         '
         'pccAdjust
