@@ -13,9 +13,9 @@ Partial Class EditMusic2
     Friend WithEvents AutoLabel3 As Syncfusion.Windows.Forms.Tools.AutoLabel
     Friend WithEvents lblcontrast As System.Windows.Forms.Label
     Friend WithEvents lblBrightness As System.Windows.Forms.Label
-    Friend WithEvents tsCapture As Syncfusion.Windows.Forms.Tools.toolstripitem
-    Friend WithEvents tsCaptureSave As Syncfusion.Windows.Forms.Tools.toolstripitem
-    Friend WithEvents tsAddCamPage As Syncfusion.Windows.Forms.Tools.toolstripitem
+    Friend WithEvents tsCapture As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsCaptureSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsAddCamPage As System.Windows.Forms.ToolStripButton
     Friend WithEvents toolstripSave As System.Windows.Forms.ToolStrip
     Friend WithEvents tsUpdatePage As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsScan As System.Windows.Forms.ToolStripButton

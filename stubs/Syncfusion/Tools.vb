@@ -216,11 +216,6 @@ Namespace Syncfusion.Windows.Forms.Tools
         End Sub
     End Class
 
-    ''' <summary>A tool-strip item declared on the sheet-music editor but never put on a strip.</summary>
-    Public Class toolstripitem
-        Inherits System.Windows.Forms.ToolStripItem
-    End Class
-
     Public Class RadioButtonAdv
         Inherits RadioButton
         Implements ISupportInitialize
