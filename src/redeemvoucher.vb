@@ -989,7 +989,7 @@ Public Class RedeemVoucher
                 .Parameters("@DisplayHorizontal").Value = CBool(dr("DisplayHorizontal"))
 
 
-                '#26: Songroups
+                'Songroups
                 '08/08/2015: modify to handle ppsMusic for all cases
                 Dim ppsChords As Integer = dr("ppsChords")
                 Dim ppsMusic As Integer = dr("ppsMusic")
@@ -1019,7 +1019,6 @@ Public Class RedeemVoucher
                 .Parameters("@ppsChords").Value = ppsChords
                 .Parameters("@ppsMusic").Value = ppsMusic
                 If CurrentUser.DisplayMode = 1 And ppsMusic > 0 Then .Parameters("@DefaultDisplay").Value = 1
-                '#26:end
                 If dr.IsNull("musicKey") Then
                     ' A null musicKey falls back to SongKey. The chosen value is also kept for
                     ' UpdateImages.

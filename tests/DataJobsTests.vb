@@ -1,4 +1,4 @@
-' Jobs 36-44: reports, backup, restore, database maintenance, import and export of songs, bulk PDF
+' Reports, backup, restore, database maintenance, import and export of songs, bulk PDF
 ' import and picture-file housekeeping, driven through their forms; the modal dialogs they open
 ' (folder and file pickers, message boxes) are answered from a timer.
 Imports System.Windows.Forms

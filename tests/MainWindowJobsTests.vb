@@ -1,4 +1,4 @@
-' Jobs 1-14 from the main window (MDIMain): start-up, licence check, first-run preferences, the song list and
+' Jobs from the main window (MDIMain): start-up, licence check, first-run preferences, the song list and
 ' its viewing tools, and MDIMain's menu items and tool-strip buttons reaching their forms.
 Imports System.Windows.Forms
 Imports VistaDB.Provider

@@ -1,4 +1,4 @@
-' Master lists (libraries, authors) and instrument parts, and the playlist jobs 30-32 on the song list the main window
+' Master lists (libraries, authors) and instrument parts, and the playlist jobs on the song list the main window
 ' opens (SelectSong), driven through the program's forms; the dialogs they open are answered from a timer.
 Imports System.Windows.Forms
 
@@ -113,7 +113,7 @@ Public Class PlaylistJobsTests
         End Using
     End Sub
 
-    ' ---- Playlists (jobs 30-32) on the SelectSong that MDIMain opens, with three one-page songs.
+    ' ---- Playlists on the SelectSong that MDIMain opens, with three one-page songs.
     Private Shared ReadOnly Property List As SelectSong
         Get
             Return JalriLin.My.MyProject.Forms.SelectSong

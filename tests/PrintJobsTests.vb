@@ -1,4 +1,4 @@
-' Jobs 33-35 from the playlist and MDIMain: the song sheet (Word/PDF), print preview of the current song and the
+' Jobs from the playlist and MDIMain: the song sheet (Word/PDF), print preview of the current song and the
 ' playlist's chord sheets, and printing the playlist. Printing goes to a private CUPS server started here (own folder,
 ' free port, CUPS_SERVER) whose one printer writes the PostScript it gets to a file.
 Imports System.Drawing.Printing

@@ -1,5 +1,5 @@
-' Jobs 17-27: adding, editing, duplicating and deleting songs in the song editor (SongEditor and its panels),
-' libraries and web links; and the database template the start-up steps copy (issues 3 and 4).
+' Adding, editing, duplicating and deleting songs in the song editor (SongEditor and its panels),
+' libraries and web links; and the database template the start-up steps copy.
 Imports System.Windows.Forms
 Imports VistaDB.Provider
 
