@@ -427,26 +427,7 @@ Public Class SongEditorJobsTests
         Assert.AreEqual("Violin Test", music.lbParts.Text)
         Dialogs(Sub() music.tsChangePart.PerformClick(), answer:=pick("Cello Test"))
         Assert.AreEqual({"Default", "Cello Test"}, music.lbParts.Items.Cast(Of Object).Select(Function(o) music.lbParts.GetItemText(o)).ToArray)
-        gCancel = True
-        ed.Close()
-        gCancel = False
-    End Sub
-
-    <Test>
-    Public Sub ChangingAPartShowsTheNewPartsName()
-        Dim ed As SongEditor = NewSongEditor()
-        ShowPanel(ed, "nodeMusic")
-        Dim music As EditMusic2 = ed.pnlMusic
-        Dim pick = Function(name As String) Sub(fo As Form)
-                                                 Dim dlg = CType(fo, NewPart)
-                                                 dlg.lbParts.SelectedIndex = dlg.lbParts.FindStringExact(name)
-                                                 dlg.btnOK.PerformClick()
-                                             End Sub
-        GlobalVar.dbConnections.getPartIDfromName("Flute Test")
-        GlobalVar.dbConnections.getPartIDfromName("Oboe Test")
-        Dialogs(Sub() music.tsAddPart.PerformClick(), answer:=pick("Flute Test"))
-        Dialogs(Sub() music.tsChangePart.PerformClick(), answer:=pick("Oboe Test"))
-        Assert.AreEqual("Oboe Test", music.lblPart.Text)
+        Assert.AreEqual("Cello Test", music.lblPart.Text)
         gCancel = True
         ed.Close()
         gCancel = False
