@@ -26,7 +26,7 @@ Public Class Backupnew
                     For Each d As DriveInfo In dr
                         ' Matches the drive by root prefix, so "D:\" matches a selected
                         ' "D:\Backups". The free-space check uses lngFolderSize from
-                        ' getPropertiesNew, which is zero or partial if that method failed.
+                        ' getPropertiesNew.
                         If Mid(pstr, 1, d.Name.Length) = d.Name Then
                             If d.AvailableFreeSpace < lngFolderSize Then
                                 showInfoMessage(getLangMessage("There is insufficient available space on this drive for a backup"), "Information", "OK", "") ' "There is insufficient available space on this drive for a backup", "Information", "OK", "")

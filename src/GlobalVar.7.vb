@@ -268,9 +268,9 @@ nextline:
                     If rtbctl.SelectionFont Is Nothing Then
                         rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf rtbctl.SelectionFont.Italic Then
-                        ' Italic has the FontStyle value 2, so setting that bit keeps an italic line
-                        ' italic while the size and family change.
-                        rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CType(CInt(CurrentUser.fstyle) Or 2, System.Drawing.FontStyle))
+                        ' Setting the Italic bit keeps an italic line italic while the size and
+                        ' family change.
+                        rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CurrentUser.fstyle Or System.Drawing.FontStyle.Italic)
                     Else
                         rtbctl.SelectionFont = New System.Drawing.Font(ff, fsize, CurrentUser.fstyle)
                     End If
