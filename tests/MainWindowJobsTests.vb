@@ -133,6 +133,7 @@ Public Class MainWindowJobsTests
         GlobalVar.initialisedb()
         Dim backups = Path.Combine(GlobalVar.dbConnections.curDataPath, "backups")
         Assert.AreEqual(1, Directory.GetFiles(backups, "PM5jubaldb.vdb5", SearchOption.AllDirectories).Length)
+        Assert.AreNotEqual(0, GlobalVar.CurrentUser.userID)
     End Sub
 
     <Test>

@@ -401,12 +401,6 @@ Namespace VistaDB.Engine.SQL
 
         ' An expression: up to ';', END/ELSE, a statement word, or (inList) a ','. "= SELECT …" reads as a subquery.
         Private Function ReadExpr(inList As Boolean) As List(Of Tok)
-            If Peek().IsWord("SELECT") Then
-                Dim q = ReadPlain()
-                q.Insert(0, New Tok(TokKind.Op, "("))
-                q.Add(New Tok(TokKind.Op, ")"))
-                Return q
-            End If
             Dim start = mPos
             Dim depth = 0, cases = 0
             While mPos < mToks.Count
@@ -547,7 +541,10 @@ Namespace VistaDB.Engine.SQL
             Dim startTok = mPos
             mPos += 2
             Dim name = ProcedureName()
-            While mPos < mToks.Count AndAlso Not Peek().IsWord("GO") : mPos += 1 : End While
+            While mPos < mToks.Count AndAlso Not Peek().IsWord("GO")
+                If Peek().Text = "," AndAlso Peek(1).IsWord("AS") Then Throw New VistaDBSQLException("Syntax error: parameter expected after , in procedure " & name, 509)
+                mPos += 1
+            End While
             If Not exec Then Return
             Dim startChar = mToks(startTok).Pos
             Dim endChar = If(mPos < mToks.Count, mToks(mPos).Pos, mSql.Length)
