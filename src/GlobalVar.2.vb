@@ -245,8 +245,8 @@ Partial Module GlobalVar
                         If sStr = "s" Then
 
                             If strTemp = "A" Or strTemp = "E" Then
-                                If st.Length > 3 Then
-                                    If Mid(st, 2, 3) = "sus" Then a = 4
+                                If st.Length > 3 AndAlso Mid(st, 2, 3) = "sus" Then
+                                    a = 4
                                 Else
                                     a = 2
                                 End If

@@ -96,6 +96,10 @@ Public Class SongKeyTests
             GlobalVar.CreateCapoChords(rtb, New Song With {.sLanguage = 1, .fSize = 12}, capo)
             Assert.AreEqual("C(Cis) G/Fis(Gis/G)", rtb.Text)
         End Using
+        Using rtb As New RichTextBoxPrintCtrl With {.Text = "Asm7   Esmaj7"}
+            GlobalVar.CreateCapoChords(rtb, New Song With {.sLanguage = 1, .fSize = 12}, capo)
+            Assert.AreEqual("Asm7(Am7) Esmaj7(Emaj7)", rtb.Text)
+        End Using
         Dim solfa As New SongKey(2) With {.CurrentKey = "Do", .TransposeKey = "Re"}
         Using rtb As New RichTextBoxPrintCtrl With {.Text = "Do    Fa/Solm    Re/Fa#m    Fa/Sol"}
             GlobalVar.CreateCapoChords(rtb, New Song With {.sLanguage = 2, .fSize = 12}, solfa)
