@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 
 Partial Module GlobalVar
 
-    Declare Function GetWindowLong Lib "user32.dll" Alias "GetWindowLongA" (ByVal prmlngWindowHandle As Long, ByVal prmlngIndex As WindowLongFlags) As Long
+    Declare Function GetWindowLong Lib "user32.dll" Alias "GetWindowLongA" (ByVal prmlngWindowHandle As IntPtr, ByVal prmlngIndex As WindowLongFlags) As Integer
     <DllImport("user32", EntryPoint:="SendMessage")>
     Public Function SendMessage(ByVal hWnd As Integer, ByVal msg As UInteger, ByVal wp As Integer, ByVal lp As Integer) As Integer
     End Function
@@ -623,7 +623,7 @@ Partial Module GlobalVar
     ''' Splits a chord line and its lyric line at columns where both have a space, so each chord
     ''' stays above its syllable. The shorter line is first padded with spaces to the same length.
     ''' Each piece ends no more than intn characters past its start, and the space at the break is
-    ''' dropped.
+    ''' dropped. If a window has no such column, the rest of both lines is emitted as one piece.
     ''' </summary>
     Private Function SplitLines(ByVal sl1 As songlines, ByVal sl2 As songlines, ByVal intn As Integer) As List(Of songlines)
         Dim llist As New List(Of songlines)
@@ -660,10 +660,14 @@ Partial Module GlobalVar
                         Exit For
                     End If
                 Next
-                If Mid(s1, nextwordpointsong, 1) = " " Then
+                If nextwordpointsong > startpoint AndAlso Mid(s1, nextwordpointsong, 1) = " " Then
                     nextwordpoint = nextwordpointsong
                 ElseIf nextwordpoint > startpoint Then
                     nextwordpoint -= 1
+                Else
+                    ' No column of this window is a space in both lines, so the rest is taken whole.
+                    nextwordpoint = s1.Length + 1
+                    nextwordpointsong = nextwordpoint
                 End If
             Loop
             If startpoint < nextwordpoint Then

@@ -504,6 +504,15 @@ Public Class SongEditorJobsTests
                 dlg.btnDone.PerformClick()
             End Sub)
         Assert.AreEqual({"carry me along the shore", "<page break>", "G          D"}, lines().Skip(3).Take(3).ToArray)
+        ' A lyric with no space in its first window is kept whole, and the lines after it stay.
+        chords.rtbSong.Text = "G         D" & vbLf & "Hallelujahhallelujahhallelujah amen" & vbLf & "C" & vbLf & "Last line"
+        Dialogs(Sub() chords.btnAuto.PerformClick(), answer:=
+            Sub(fo)
+                Dim dlg = CType(fo, ChordLayout)
+                dlg.nudLine.Value = 20
+                dlg.btnDone.PerformClick()
+            End Sub)
+        Assert.AreEqual({"G         D", "Hallelujahhallelujahhallelujah amen", "C", "Last line"}, lines())
         gCancel = True
         ed.Close()
         gCancel = False
