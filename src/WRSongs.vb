@@ -718,15 +718,16 @@ Public Class WRSongs
                         songlist = jsonresult.items
                         setsummaries()
                         setgrid()
-                        busyIndicator.Hide()
                     End If
 
                 End If
             End If
         Catch ex As Exception
             'error getting songlist
-            busyIndicator.Hide()
         End Try
+        ' Placed after the Try, so a failed or refused list request also hides the indicator.
+        busyIndicator.Hide()
+        If songlist Is Nothing Then lblNotice.Text = "The song list could not be loaded"
     End Sub
 
     ''' <summary>
@@ -743,7 +744,7 @@ Public Class WRSongs
                     curDownloadSong.songurl = jsonfilestring.link
                     ''download the file
                     Dim songdtls As String = Await DownloadFileAsync()
-                    setWRSong(songdtls)
+                    If songdtls <> "" Then setWRSong(songdtls)
                 End If
             End If
         Catch ex As Exception
@@ -779,9 +780,11 @@ Public Class WRSongs
             Else
                 Exit Sub
             End If
+            ' A later selection replaces cts, so this reply checks its own token.
+            Dim ct As System.Threading.CancellationToken = cts.Token
             Try
-                Dim sonwr As String = Await GetSongDetailsAsync(cts.Token)
-                If sonwr <> "" And cts.IsCancellationRequested = False Then
+                Dim sonwr As String = Await GetSongDetailsAsync(ct)
+                If sonwr <> "" And ct.IsCancellationRequested = False Then
                     Dim jsonresult As JsonSongDetails = JsonConvert.DeserializeObject(Of JsonSongDetails)(sonwr)
                     If jsonresult IsNot Nothing Then
 
@@ -852,7 +855,7 @@ Public Class WRSongs
                             ' curDownloadSong is replaced only after the details are parsed.
                             ' Download therefore always uses the details of the song on display.
                             curDownloadSong = dsong
-                            If cts.IsCancellationRequested = False Then
+                            If ct.IsCancellationRequested = False Then
                                 If thisWRuser.remaining_downloads > 0 Then
                                     If curWRSong.Downloaded = False Then
                                         btnDownload.Enabled = True

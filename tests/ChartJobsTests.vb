@@ -41,6 +41,7 @@ Public Class ChartJobsTests
         ' The listing gives the key Am; the chart's own key line, Cm, is the one the song takes.
         File.WriteAllText(Path.Combine(folder, "charts", "harbour7.txt"), "{title: Harbour Lights}" & vbLf & "{artist: Quay Band}" & vbLf & "{key: Am}" & vbLf &
                           "Key: [Cm]" & vbLf & "{composer: Rhea Tide}" & vbLf & "{tempo: 88}" & vbLf & vbLf & "[Cm]Lights on the [Ab]harbour, [Eb]home again" & vbLf)
+        File.WriteAllText(Path.Combine(folder, "charts", "zlost.txt"), "{title: Lost Chart}" & vbLf & "{key: G}" & vbLf & vbLf & "[G]Gone" & vbLf)
         JalriLin.My.MySettings.Default.Item("ChartApiUrl") = StartServer(folder)
         Using answers As New DialogAnswerer
             Dim login As WRlogin = JalriLin.My.MyProject.Forms.WRlogin
@@ -59,6 +60,14 @@ Public Class ChartJobsTests
                 songs.btnDownload.PerformClick()
                 Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.lblNotice.Text <> ""))
                 Assert.AreEqual("Song Harbour Lights has been downloaded to All Songs.", songs.lblNotice.Text)
+                ' A chart the server then fails to send adds no song.
+                songs.sfdgtitles.Rows(1).Selected = True
+                Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.btnDownload.Enabled))
+                File.Delete(Path.Combine(folder, "charts", "zlost.txt"))
+                Process.Start("ln", "-s /nonexistent """ & Path.Combine(folder, "charts", "zlost.txt") & """").WaitForExit()
+                songs.btnDownload.PerformClick()
+                Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.Enabled))
+                Assert.AreEqual("", songs.lblNotice.Text)
             Finally
                 songs.Close()
                 songs.Dispose()
@@ -76,6 +85,33 @@ Public Class ChartJobsTests
                 Assert.AreEqual(88, CInt(rd("Tempo")))
                 StringAssert.Contains("Lights on the", CStr(rd("ChordSheet")))
             End Using
+            cmd.Parameters(0).Value = "Lost Chart"
+            Assert.IsNull(cmd.ExecuteScalar())
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub ASongListThatCannotBeLoadedIsReported()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "jalrilin-charts-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "accounts.txt"), "chartfan" & vbTab & "pw12345" & vbTab & "Chart Fan" & vbTab & "fan@example.org" & vbTab & "3" & vbTab & "0" & vbLf)
+        JalriLin.My.MySettings.Default.Item("ChartApiUrl") = StartServer(folder)
+        Using answers As New DialogAnswerer
+            Dim login As WRlogin = JalriLin.My.MyProject.Forms.WRlogin
+            ' The login has its address; the song list is asked for at this one, where nothing answers.
+            JalriLin.My.MySettings.Default.Item("ChartApiUrl") = "http://127.0.0.1:1/"
+            login.Show()
+            login.tbUsername.Text = "chartfan" : login.tbPassword.Text = "pw12345"
+            login.btnLogin.PerformClick()
+            Dim songs As WRSongs = Nothing
+            Assert.IsTrue(DialogAnswerer.WaitFor(Function()
+                                                     songs = Application.OpenForms.OfType(Of WRSongs).FirstOrDefault()
+                                                     Return songs IsNot Nothing AndAlso songs.lblNotice.Text <> ""
+                                                 End Function), login.lblMessage.Text)
+            Assert.AreEqual("The song list could not be loaded", songs.lblNotice.Text)
+            Assert.IsFalse(songs.sfdgtitles.TableControl.UseWaitCursor)
+            songs.Close()
+            songs.Dispose()
         End Using
     End Sub
 End Class
