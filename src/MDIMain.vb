@@ -166,7 +166,7 @@ Partial Class MDIMain
                     imgWidth = borderRight
                     fact = imagePrint.Height / imagePrint.Width
                     imgHeight = imgWidth * fact
-                    If imagePrint.Height > paperHeight Then
+                    If imgHeight > paperHeight Then
                         fact = imagePrint.Width / imagePrint.Height
                         imgHeight = paperHeight
                         imgWidth = imgHeight * fact
