@@ -663,7 +663,8 @@ Partial Module GlobalVar
                 If nextwordpointsong > startpoint AndAlso Mid(s1, nextwordpointsong, 1) = " " Then
                     nextwordpoint = nextwordpointsong
                 ElseIf nextwordpoint > startpoint Then
-                    nextwordpoint -= 1
+                    ' No column from the lyric's space up is a space in both lines.
+                    nextwordpoint = Math.Min(nextwordpoint, nextwordpointsong) - 1
                 Else
                     ' No column of this window is a space in both lines, so the rest is taken whole.
                     nextwordpoint = s1.Length + 1

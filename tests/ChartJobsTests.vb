@@ -40,7 +40,7 @@ Public Class ChartJobsTests
         File.WriteAllText(Path.Combine(folder, "accounts.txt"), "chartfan" & vbTab & "pw12345" & vbTab & "Chart Fan" & vbTab & "fan@example.org" & vbTab & "3" & vbTab & "0" & vbLf)
         ' The listing gives the key Am; the chart's own key line, Cm, is the one the song takes.
         File.WriteAllText(Path.Combine(folder, "charts", "harbour7.txt"), "{title: Harbour Lights}" & vbLf & "{artist: Quay Band}" & vbLf & "{key: Am}" & vbLf &
-                          "Key: [Cm]" & vbLf & "{composer: Rhea Tide}" & vbLf & "{tempo: 88}" & vbLf & vbLf & "[Cm]Lights on the [Ab]harbour, [Eb]home again" & vbLf)
+                          "Key: [Cm]" & vbLf & "{composer: Rhea Tide}" & vbLf & "{tempo: 88}" & vbLf & vbLf & "[Cm]Lights on the harbour, [Ab]boats on the water, all of us sing [Eb]a song of home" & vbLf)
         File.WriteAllText(Path.Combine(folder, "charts", "zlost.txt"), "{title: Lost Chart}" & vbLf & "{key: G}" & vbLf & vbLf & "[G]Gone" & vbLf)
         JalriLin.My.MySettings.Default.Item("ChartApiUrl") = StartServer(folder)
         Using answers As New DialogAnswerer
@@ -83,7 +83,8 @@ Public Class ChartJobsTests
                 Assert.AreEqual("C", rd("SongKey"))
                 Assert.IsTrue(CBool(rd("Minor")))
                 Assert.AreEqual(88, CInt(rd("Tempo")))
-                StringAssert.Contains("Lights on the", CStr(rd("ChordSheet")))
+                ' The line is split at 64 characters where both lines have a space, so the Eb keeps its flat.
+                StringAssert.Contains("Eb" & vbLf & "a song of home", CStr(rd("ChordSheet")).Replace(vbCr, ""))
             End Using
             cmd.Parameters(0).Value = "Lost Chart"
             Assert.IsNull(cmd.ExecuteScalar())

@@ -504,14 +504,21 @@ Public Class SongEditorJobsTests
                 dlg.btnDone.PerformClick()
             End Sub)
         Assert.AreEqual({"carry me along the shore", "<page break>", "G          D"}, lines().Skip(3).Take(3).ToArray)
-        ' A lyric with no space in its first window is kept whole, and the lines after it stay.
+        ' A lyric with no space in its first window is kept whole, and the lines after it stay. The small largest font
+        ' lets the lines fit at it, so the width chosen stays as it is.
+        Dim largest As Single = GlobalVar.CurrentUser.maxFsize
+        GlobalVar.CurrentUser.maxFsize = 6
         chords.rtbSong.Text = "G         D" & vbLf & "Hallelujahhallelujahhallelujah amen" & vbLf & "C" & vbLf & "Last line"
+        Dim width As Decimal
         Dialogs(Sub() chords.btnAuto.PerformClick(), answer:=
             Sub(fo)
                 Dim dlg = CType(fo, ChordLayout)
                 dlg.nudLine.Value = 20
+                width = dlg.nudLine.Value
                 dlg.btnDone.PerformClick()
             End Sub)
+        GlobalVar.CurrentUser.maxFsize = largest
+        Assert.AreEqual(20, width)
         Assert.AreEqual({"G         D", "Hallelujahhallelujahhallelujah amen", "C", "Last line"}, lines())
         gCancel = True
         ed.Close()
