@@ -707,7 +707,7 @@ Partial Module GlobalVar
         Dim nextwordpoint As Integer = intn
         Dim llist As New List(Of songlines)
         Dim sLine As String = sl.LineText
-        Do While nextwordpoint <= sLine.Length And startpoint < nextwordpoint
+        Do While nextwordpoint <= sLine.Length And startpoint <= nextwordpoint
             If Mid(sLine, nextwordpoint, 1) = " " And nextwordpoint <> sLine.Length Then
                 llist.Add(New songlines With {.IsChordLine = sl.IsChordLine, .IsItalic = sl.IsItalic, .LineText = RTrim(Mid(sLine, startpoint, nextwordpoint - startpoint))})
                 startpoint = nextwordpoint + 1
@@ -722,7 +722,7 @@ Partial Module GlobalVar
                 End If
                 If startpoint >= nextwordpoint Or nextwordpoint = sLine.Length Then
                     llist.Add(New songlines With {.IsChordLine = sl.IsChordLine, .IsItalic = sl.IsItalic, .LineText = RTrim(Mid(sLine, startpoint))})
-                    startpoint = nextwordpoint
+                    startpoint = nextwordpoint + 1
                 End If
             End If
         Loop

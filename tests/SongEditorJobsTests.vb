@@ -504,11 +504,12 @@ Public Class SongEditorJobsTests
                 dlg.btnDone.PerformClick()
             End Sub)
         Assert.AreEqual({"carry me along the shore", "<page break>", "G          D"}, lines().Skip(3).Take(3).ToArray)
-        ' A lyric with no space in its first window is kept whole, and the lines after it stay. The small largest font
+        ' A lyric with no space in its first window is kept whole, and the lines after it stay, down to a last word of one
+        ' letter. The small largest font
         ' lets the lines fit at it, so the width chosen stays as it is.
         Dim largest As Single = GlobalVar.CurrentUser.maxFsize
         GlobalVar.CurrentUser.maxFsize = 6
-        chords.rtbSong.Text = "G         D" & vbLf & "Hallelujahhallelujahhallelujah amen" & vbLf & "C" & vbLf & "Last line"
+        chords.rtbSong.Text = "G         D" & vbLf & "Hallelujahhallelujahhallelujah amen" & vbLf & "Lift your voices to the King, and so do I" & vbLf & "Last line"
         Dim width As Decimal
         Dialogs(Sub() chords.btnAuto.PerformClick(), answer:=
             Sub(fo)
@@ -519,7 +520,7 @@ Public Class SongEditorJobsTests
             End Sub)
         GlobalVar.CurrentUser.maxFsize = largest
         Assert.AreEqual(20, width)
-        Assert.AreEqual({"G         D", "Hallelujahhallelujahhallelujah amen", "C", "Last line"}, lines())
+        Assert.AreEqual({"G         D", "Hallelujahhallelujahhallelujah amen", "Lift your voices to", "the King, and so do", "I", "Last line"}, lines().Where(Function(l) l <> "<page break>"))
         gCancel = True
         ed.Close()
         gCancel = False
