@@ -110,7 +110,7 @@ Public Class WRSongs
                     ' gives the chord line of 8 spaces, "G", 9 spaces, "C" and the lyric line
                     ' "Amazing grace how sweet". The C lands at column 18, over the "s" of
                     ' "sweet".
-                    Do While lspos < lstr.Length - 1
+                    Do While lspos < lstr.Length
                         lpos = lstr.IndexOf("[", lspos)
                         If lpos >= 0 Then
                             lpos2 = lstr.IndexOf("]", lpos)
@@ -138,12 +138,12 @@ Public Class WRSongs
                                 lspos = lpos2 + 1
                             Else
                                 songline &= lstr.Substring(lspos)
-                                lspos = lstr.Length - 1
+                                lspos = lstr.Length
                             End If
 
                         Else
                             songline &= lstr.Substring(lspos)
-                            lspos = lstr.Length - 1
+                            lspos = lstr.Length
                         End If
                     Loop
                 End If
@@ -175,7 +175,7 @@ Public Class WRSongs
         With Sg
             ' The first key listed for the song is the default until the chart header supplies
             ' one.
-            .SongKey.CurrentKey = curWRSong.key(0)
+            If curWRSong.Keys <> "" Then .SongKey.CurrentKey = curWRSong.key(0)
             .Notes = curDownloadSong.Notes
             .CCLINumber = curDownloadSong.ccli
             .defTitle = curDownloadSong.songTitle

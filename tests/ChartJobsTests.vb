@@ -41,6 +41,8 @@ Public Class ChartJobsTests
         ' The listing gives the key Am; the chart's own key line, Cm, is the one the song takes.
         File.WriteAllText(Path.Combine(folder, "charts", "harbour7.txt"), "{title: Harbour Lights}" & vbLf & "{artist: Quay Band}" & vbLf & "{key: Am}" & vbLf &
                           "Key: [Cm]" & vbLf & "{composer: Rhea Tide}" & vbLf & "{tempo: 88}" & vbLf & vbLf & "[Cm]Lights on the harbour, [Ab]boats on the water, all of us sing [Eb]a song of home" & vbLf)
+        ' Listed with no key, this chart names its key only in its own key line.
+        File.WriteAllText(Path.Combine(folder, "charts", "psalm150.txt"), "{title: Gloria}" & vbLf & "Key: [G]" & vbLf & vbLf & "Glori[G]a, in ex[D]celsis De[G]o" & vbLf)
         File.WriteAllText(Path.Combine(folder, "charts", "zlost.txt"), "{title: Lost Chart}" & vbLf & "{key: G}" & vbLf & vbLf & "[G]Gone" & vbLf)
         JalriLin.My.MySettings.Default.Item("ChartApiUrl") = StartServer(folder)
         Using answers As New DialogAnswerer
@@ -60,8 +62,14 @@ Public Class ChartJobsTests
                 songs.btnDownload.PerformClick()
                 Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.lblNotice.Text <> ""))
                 Assert.AreEqual("Song Harbour Lights has been downloaded to All Songs.", songs.lblNotice.Text)
-                ' A chart the server then fails to send adds no song.
+                ' A chart listed with no key is downloaded with the key of its key line, and its last letter.
                 songs.sfdgtitles.Rows(1).Selected = True
+                Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.btnDownload.Enabled))
+                songs.btnDownload.PerformClick()
+                Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.lblNotice.Text <> ""))
+                Assert.AreEqual("Song Gloria has been downloaded to All Songs.", songs.lblNotice.Text)
+                ' A chart the server then fails to send adds no song.
+                songs.sfdgtitles.Rows(2).Selected = True
                 Assert.IsTrue(DialogAnswerer.WaitFor(Function() songs.btnDownload.Enabled))
                 File.Delete(Path.Combine(folder, "charts", "zlost.txt"))
                 Process.Start("ln", "-s /nonexistent """ & Path.Combine(folder, "charts", "zlost.txt") & """").WaitForExit()
@@ -85,6 +93,12 @@ Public Class ChartJobsTests
                 Assert.AreEqual(88, CInt(rd("Tempo")))
                 ' The line is split at 64 characters where both lines have a space, so the Eb keeps its flat.
                 StringAssert.Contains("Eb" & vbLf & "a song of home", CStr(rd("ChordSheet")).Replace(vbCr, ""))
+            End Using
+            cmd.Parameters(0).Value = "Gloria"
+            Using rd = cmd.ExecuteReader()
+                Assert.IsTrue(rd.Read())
+                Assert.AreEqual("G", rd("SongKey"))
+                StringAssert.Contains("Gloria, in excelsis Deo", CStr(rd("ChordSheet")))
             End Using
             cmd.Parameters(0).Value = "Lost Chart"
             Assert.IsNull(cmd.ExecuteScalar())
