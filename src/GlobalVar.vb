@@ -378,10 +378,11 @@ Partial Module GlobalVar
             End With
             With rtbctl
                 .SelectionStart = .GetFirstCharIndexFromLine(SplitFirstLine)
-                ' Takes both original lines plus the line break after them when another line
-                ' follows, so the four new lines replace the pair including its break.
+                ' Takes both original lines up to the line break after them. The pasted text brings
+                ' no break of its own, so that break still separates the four new lines from the
+                ' next line.
                 If .Lines.Count > (SplitFirstLine + 2) Then
-                    .SelectionLength = .GetFirstCharIndexFromLine(SplitFirstLine + 2) - .SelectionStart
+                    .SelectionLength = .GetFirstCharIndexFromLine(SplitFirstLine + 2) - 1 - .SelectionStart
                 Else
                     .SelectionLength = .GetFirstCharIndexFromLine(SplitFirstLine + 1) + .Lines(SplitFirstLine + 1).Length - .SelectionStart
                 End If

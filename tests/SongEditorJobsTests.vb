@@ -527,6 +527,20 @@ Public Class SongEditorJobsTests
     End Sub
 
     <Test>
+    Public Sub SplitBreaksAChordLineAndItsLyricAtTheCaretAndKeepsTheLinesAfterThem()
+        Dim ed As SongEditor = NewSongEditor()
+        ShowPanel(ed, "nodeChords")
+        Dim sheet As RichTextBox = ed.pnlChords.rtbSong
+        sheet.Text = "G       D" & vbLf & "Amazing grace" & vbLf & "C       G" & vbLf & "how sweet the sound"
+        sheet.SelectionStart = 5
+        ed.pnlChords.btnSplit.PerformClick()
+        Assert.AreEqual({"G", "Amazing", "   D", "   grace", "C       G", "how sweet the sound"}, sheet.Lines)
+        gCancel = True
+        ed.Close()
+        gCancel = False
+    End Sub
+
+    <Test>
     Public Sub FindSelectsEachMatchInTheChordSheet()
         Dim ed As SongEditor = NewSongEditor()
         ShowPanel(ed, "nodeChords")
