@@ -433,7 +433,8 @@ Partial Module GlobalVar
     End Function
     Public curimportTitles As Collection
     ''' <summary>
-    ''' Reads the editor into songlines, one per line, flagging chord lines and italic. A trailing
+    ''' Reads the editor into songlines, one per line, flagging chord lines and italic. A page break
+    ''' comes through as "<page break>" unless it is the first line or follows a blank line. A trailing
     ''' blank line and all trailing blank entries are dropped. An error stops the scan and returns
     ''' the lines read so far. The selection is moved during the scan and reset to 0 afterwards.
     ''' </summary>
@@ -474,7 +475,7 @@ Partial Module GlobalVar
                         If Trim(.Lines(n - 1)) = "" Then
                             'don't include this page break
                         Else
-                            llist.Add(New songlines With {.IsChordLine = IsChordLine, .IsItalic = IsItalic, .LineText = strA})
+                            llist.Add(New songlines With {.IsChordLine = IsChordLine, .IsItalic = IsItalic, .LineText = "<page break>"})
                         End If
                     End If
                 Next
@@ -536,7 +537,8 @@ Partial Module GlobalVar
                 n += 1
                 sl2 = lOldLines(n)
                 If sl2.LineText = "<page break>" Then
-                    'do nothing
+                    ' The pair splitter reads sl2 itself, so it gets the empty line too.
+                    sl2 = New songlines With {.LineText = ""}
                     s2 = ""
                 Else
                     s2 = sl2.LineText

@@ -521,6 +521,10 @@ Public Class SongEditorJobsTests
         GlobalVar.CurrentUser.maxFsize = largest
         Assert.AreEqual(20, width)
         Assert.AreEqual({"G         D", "Hallelujahhallelujahhallelujah amen", "Lift your voices to", "the King, and so do", "I", "Last line"}, lines().Where(Function(l) l <> "<page break>"))
+        ' A page break in the sheet stays where it is when the layout is taken as offered.
+        chords.rtbSong.Text = "G       D" & vbLf & "Amazing grace" & vbLf & "<page break>" & vbLf & "C       G" & vbLf & "how sweet the sound"
+        Dialogs(Sub() chords.btnAuto.PerformClick(), answer:=Sub(fo) CType(fo, ChordLayout).btnDone.PerformClick())
+        Assert.AreEqual({"G       D", "Amazing grace", "<page break>", "C       G", "how sweet the sound"}, lines())
         gCancel = True
         ed.Close()
         gCancel = False
