@@ -11,10 +11,14 @@ Partial Module GlobalVar
     ''' </summary>
     Public Sub LinestoRTB(ByVal rtbctl As RichTextBoxPrintCtrl, ByVal lst As List(Of songlines), ByVal fsize As Single)
         With rtbctl
+            ' With WordWrap off, display lines match Lines entries, so GetFirstCharIndexFromLine(P)
+            ' is the start of Lines(P) even where a line is wider than the box.
+            Dim wrap As Boolean = .WordWrap
+            .WordWrap = False
             Try
                 Dim songText As New System.Text.StringBuilder
                 For Each sl In lst
-                    If songText.Length > 0 Then
+                    If sl IsNot lst(0) Then
                         songText.Append(Environment.NewLine)
                     End If
                     songText.Append(RTrim(sl.LineText))
@@ -53,6 +57,7 @@ Partial Module GlobalVar
             Catch ex As Exception
 
             End Try
+            .WordWrap = wrap
         End With
     End Sub
     ''' <summary>

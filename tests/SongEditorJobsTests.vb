@@ -525,6 +525,14 @@ Public Class SongEditorJobsTests
         chords.rtbSong.Text = "G       D" & vbLf & "Amazing grace" & vbLf & "<page break>" & vbLf & "C       G" & vbLf & "how sweet the sound"
         Dialogs(Sub() chords.btnAuto.PerformClick(), answer:=Sub(fo) CType(fo, ChordLayout).btnDone.PerformClick())
         Assert.AreEqual({"G       D", "Amazing grace", "<page break>", "C       G", "how sweet the sound"}, lines())
+        ' A blank first line stays, and each chord line takes the chord colour, also below a lyric wider than the box.
+        chords.rtbSong.Text = vbLf & "G" & Space(40) & "D" & vbLf & String.Join(" ", Enumerable.Repeat("amazing grace how sweet", 5)) & vbLf & "C       G" & vbLf & "short line"
+        Dialogs(Sub() chords.btnAuto.PerformClick(), answer:=Sub(fo) CType(fo, ChordLayout).btnDone.PerformClick())
+        Assert.AreEqual("", chords.rtbSong.Lines(0))
+        For Each chord In {"G", "C"}
+            chords.rtbSong.Select(chords.rtbSong.Text.IndexOf(chord), 1)
+            Assert.AreEqual(GlobalVar.CurrentUser.userRTFColour.ChordCol.ToArgb, chords.rtbSong.SelectionColor.ToArgb, chord)
+        Next
         gCancel = True
         ed.Close()
         gCancel = False
