@@ -399,7 +399,7 @@ Namespace VistaDB.Engine.SQL
             Return mToks.GetRange(start, mPos - start)
         End Function
 
-        ' An expression: up to ';', END/ELSE, a statement word, or (inList) a ','. "= SELECT …" reads as a subquery.
+        ' An expression: up to ';', END/ELSE, a statement word, or (inList) a ','. A subquery needs its brackets, as in the engine.
         Private Function ReadExpr(inList As Boolean) As List(Of Tok)
             Dim start = mPos
             Dim depth = 0, cases = 0
